@@ -1,0 +1,178 @@
+Partial Public Class Barnameh_form
+    Inherits System.Windows.Window
+
+#Region "Variabels"
+    Dim DatagridBarnameh As Object
+    Dim DatagridBarnameh_Param As Object
+    Dim test_Name As String
+    Dim test_Family As String
+    Dim test_City As String
+    Dim test_CodeCity As String
+    Dim test_Address As String
+    Dim test_CodePosti As String
+    Dim test_CodeMelli As String
+    Dim test_Tel As String
+    Dim test_Mobile As String
+    Dim test_CodeAnbar As String
+    Dim test_SazmanName As String
+    Dim test_SazmanFamily As String
+    Dim test_SazmanAddress As String
+    Dim test_Email As String
+#End Region
+
+    ''' <summary>
+    ''' For each waybill row, every recipient row with the same column 0 value is copied into
+    ''' sendValuesGirande and summarised, and recipient selection runs once per match.
+    ''' </summary>
+    Public Sub GirandeNahai()
+
+        Dim GirandeCount As Integer = 0
+        Dim code As Integer
+
+        Dim ZarbCount As String = ""
+
+
+        For Each Girandes As DataRow In DatagridBarnameh.ItemsSource
+
+            ' The counter indexes Items in step with the For Each over ItemsSource, so both must
+            ' list the rows in the same order.
+            code = DatagridBarnameh.Items(GirandeCount)(0)
+
+            Dim ZarbeCount As Integer = 0
+            Dim Zarbe As String = ""
+            For Each Zarb As DataRow In DatagridBarnameh_Param.ItemsSource
+
+                If DatagridBarnameh_Param.Items(ZarbeCount)(0) = code Then
+                    ' Each column has its own Try, so one failing column, such as a DBNull that
+                    ' cannot become a String, leaves that field and its test_ value at whatever an
+                    ' earlier match or call set.
+                    Try
+                        test_Name = DatagridBarnameh_Param.Items(ZarbeCount)(1)
+                        sendValuesGirande.Name = test_Name
+
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_Family = DatagridBarnameh_Param.Items(ZarbeCount)(2)
+                        sendValuesGirande.Family = test_Family
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_City = DatagridBarnameh_Param.Items(ZarbeCount)(3)
+                        sendValuesGirande.City = test_City
+                    Catch ex As Exception
+
+                    End Try
+
+
+                    Try
+                        test_CodeCity = DatagridBarnameh_Param.Items(ZarbeCount)(4)
+                        sendValuesGirande.CodeCity = test_CodeCity
+                    Catch ex As Exception
+
+                    End Try
+
+
+                    ' Column 5 is never read.
+                    Try
+                        test_Address = DatagridBarnameh_Param.Items(ZarbeCount)(6)
+                        sendValuesGirande.Address = test_Address
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_CodePosti = DatagridBarnameh_Param.Items(ZarbeCount)(7)
+                        sendValuesGirande.CodePosti = test_CodePosti
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_CodeMelli = DatagridBarnameh_Param.Items(ZarbeCount)(8)
+                        sendValuesGirande.CodeMelli = test_CodeMelli
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_Tel = DatagridBarnameh_Param.Items(ZarbeCount)(9)
+                        sendValuesGirande.Tel = test_Tel
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_Mobile = DatagridBarnameh_Param.Items(ZarbeCount)(10)
+                        sendValuesGirande.Mobile = test_Mobile
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_CodeAnbar = DatagridBarnameh_Param.Items(ZarbeCount)(11)
+                        sendValuesGirande.CodeAnbar = test_CodeAnbar
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_SazmanName = DatagridBarnameh_Param.Items(ZarbeCount)(12)
+                        sendValuesGirande.SazmanName = test_SazmanName
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_SazmanFamily = DatagridBarnameh_Param.Items(ZarbeCount)(13)
+                        sendValuesGirande.SazmanFamily = test_SazmanFamily
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_SazmanAddress = DatagridBarnameh_Param.Items(ZarbeCount)(14)
+                        sendValuesGirande.SazmanAddress = test_SazmanAddress
+                    Catch ex As Exception
+
+                    End Try
+
+                    Try
+                        test_Email = DatagridBarnameh_Param.Items(ZarbeCount)(15)
+                        sendValuesGirande.email = test_Email
+                    Catch ex As Exception
+
+                    End Try
+
+                    ' A column that failed above still shows its earlier test_ value here.
+                    Zarbe = " کد راننده : " & test_Name & " " & " نام راننده : " & test_Family & " " & " شهر : " & test_City & " " & " آدرس : " & test_Address & " " & " کد ملی : " & test_CodeMelli & " " & " کد پستی : " & test_CodePosti & " " & " تلفن : " & test_Tel & " " & " موبایل : " & test_Mobile
+
+                    ' Tag is set before the call below, so it holds this match's column 4 value
+                    ' when that call runs.
+                    Me.lblGirandeNahai.Tag = DatagridBarnameh_Param.Items(ZarbeCount)(4)
+
+                    ' Runs once for every matching row, so several matches trigger it several
+                    ' times.
+                    GirandeNahai_RowDoubleClick()
+
+                End If
+
+                ZarbeCount += 1
+            Next
+
+            ' Only the last match's summary survives. A waybill row with no match clears the
+            ' label, and after the outer loop the label reflects only the last waybill row.
+            lblGirandeNahai.Content = Zarbe
+            ZarbCount = Zarbe
+
+
+            GirandeCount += 1
+        Next
+
+    End Sub
+
+End Class

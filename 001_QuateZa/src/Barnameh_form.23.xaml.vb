@@ -1,0 +1,14 @@
+Imports System.Data.Entity
+Imports System.Runtime.InteropServices.WindowsRuntime
+Imports System.Security.Cryptography
+Imports System.Windows.Controls
+Imports Microsoft.Web.WebView2.Wpf
+Imports Stimulsoft.Report
+Imports Xceed.Wpf.Toolkit
+Imports Color = System.Windows.Media.Color
+Imports Image = System.Windows.Controls.Image
+Imports MessageBox = System.Windows.MessageBox
+Partial Public Class Barnameh_form
+    Inherits System.Windows.Window
+
+End Class

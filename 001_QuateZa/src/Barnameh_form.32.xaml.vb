@@ -1,0 +1,3 @@
+Partial Public Class Barnameh_form
+
+End Class

@@ -1,0 +1,223 @@
+Imports System.IO
+Imports JntNum2Text
+Imports MhclassLib
+Imports MhclassLib.PersianMessageBox_Mhclass
+Imports System.Data.SqlClient
+Imports System.Windows
+Imports System.Drawing
+Imports Microsoft.Win32
+Imports System.Data.Entity
+Imports System.Windows.Input
+Imports System.Threading.Tasks
+Imports System.Windows.Controls
+Imports NobatClient.Nobat
+Imports System.Windows.Controls.Primitives
+Imports Arash
+Imports Stimulsoft.Base.Localization
+Imports QuateZa.PersonnelCollection
+Partial Public Class Brisano_form
+    Inherits System.Windows.Window
+
+    Dim db1 As New QuateZaEntities
+    Dim objnum As New Num2Text
+
+    Dim tarikh As String = ""
+    Dim ID As Long = 0
+    Dim newshomare As Long = 0
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' PreviewKeyDown tunnels, so Escape closes the window even when a child control has focus.
+    ''' </summary>
+    Private Sub VasileName_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
+        If e.Key = Key.Escape Then
+            Me.Close()
+        End If
+
+
+    End Sub
+    Private Sub Brisano_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+
+        Dim pdt As New Arash.PersianDate(Now)
+
+        txtTarikhAz.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
+        txtTarikhTa.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
+
+
+        ' The default range covers the last 60 days, with whole days from 00:00 to 23:59.
+        txtTarikhAz.Text = pdt.AddDays(-60).ToString
+        txtTarikhTa.Text = pdt.ToString
+        txtSaatAz.Text = "00:00"
+        txtSaatTa.Text = "23:59"
+
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As RoutedEventArgs)
+        Try
+            Dim SaveFileDialog1 As New SaveFileDialog()
+
+
+            SaveFileDialog1.DefaultExt = ".hml" ' Required file extension 
+            SaveFileDialog1.Filter = "فایل حمل نقل (.hmi)|*.hmi" ' Optional file extensions
+            ' The relative folder is resolved against the current working directory.
+            If System.IO.Directory.Exists("Hmlnaghl") = False Then
+                Dim di As DirectoryInfo = Directory.CreateDirectory("Hmlnaghl")
+            End If
+
+            SaveFileDialog1.InitialDirectory = "Hmlnaghl"
+            SaveFileDialog1.Title = "ذخیره تنظیمات"
+
+
+            Dim result = SaveFileDialog1.ShowDialog()
+
+            If result = True Then
+                Try
+                    Dim objWriter As StreamWriter
+                    Dim fs As FileStream = Nothing
+                    ' AppendText adds to an existing file instead of replacing it, so saving twice
+                    ' to one file lists the names of both saves, and loading ticks all of them.
+                    objWriter = File.AppendText(SaveFileDialog1.FileName)
+                    ' The file holds one control name per ticked option, one per line. The loop
+                    ' bounds must match the control names in the window, or FindName returns
+                    ' Nothing and the save fails at IsChecked.
+                    For i = 1 To 15
+                        Dim rb As Windows.Controls.RadioButton = Me.FindName("navarpooyesh" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("navarpooyesh" & i)
+                        End If
+
+
+                    Next
+                    For i = 1 To 30
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("sat" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("sat" & i)
+                        End If
+                    Next
+                    For i = 1 To 21
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("vaznTon" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("vaznTon" & i)
+                        End If
+                    Next
+                    For i = 1 To 19
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("tartibat" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("tartibat" & i)
+                        End If
+                    Next
+                    For i = 1 To 10
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("shift" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("shift" & i)
+                        End If
+                    Next
+                    For i = 1 To 10
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("nafar" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("nafar" & i)
+                        End If
+                    Next
+                    For i = 1 To 23
+                        ' The number is appended after "18", so i = 1 gives "Label_181" and i = 23
+                        ' gives "Label_1823".
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("Label_18" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("Label_18" & i)
+                        End If
+                    Next
+                    For i = 1 To 36
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("j" & i)
+                        If rb.IsChecked = True Then
+                            objWriter.WriteLine("j" & i)
+                        End If
+                    Next
+
+
+                    objWriter.Close()
+                    PersianMessageBox_Mhclass.Show("ذخیره با موفقیت انجام شد", "پیغام", MsgMhButton.IconOk, MsgMhIcon.Information)
+
+
+                Catch ex As Exception
+                    PersianMessageBox_Mhclass.Show("خطا  " & vbCrLf & "ذخیره موفقیت آمیز نبود ", "خطا", MsgMhButton.IconOk, MsgMhIcon.Error)
+
+
+                End Try
+            End If
+
+
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show(ex.Message.ToString, "خطا", MsgMhButton.IconOk, MsgMhIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub btnload_Click(sender As Object, e As RoutedEventArgs)
+        Try
+            Dim dige As New OpenFileDialog()
+
+
+            dige.DefaultExt = ".hml" ' Required file extension 
+            dige.Filter = "فایل حمل نقل (.hmi)|*.hmi" ' Optional file extensions
+            If System.IO.Directory.Exists("Hmlnaghl") = False Then
+                Dim di As DirectoryInfo = Directory.CreateDirectory("Hmlnaghl")
+            End If
+
+            dige.InitialDirectory = "Hmlnaghl"
+            dige.Title = "ذخیره تنظیمات"
+
+
+            Dim result = dige.ShowDialog()
+
+            If result = True Then
+
+                Using reader As New StreamReader(dige.FileName)
+                    Dim line As String = reader.ReadLine()
+                    ' Comparing a string with Nothing in VB treats Nothing as an empty string, so
+                    ' a blank line ends loading as well as the end of the file.
+                    While line <> Nothing
+
+                        ' Late binding lets one variable handle both RadioButton and CheckBox. A
+                        ' name with no matching control makes IsChecked throw, and the outer
+                        ' handler shows the error.
+                        Dim rb = Me.FindName(line)
+                        ' Loading only ticks. Options already ticked stay ticked, though ticking a
+                        ' radio button still clears the others in its group.
+                        rb.IsChecked = True
+                        line = reader.ReadLine()
+                    End While
+
+
+                End Using
+                lblTitle.Content = "پشتیبان ریزی اطلاعات بر روی مسیر :" & dige.FileName.ToString & " با موفقیت انجام شد "
+            End If
+
+
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show("خطا   " & ex.Message.ToString, "پیغام", MsgMhButton.IconOk, MsgMhIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub btnGrid_Click(sender As Object, e As RoutedEventArgs)
+        If (txtTarikhAz.Text > txtTarikhTa.Text) Then
+            Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تاریخ شروع بزرگتر از تاریخ پایان", "", MsgMhButton.IconOk, MsgMhIcon.Error)
+        Else
+            datagrid.ItemsSource = Nothing
+            ' ItemsSource is cleared first because WPF does not allow Items.Clear while
+            ' ItemsSource is set.
+            datagrid.Items.Clear()
+            Me.IMGlOADING.Visibility = System.Windows.Visibility.Visible
+            Mouse.OverrideCursor = Cursors.Wait
+
+            ' The continuation runs on the UI thread through the current synchronization context,
+            ' so it can update the grid and controls there.
+            Dim taskgrit = Task.Factory.StartNew(Sub()
+
+                                                 End Sub).ContinueWith(Sub(t)
+
+                                                 End Sub, TaskScheduler.FromCurrentSynchronizationContext())
+        End If
+    End Sub
+End Class

@@ -1,0 +1,98 @@
+Imports MhclassLib
+Imports System.Windows
+Imports System.Windows.Input
+Partial Public Class DasteSystemi
+    Inherits System.Windows.Window
+
+    Friend WithEvents txtCitySelect As System.Windows.Controls.TextBox
+    Friend WithEvents txtOstanSelect As System.Windows.Controls.TextBox
+    Friend WithEvents datagrid As System.Windows.Controls.DataGrid
+
+    Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs)
+        ' With an empty grid only the message is shown, and no print path runs.
+        If datagrid.Items.Count = "0" Then
+            PersianMessageBox_Mhclass.Show("رکوردی وجود ندارد", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
+        Else
+            ' The window's Tag chooses what is printed. The match is case-sensitive, so "Show" and
+            ' "showm" are different modes, and any other Tag prints nothing.
+            If Tag = "Hide" Then
+                systemi("Hide")
+            End If
+
+            If Tag = "Show" Then
+                PrintDastei_Digital1("", "", "SystemList.xml")
+            End If 'tag=show
+            If Tag = "showm" Then
+                PrintDastei_Digital1("", "", "ModatList.xml")
+            End If 'tag=showm
+        End If
+    End Sub
+#Region "drag&close&maximum"
+    Private Sub Rectangle_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        ' DragMove throws unless the left mouse button is down, so the exception is swallowed
+        ' here.
+        Try
+            DragMove()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub Image_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        Close()
+    End Sub
+
+    Private Sub Label_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        Try
+            DragMove()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    Private Sub Rectangle_MouseDown_1(sender As Object, e As MouseButtonEventArgs)
+        Try
+            DragMove()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+#End Region
+    Private Sub Button_Click(sender As Object, e As RoutedEventArgs)
+        Close()
+    End Sub
+
+    Private Sub btnCitySelect_Click(sender As Object, e As RoutedEventArgs)
+        Dim ss As New Cityha
+        ss.Tag = "Select"
+        Dim c As Boolean = txtCitySelect.Focus()
+        Dim d = ss.ShowDialog()
+        If Cityha.closestate = False Then
+            txtCitySelect.Text = ss.TextValue
+            txtCitySelect.Tag = ss.AdadValue
+        End If
+    End Sub
+
+    Private Sub btnSelectOstan_Click(sender As Object, e As RoutedEventArgs)
+        Dim formostan As New Ostanha
+        formostan.Tag = "Select"
+        Dim p As Boolean = txtOstanSelect.Focus()
+        formostan.ShowDialog()
+        ' Reads the lookup's shared NameM and IdM, not members of formostan. Values are copied
+        ' only when StatusClose is False.
+        If Ostanha.StatusClose = False Then
+            txtOstanSelect.Text = Ostanha.NameM
+            txtOstanSelect.Tag = Ostanha.IdM
+        End If
+    End Sub
+    ''' <summary>
+    ''' Maps each ASCII digit to its Persian digit, for example "105" becomes "۱۰۵". The
+    ''' replacements are all Persian characters, so a later pass never rewrites an earlier result.
+    ''' </summary>
+    Private Shared Function Replace1(ByVal s As String) As String
+        Dim arr() As String = {"۰", "۱", "۲", "۳", "۴", "۵", "۶", "۷", "۸", "۹"}
+        For i As Integer = 0 To arr.Length - 1
+            s = s.Replace(i.ToString(), arr(i))
+        Next
+        Return s
+    End Function
+End Class

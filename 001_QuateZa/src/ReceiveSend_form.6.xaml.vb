@@ -1,0 +1,66 @@
+Imports System.Windows
+Imports System.Data.Entity
+Imports QuateZa.Kala
+
+Partial Public Class ReceiveSend_form
+    Private Async Sub Button_Click(sender As Object, e As RoutedEventArgs)
+        busyIndicator.IsBusy = True
+        Dim tup = Await Sazman.EstelamReceiveSend(txtCodeMS.Text, txtCodePosti.Text)
+        Dim tups = tup
+        busyIndicator.IsBusy = False
+        txtnameSazmani.Text = tups.Item1.ToString
+        txtfamilysazmani.Text = tups.Item2.ToString
+        ' Dashes get spaces around them, so "A-B" becomes "A - B".
+        txtadress_sazmani.Text = tups.Item3.Replace("-", " - ").ToString
+    End Sub
+
+    Private Async Sub VaziyateTaradodBtn_Click(sender As Object, e As RoutedEventArgs)
+        Dim cartsend As Sp_ReciveSendList_Result = CType(DataGrid.SelectedItem, Sp_ReciveSendList_Result)
+        ' EstelamCodeMelli runs on the selected row's national ID before the service lookup.
+        EstelamCodeMelli(cartsend.CodeMS.ToString)
+        busyIndicator.IsBusy = True
+        Dim tup = Await Sazman.EstelamReceiveSend(cartsend.CodeMS, cartsend.CodePosti)
+        Dim tups = tup
+        Dim namesaz As String = tups.Item1.ToString
+        Dim FamilySaz As String = tups.Item2.ToString
+
+
+        ' The row is reloaded by ID from the context, because changes to the grid's
+        ' stored-procedure result are not saved.
+        Dim reSend = db.ReceiverSend.FirstOrDefault(Function(x) x.ID = cartsend.ID)
+        ' If an assignment fails, the field falls back to an empty string so SaveChanges still
+        ' runs.
+        Try
+            reSend.NameSazmani = namesaz
+        Catch ex As Exception
+            reSend.NameSazmani = ""
+        End Try
+        Try
+            reSend.FamilySazmani = FamilySaz
+        Catch ex As Exception
+            reSend.FamilySazmani = ""
+        End Try
+        db.SaveChanges()
+
+        busyIndicator.IsBusy = False
+    End Sub
+
+    Private Async Sub AdressSazmani_Click(sender As Object, e As RoutedEventArgs)
+        Dim cartsend As Sp_ReciveSendList_Result = CType(DataGrid.SelectedItem, Sp_ReciveSendList_Result)
+        CodePosti(cartsend.CodePosti.ToString)
+        busyIndicator.IsBusy = True
+        Dim tup = Await Sazman.EstelamReceiveSend(cartsend.CodeMS, cartsend.CodePosti)
+        Dim tups = tup
+        ' The dashes are padded the same way as in the lookup form.
+        Dim Adress_sazmani As String = tups.Item3.Replace("-", " - ").ToString
+
+
+        Dim reSend = db.ReceiverSend.FirstOrDefault(Function(x) x.ID = cartsend.ID)
+        reSend.AdressSazmani = Adress_sazmani
+        db.SaveChanges()
+
+        busyIndicator.IsBusy = False
+    End Sub
+
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Sazman
+
+End Class

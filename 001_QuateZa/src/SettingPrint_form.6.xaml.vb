@@ -1,0 +1,4 @@
+Partial Public Class SettingPrint_form
+    Inherits System.Windows.Window
+
+End Class
