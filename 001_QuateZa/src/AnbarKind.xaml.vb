@@ -5,10 +5,7 @@ Imports System.Windows.Input
 ''' <summary>
 ''' Read-only list of the AnbarKind rows, loaded once when the window opens.
 ''' </summary>
-Public Class AnbarKind
-    Public Property Id() As Integer
-    Public Property name() As String
-    Public Property ModifyDate() As String
+Public Class AnbarKind_form
 
     Dim Db1 As New QuateZaEntities
     Private Sub Rectangle_MouseDown(sender As Object, e As MouseButtonEventArgs)

@@ -2,19 +2,10 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 
-Partial Public Class Bargir
+Partial Public Class Bargir_form
     Private db As New QuateZaEntities()
 
 
-    Public Property Code As String
-    Public Property name As String
-    Public Property Mintonaj As String
-    Public Property Maxtonaj As String
-    Public Property OrfName As String
-    Public Property OrfCode As Nullable(Of Integer)
-    Public Property SD As String
-    Public Property ModifyDate As String
-    Public Property KhPayane As Nullable(Of Decimal)
 
     ''' <summary>
     ''' Shared, so the last pick outlives this window and is the same for every instance, which lets

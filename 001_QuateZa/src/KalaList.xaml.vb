@@ -5,13 +5,8 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 
-Public Class InsuranceCompany
-    Public Property Id As String
-    Public Property Ename As String
-    Public Property Fname As String
+Public Class InsuranceCompany_form
 
-    Public Property WebServiceAddress As String
-    Public Property ModifyDate As String
 
 
     Dim db As QuateZaEntities = New QuateZaEntities()

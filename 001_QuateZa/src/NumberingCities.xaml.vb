@@ -7,11 +7,8 @@ Imports System.Windows.Input
 ''' Lookup window over the NumberingCities table. The chosen city's name is passed back through the
 ''' shared NameM field.
 ''' </summary>
-Public Class NumberingCities
+Public Class NumberingCities_form
 
-	Public Property Code As String
-	Public Property name As String
-	Public Property ModifyDate As String
 
 	''' <summary>
 	''' DragMove throws unless the left button is down, so that exception is swallowed here and in

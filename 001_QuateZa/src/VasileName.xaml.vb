@@ -2,12 +2,9 @@ Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 
-Public Class VasileName
+Public Class VasileName_form
     Inherits Window
     Dim c As New QuateZaEntities
-    Public Property Id As String
-    Public Property name As String
-    Public Property ModifyDate As String
 
     ''' <summary>
     ''' Shared, so the last pick outlives this window and is read through TextValue and AdadValu

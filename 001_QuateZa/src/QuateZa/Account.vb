@@ -1,4 +1,4 @@
-Namespace QuateZa
+Namespace Global.QuateZa
 Public Class Account
 
     Public Property ID As Integer

@@ -1,4 +1,4 @@
-Namespace QuateZa
+Namespace Global.QuateZa
 ''' <summary>
 ''' Holds one quote shown to users; SokhanText is Nothing until assigned.
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace QuateZa
+Namespace Global.QuateZa
 Public Class Sp_BarnameKhodkar_Result
     Public Property IDbankHvaleSubkala As Long
     ''' <summary>

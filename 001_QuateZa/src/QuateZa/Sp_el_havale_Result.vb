@@ -1,4 +1,4 @@
-Namespace QuateZa
+Namespace Global.QuateZa
 ''' <summary>
 ''' A plain row holder with no logic of its own; every property may be set in any order, and unset
 ''' references stay Nothing.

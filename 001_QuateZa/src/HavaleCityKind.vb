@@ -1,0 +1,2 @@
+Public Class HavaleCityKind
+End Class

@@ -1,0 +1,12 @@
+Public Class HavaleKarkhane
+    Public Property ID As Integer
+    Public Property ShomareSefaresh As String
+    Public Property TarikhKharid As String
+    Public Property MohlatTahvil As String
+    Public Property ShomareHavale As String
+    Public Property CodeKharidar As String
+    Public Property Karkhane As String
+    Public Property SahebSefaresh As String
+    Public Property Marboot_be As String
+    Public Property HavaleBatelShode As Boolean?
+End Class

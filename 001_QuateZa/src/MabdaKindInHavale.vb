@@ -1,0 +1,4 @@
+Public Class MabdaKindInHavale
+    Public Property Id As Byte
+    Public Property Name As String
+End Class

@@ -1,0 +1,2 @@
+Public Class Sefaresh_SahamDaran
+End Class

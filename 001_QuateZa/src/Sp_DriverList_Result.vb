@@ -1,0 +1,2 @@
+Public Class Sp_DriverList_Result
+End Class

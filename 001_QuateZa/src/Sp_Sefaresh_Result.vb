@@ -1,0 +1,2 @@
+Public Class Sp_Sefaresh_Result
+End Class
