@@ -4,26 +4,33 @@ Imports System.Windows
 
 Namespace MhclassLib
     Public Class PersianMessageBox_Mhclass
+        ''' <summary>The buttons. Some callers pass the number: 0 is OK and 2 is YesNo (it is asked with
+        ''' "are you sure" and answered with Yes).</summary>
         Public Enum MsgMhButton
             OK
+            OKCancel
+            YesNo
+            YesNoCancel
             OKOnly
             OK_Only
             _OK
             IconOk
             Accept
-            OKCancel
             Cancel
             Retry
-            YesNo
             Yes_No
-            YesNoCancel
             Yes_No_Cancel
         End Enum
 
+        ''' <summary>The icons. Some callers pass the number: 0 comes with "saved", 1 and 2 with "not
+        ''' selected" or "not valid", and 3 with the yes/no question "are you sure".</summary>
         Public Enum MsgMhIcon
+            Information
+            [Error]
+            Warning
+            Question
             None
             [Nothing]
-            Information
             Info
             Information_Icon
             Ettelaat
@@ -33,17 +40,14 @@ Namespace MhclassLib
             Complete
             Check
             OK
-            Warning
             Warn
             Warning_Red
             Warning_Yellow
             Alert
             Exclamation
-            [Error]
             Error_Icon
             Khata
             [Stop]
-            Question
             Question_Icon
             Questoin
             questions
@@ -53,12 +57,15 @@ Namespace MhclassLib
             Return MessageBox.Show(text, caption, ToButton(ButtonEnum), ToImage(IconEnum), MessageBoxResult.None, MessageBoxOptions.RtlReading Or MessageBoxOptions.RightAlign)
         End Function
 
-        Public Shared Function Show(Content As Object, Optional Title As Object = "", Optional Buttons As MsgMhButton = MsgMhButton.OK, Optional Icon As MsgMhIcon = MsgMhIcon.None) As MessageBoxResult
-            Return Show(CStr(Content), CStr(Title), Buttons, Icon)
+        ''' <summary>The form with the names Content, Title, Buttons and Icon. It is generic in the button
+        ''' and icon so that a call passing them as numbers finds one best form.</summary>
+        Public Shared Function Show(Of TButton, TIcon)(Content As Object, Title As Object, Buttons As TButton, Icon As TIcon) As MessageBoxResult
+            Return Show(CStr(Content), CStr(Title), CType(CObj(Buttons), MsgMhButton), CType(CObj(Icon), MsgMhIcon))
         End Function
 
-        Public Shared Function Show(text As String, caption As Object, MsgButton As MsgMhButton, MsgIcon As MsgMhIcon) As MessageBoxResult
-            Return Show(text, CStr(caption), MsgButton, MsgIcon)
+        ''' <summary>The form with the names MsgButton and MsgIcon, generic for the same reason.</summary>
+        Public Shared Function Show(Of TButton, TIcon)(text As String, caption As String, MsgButton As TButton, MsgIcon As TIcon) As MessageBoxResult
+            Return Show(text, caption, CType(CObj(MsgButton), MsgMhButton), CType(CObj(MsgIcon), MsgMhIcon))
         End Function
 
         Private Shared Function ToButton(b As MsgMhButton) As MessageBoxButton
