@@ -5,7 +5,6 @@ Imports System.Windows.Forms
 
 Namespace Microsoft.WindowsAPICodePack.Dialogs
     Public Enum CommonFileDialogResult
-        None
         Ok
         Cancel
     End Enum

@@ -29,7 +29,6 @@ Namespace Stimulsoft.Report.Components
     End Class
 
     Public Enum StiPageOrientation
-        Portrait
         Landscape
     End Enum
 

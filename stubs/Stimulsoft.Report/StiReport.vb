@@ -17,13 +17,13 @@ Namespace Stimulsoft.Report
     Public Class StiReport
         Private ReadOnly _variables As New Dictionary(Of String, Object)
         Private ReadOnly _components As New Dictionary(Of String, StiComponent)
+        ''' <summary>The template given to Load; the stand-in does not read it.</summary>
+        Private _reportFile As String
 
         Public ReadOnly Property Dictionary As New StiDictionary()
         Public ReadOnly Property Pages As New StiPagesCollection()
         Public Property ReportUnit As StiReportUnitType
         Public Property ScriptLanguage As StiReportLanguageType
-        ''' <summary>The template given to Load; the stand-in does not read it.</summary>
-        Public Property ReportFile As String
 
         ''' <summary>The report's variables by name.</summary>
         Default Public Property Item(name As String) As Object
@@ -38,7 +38,7 @@ Namespace Stimulsoft.Report
         End Property
 
         Public Sub Load(path As String)
-            ReportFile = path
+            _reportFile = path
         End Sub
 
         ''' <summary>The template's component of that name; the stand-in makes a text box the first
@@ -53,7 +53,7 @@ Namespace Stimulsoft.Report
         End Function
 
         Public Function GetReportAssemblyCacheName() As String
-            Return IO.Path.GetFileNameWithoutExtension(If(ReportFile, "Report")) & ".dll"
+            Return IO.Path.GetFileNameWithoutExtension(If(_reportFile, "Report")) & ".dll"
         End Function
 
         ''' <summary>A report from a compiled cache; the stand-in writes no cache, so this gives an empty report.</summary>
@@ -92,11 +92,8 @@ Namespace Stimulsoft.Report
         End Class
 
         Public NotInheritable Class Localization
-            ''' <summary>The localization file given last; the stand-in does not read it.</summary>
-            Public Shared Property FileName As String
-
+            ''' <summary>The engine reads its texts from the file here; the stand-in shows none.</summary>
             Public Shared Sub Load(fileName As String)
-                Localization.FileName = fileName
             End Sub
         End Class
     End Class
