@@ -1,0 +1,101 @@
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Input
+
+''' <summary>
+''' The vehicle list (Navgan). New vehicles and the organisation's update are entered in
+''' NavganAdd, which returns here. A caller that wants a vehicle sets Tag; a double-click or Enter
+''' then puts the row's Id in id_navgan and closes.
+''' </summary>
+Public Class Navgan_form
+    Dim db As New QuateZaEntities
+
+    ''' <summary>
+    ''' Shared: the picked vehicle's Id, "" when the window closed without a pick.
+    ''' </summary>
+    Public Shared id_navgan As String = ""
+    ''' <summary>
+    ''' Read by NavganAdd: True when it was opened to update the selected vehicle from the
+    ''' organisation (that vehicle's Id is then in id_navgan), False for a new vehicle.
+    ''' </summary>
+    Public Shared UpdateServer As Boolean
+
+    Private Sub Navgan_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        id_navgan = ""
+        search()
+        DataGrid.SelectedIndex = 0
+        txt1.Focus()
+    End Sub
+
+    Private Sub search()
+        Dim s = txt1.Text
+        DataGrid.ItemsSource = db.Navgan.Where(Function(x) s = "" Or x.CartHooshmand.Contains(s) Or x.VasileName.Contains(s) Or x.ShomarePelak.Contains(s)).OrderByDescending(Function(x) x.Id).ToList
+    End Sub
+
+    Private Sub txt1_TextChanged(sender As Object, e As TextChangedEventArgs) Handles txt1.TextChanged
+        search()
+    End Sub
+
+    Private Sub sendValue()
+        Dim row = TryCast(DataGrid.SelectedItem, Navgan)
+        If Tag Is Nothing OrElse row Is Nothing Then Exit Sub
+        id_navgan = row.Id.ToString
+        Close()
+    End Sub
+
+    Private Sub DataGrid_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles DataGrid.MouseDoubleClick
+        sendValue()
+    End Sub
+
+    Private Sub DataGrid_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles DataGrid.PreviewKeyDown
+        If e.Key = Key.Enter Then
+            e.Handled = True
+            sendValue()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows NavganAdd modally, in a window of its own when it is a control, then lists the
+    ''' vehicles again.
+    ''' </summary>
+    Private Sub showNavganAdd()
+        Dim view As Object = New NavganAdd()
+        Dim win = TryCast(view, Window)
+        If win Is Nothing Then win = New Window With {.Content = view, .Owner = Me, .SizeToContent = SizeToContent.WidthAndHeight, .WindowStartupLocation = WindowStartupLocation.CenterOwner}
+        win.ShowDialog()
+        db = New QuateZaEntities
+        search()
+    End Sub
+
+    Private Sub btnDarj_Click(sender As Object, e As RoutedEventArgs)
+        UpdateServer = False
+        showNavganAdd()
+    End Sub
+
+    Private Sub btnUpdate_Click(sender As Object, e As RoutedEventArgs)
+        Dim row = TryCast(DataGrid.SelectedItem, Navgan)
+        If row Is Nothing Then Exit Sub
+        UpdateServer = True
+        id_navgan = row.Id.ToString
+        showNavganAdd()
+    End Sub
+
+    Private Sub Navgan_form_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
+        If e.Key = Key.Escape Then Close()
+    End Sub
+
+    Private Sub Rectangle_MouseDown(sender As Object, e As MouseButtonEventArgs)
+        Try
+            DragMove()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub btnClose_Click(sender As Object, e As RoutedEventArgs)
+        Close()
+    End Sub
+
+    Private Sub btnEmpty1_Click(sender As Object, e As RoutedEventArgs)
+        txt1.Text = ""
+    End Sub
+End Class
