@@ -27,7 +27,8 @@ Public Class Backup
             Me.Close()
         ElseIf Show = "ShowLogin" Then
 
-            Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("خروج از برنامه ؟", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
+            Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("خروج از برنامه ؟", "", PersianMessageBox_Mhclass.MsgMhButton.YesNo, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
+            If result = MessageBoxResult.Yes Then Application.Current.Shutdown()
         End If
     End Sub
 
@@ -91,8 +92,11 @@ Public Class Backup
                   .ContinueWith(Sub(ca)
 
                                     Dim temp = pross()
-                                    If temp = "success" Then
+                                    If temp = "success" And Show = "ShowLogin" Then
                                         Application.Current.Shutdown()
+                                    ElseIf temp = "success" Then
+                                        Windows.Input.Mouse.OverrideCursor = Nothing
+                                        Me.Close()
 
                                     Else
 
@@ -100,7 +104,7 @@ Public Class Backup
                                         loading.Visibility = Windows.Visibility.Hidden
                                         Windows.Input.Mouse.OverrideCursor = Nothing
                                     End If
-                                End Sub, Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
+                                End Sub, TaskScheduler.FromCurrentSynchronizationContext)
 
 
         End If

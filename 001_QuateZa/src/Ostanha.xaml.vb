@@ -45,7 +45,7 @@ Partial Public Class Ostanha
     End Sub
 
     Public Sub sendValue()
-        If Tag = "False" Then
+        If Tag IsNot Nothing Then
             Dim ID As String
 
             Dim currentRowIndex As Object = DataGrid.SelectedItem

@@ -20,15 +20,15 @@ Public Class ShowImage
                 Me.img.Source = Driver_form.bi_AsarAngosht1
             Case "sazman1"
                 Me.img.Source = Driver_form.bi_sazman1
-            Case "sazman"
+            Case "DriverGavahi"
                 Me.img.Source = EstelamDriver.bi_sazman
-            Case "Zob"
+            Case "imagezoob"
                 Me.img.Source = Moshakhasat.bi_Zob
-            Case "Foolad"
+            Case "imagezfoolad"
                 Me.img.Source = Moshakhasat.bi_Foolad
-            Case "Sayer"
+            Case "imagezsayer"
                 Me.img.Source = Moshakhasat.bi_Sayer
-            Case "KalaAdd"
+            Case "1"
                 Me.img.Source = Barnameh_KalaAdd.bi
         End Select
     End Sub

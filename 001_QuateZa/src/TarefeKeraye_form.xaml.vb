@@ -138,8 +138,8 @@ Public Class TarefeKeraye_form
         End If
     End Sub
     Private Sub btn3_Click(sender As Object, e As RoutedEventArgs) Handles btn3.Click
-        Dim c As New Bargir
-        c.Tag = "txtbargir"
+        Dim c As New Bargir_form
+        c.Tag = "true"
         txtkeraye.Focus()
         Dim x = c.ShowDialog()
         txtbargir.Text = c.TextValue

@@ -38,7 +38,7 @@ Public Class sms
         Dim sms_setting As New Csms.type_sms
         ' An empty or missing setting is replaced by the default and saved before it is parsed.
         If IsNothing(conf.sms_setting) Or conf.sms_setting = "" Then
-            conf.sms_setting = "110000100"
+            conf.sms_setting = "True,True,False,False,False,False,True"
             db.SaveChanges()
         End If
 
@@ -232,7 +232,7 @@ Public Class sms
     Private Sub Ch_change(sender As Object, e As RoutedEventArgs)
         Dim out As String = ""
         ' This writes a comma-separated list of True/False, in the same order the Loaded handler
-        ' reads the flags. That is a different shape from the default "110000100" set on load.
+        ' reads the flags.
         out = Ch_sabtnahai.IsChecked.ToString() & "," & Ch_ebtal.IsChecked.ToString() & "," & Ch_f.IsChecked.ToString() & "," & Ch_g.IsChecked.ToString() & "," & Ch_d1.IsChecked.ToString() & "," & Ch_d2.IsChecked.ToString() & "," & Ch_confirm.IsChecked.ToString()
         Dim config As ConfigApp = db.ConfigApp.FirstOrDefault
         config.sms_setting = out.ToString()
