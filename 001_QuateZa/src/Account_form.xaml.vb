@@ -280,7 +280,7 @@ Public Class Account_form
     End Sub
 
     Private Sub txtusername_PreviewTextInput(sender As Object, e As TextCompositionEventArgs) Handles txtusername.PreviewTextInput
-        If Not Regex.IsMatch(e.Text, "[a-zA-z0-9 ]+") Then
+        If Not Regex.IsMatch(e.Text, "[a-zA-Z0-9 ]+") Then
 
             e.Handled = True
 

@@ -18,7 +18,10 @@ Public Class TarefeKeraye_form
     End Sub
 
     Private Sub Label_MouseDown(sender As Object, e As MouseButtonEventArgs)
-        Me.DragMove()
+        Try
+            Me.DragMove()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Rectangle_MouseDown_1(sender As Object, e As MouseButtonEventArgs)
@@ -138,12 +141,15 @@ Public Class TarefeKeraye_form
         End If
     End Sub
     Private Sub btn3_Click(sender As Object, e As RoutedEventArgs) Handles btn3.Click
+        Bargir_form.IdM = Nothing
         Dim c As New Bargir_form
         c.Tag = "true"
         txtkeraye.Focus()
         Dim x = c.ShowDialog()
-        txtbargir.Text = c.TextValue
-        txtbargir.Tag = c.AdadValue
+        If c.AdadValue IsNot Nothing Then
+            txtbargir.Text = c.TextValue
+            txtbargir.Tag = c.AdadValue
+        End If
     End Sub
 
     Private Sub btn_Click(sender As Object, e As RoutedEventArgs) Handles btn.Click
