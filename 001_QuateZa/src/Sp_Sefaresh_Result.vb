@@ -1,2 +1,3 @@
 Public Class Sp_Sefaresh_Result
+    Public Property ID As Integer
 End Class
