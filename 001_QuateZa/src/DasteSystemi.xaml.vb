@@ -95,4 +95,35 @@ Partial Public Class DasteSystemi
         Next
         Return s
     End Function
+
+    ''' <summary>
+    ''' Prints digital waybills as one batch with the template Reports\template (".mrt" added when it
+    ''' has no extension): the waybill with this id, or every finally registered one when id is empty.
+    ''' Written from its callers (PrintChap.Digital1/Digital2, BtnPrint_Click); status goes to the
+    ''' report as it is given.
+    ''' </summary>
+    Public Shared Sub PrintDastei_Digital1(id As String, status As String, template As String)
+        Try
+            Dim db As New QuateZaEntities
+            Dim report = PrintChap.LoadCompiled("Reports/" & template & If(IO.Path.HasExtension(template), "", ".mrt"))
+            Dim company = db.CompanyInf.FirstOrDefault
+            Dim rows = If(id = "", db.Barnameh.Where(Function(x) x.SabtNahai = True), db.Barnameh.Where(Function(x) x.ID = id)).ToList
+            Dim dt As New DataTable("Barnameh")
+            For Each c In {"ID", "ShomareBarnameh", "TarikhSodoor", "saat", "CodeRahgiriBarnameh", "NameDriver", "PelakVasile", "CitySend"}
+                dt.Columns.Add(c)
+            Next
+            For Each b In rows
+                dt.Rows.Add(b.ID, Replace1(b.SerialBarnameh & " - " & b.ShomareBarnameh), Replace1(b.TarikhSodoor & ""), b.saat, b.CodeRahgiriBarnameh, b.NameDriver1 & " " & b.FamilyDriver1, b.PelakVasile, b.CitySend)
+            Next
+            report("NameSherkat") = company.Name
+            report("CodeSherkat") = company.SazmanCode.ToString.PadLeft(7, "0"c).Substring(0, 7)
+            report("ManagerTec") = company.ModirFanni
+            report("Status") = status
+            report.Dictionary.Synchronize()
+            report.RegData("Barnameh", dt)
+            PrintChap.ShowReport(report)
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        End Try
+    End Sub
 End Class

@@ -11,7 +11,7 @@ Imports PersianDate.Standard
 Imports System.Xml.Serialization
 Imports Newtonsoft.Json
 
-Partial Public Class Print
+Partial Public Class PrintChap
 
     ''' <summary>
     ''' Builds and previews the waybill for the Barnameh row whose ID equals the given string.

@@ -1,15 +1,17 @@
 Imports System.IO
 Imports JntNum2Text
 
-Partial Public Class Print
+Partial Public Class PrintChap
 
     ''' <summary>
-    ''' Fills the full-size or A5 waybill template for the shipment with this ID and opens a print
-    ''' preview. Each field is set in its own Try, so a missing row, a null value or an unknown
-    ''' variable only leaves that field blank. Any other exception is swallowed by the outer Catch,
-    ''' so no preview opens and no error is shown.
+    ''' Fills the full-size or A5 waybill template (type, the company's chapkind) for the shipment
+    ''' with this ID and opens a print preview. With export the page is also saved as
+    ''' exportPath\ShomareBarnameh.jpg under the program folder (the image email.vb attaches), and
+    ''' hidePreview leaves the preview out. Each field is set in its own Try, so a missing row, a null
+    ''' value or an unknown variable only leaves that field blank. Any other exception is swallowed by
+    ''' the outer Catch, so no preview opens and no error is shown.
     ''' </summary>
-    Public Shared Sub barnamehSystemi(id As String,type as String)
+    Public Shared Sub barnamehSystemi(id As String, exportPath As String, type As String, export As Boolean, hidePreview As Boolean)
         Dim idbarnameh = id
         Dim db As QuateZaEntities = New QuateZaEntities
         Try
@@ -531,7 +533,14 @@ Partial Public Class Print
             ' The Persian viewer localization is loaded from the application folder before every
             ' preview.
             Stimulsoft.Report.StiOptions.Localization.Load(AppDomain.CurrentDomain.BaseDirectory & "Report/fa.xml")
-            report.Show()
+            If export Then
+                report.Render(False)
+                Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & exportPath)
+                report.ExportDocument(Stimulsoft.Report.StiExportFormat.ImageJpeg, AppDomain.CurrentDomain.BaseDirectory & exportPath & barnameh.ShomareBarnameh & ".jpg")
+            End If
+            If Not hidePreview Then
+                report.Show()
+            End If
         Catch ex As Exception
 
         End Try

@@ -22,7 +22,7 @@ Imports System.Data.Odbc
 Imports System.Data
 Imports System.Data.SqlClient
 
-Partial Public Class Print
+Partial Public Class PrintChap
 
 #Region "Zob"
 

@@ -47,7 +47,7 @@ Public Class PrintBarnamehBatele
             ' the loading image and wait cursor can show before the query blocks. pross must stay
             ' on the UI thread because it reads the pickers and sets the grid.
             Dim uitask = Task.Factory.StartNew(Sub()
-                                                   Threading.Thread.Sleep(100)
+                                                   System.Threading.Thread.Sleep(100)
                                                End Sub).ContinueWith(Sub()
                                                                          pross()
                                                                          IMGlOADING.Visibility = Visibility.Hidden

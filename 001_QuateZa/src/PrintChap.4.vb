@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports QuateZa.A.EncodedStrings
+Imports A.EncodedStrings
 
 Partial Public Class PrintChap
 

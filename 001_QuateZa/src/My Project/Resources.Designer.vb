@@ -13,6 +13,21 @@ Namespace My.Resources
         ' services
 
         ' print
+        Friend ReadOnly Property kh1 As String
+            Get
+                Return ResourceManager.GetString("kh1")
+            End Get
+        End Property
+        Friend ReadOnly Property cachePath As String
+            Get
+                Return ResourceManager.GetString("cachePath")
+            End Get
+        End Property
+        Friend ReadOnly Property Persian As String
+            Get
+                Return ResourceManager.GetString("Persian")
+            End Get
+        End Property
 
         ' barnameh_form
 
