@@ -1,5 +1,6 @@
 Imports System.Data.Entity
 Imports MhclassLib
+Imports QuateZa.Class_All
 
 Partial Public Class SettingPrint_form
     Inherits System.Windows.Window
@@ -9,7 +10,7 @@ Partial Public Class SettingPrint_form
         Try
             Dim objSetting As SettingPrint
 
-            objSetting = MainWindow._db.SettingPrint.FirstOrDefault(Function(a) a.Id = type)
+            objSetting = db.SettingPrint.FirstOrDefault(Function(a) a.Id = type)
 
             O1.IsChecked = objSetting.O1
             O2.Text = objSetting.O2
@@ -274,7 +275,7 @@ Partial Public Class SettingPrint_form
             K20.Text = objSetting.K20
 
 
-            If type = "KamdNaghl" Then
+            If type = EnumReport.Factor_Nafti Then
                 K21.IsChecked = objSetting.K21
                 K22.Text = objSetting.K22
                 K23.Text = objSetting.K23
@@ -499,7 +500,7 @@ Partial Public Class SettingPrint_form
 
         Catch ex As Exception
 
-            If type = "KamdNaghl" Then
+            If type = EnumReport.Factor_Kala Then
                 Dim res = PersianMessageBox_Mhclass.Show("هنوز تنظیمات فاکتور اتوماسیون حمل انجام نشده است", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
                 Kala.IsChecked = True
                 btn_Save_Click()
@@ -511,7 +512,7 @@ Partial Public Class SettingPrint_form
 
 
             If Kala.IsChecked = True Then
-                LoadC("KamdNaghl")
+                LoadC(EnumReport.Factor_Kala)
 
             End If
 

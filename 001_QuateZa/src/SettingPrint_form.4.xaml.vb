@@ -2,6 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Windows.Threading
 Imports MhclassLib
 Imports System.Data.Entity
+Imports QuateZa.Class_All
 
 Partial Public Class SettingPrint_form
     Inherits System.Windows.Window
@@ -16,14 +17,14 @@ Partial Public Class SettingPrint_form
         Try
             Dim sp As New SettingPrint
             ' IsChecked is a nullable Boolean, so an unchecked or indeterminate Kala box selects
-            ' the "KalaJoz" row.
+            ' the fuel (nafti) row.
             If Kala.IsChecked = True Then
                 ' FirstOrDefault returns Nothing when no row has this Id. The first assignment
                 ' below then throws, the error message is shown and nothing is saved. Existing
                 ' rows are updated here, never inserted.
-                sp = dbContext.SettingPrint.Where(Function(x) x.Id = "Kala").FirstOrDefault
+                sp = db.SettingPrint.Where(Function(x) x.Id = EnumReport.Factor_Kala).FirstOrDefault
             Else
-                sp = dbContext.SettingPrint.Where(Function(x) x.Id = "KalaJoz").FirstOrDefault
+                sp = db.SettingPrint.Where(Function(x) x.Id = EnumReport.Factor_Nafti).FirstOrDefault
             End If
             ' Every group is laid out in blocks of five: one show/hide flag from a check box, then
             ' four placement values from text boxes. For example, O1 is a flag with O2–O5 as its
@@ -247,9 +248,9 @@ Partial Public Class SettingPrint_form
             sp.K18 = K18.Text
             sp.K19 = K19.Text
             sp.K20 = K20.Text
-            ' K21–K35 come from the window only for the "KalaJoz" layout. sp.Id matches the Kala
+            ' K21–K35 come from the window only for the fuel layout. sp.Id matches the Kala
             ' choice above, because sp was loaded by that Id.
-            If sp.Id = "KalaJoz" Then
+            If sp.Id = EnumReport.Factor_Nafti Then
                 sp.K21 = K21.IsChecked
                 sp.K22 = K22.Text
                 sp.K23 = K23.Text
@@ -266,7 +267,7 @@ Partial Public Class SettingPrint_form
                 sp.K34 = K34.Text
                 sp.K35 = K35.Text
             Else
-                ' For the "Kala" layout these fields are always reset to False and 0, whatever
+                ' For the goods layout these fields are always reset to False and 0, whatever
                 ' K21–K35 show in the window. That way the row never keeps values from a
                 ' detailed-goods edit.
                 sp.K21 = False
@@ -443,7 +444,7 @@ Partial Public Class SettingPrint_form
             ' Nothing reaches the database until this call, after every field has been assigned.
             ' The returned count of written rows is not checked, so a save that changed no value
             ' still reports success.
-            Dim d = dbContext.SaveChanges
+            Dim d = db.SaveChanges
             ' Reached only when SaveChanges returned without throwing.
             Dim result = PersianMessageBox_Mhclass.Show("ذخیره سازی با موفقیت انجام شد !", "")
 
@@ -452,6 +453,15 @@ Partial Public Class SettingPrint_form
             ' same message. The exception's own text is not shown to the user.
             Dim result = PersianMessageBox_Mhclass.Show("خطا در ذخیره سازی رخ داده است !!!", "", , MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds the SettingPrint row of the layout picked by the Kala option, for LoadC when that row
+    ''' does not exist yet; its values are then set with btn or btnDefault.
+    ''' </summary>
+    Private Sub btn_Save_Click()
+        db.SettingPrint.Add(New SettingPrint With {.Id = If(Kala.IsChecked, EnumReport.Factor_Kala, EnumReport.Factor_Nafti)})
+        db.SaveChanges()
     End Sub
 #End Region
 End Class

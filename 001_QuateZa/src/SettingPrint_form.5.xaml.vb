@@ -10,6 +10,7 @@ Imports System.Windows.Threading
 Imports System.Windows.Media.Animation
 Imports RibbonControlsLibrary
 Imports System.Data.Entity
+Imports QuateZa.Class_All
 
 #End Region
 Partial Public Class SettingPrint_form
@@ -29,7 +30,7 @@ Partial Public Class SettingPrint_form
     Private Sub RestoreDefaultSettings()
         Dim msg As MessageBoxResult
         ' Kala.IsChecked is a nullable Boolean. An unset value counts as False here and in every
-        ' later test, so an indeterminate checkbox resets the tblSettingPrintDefault row.
+        ' later test, so an indeterminate checkbox resets the fuel (nafti) row.
         msg = MhclassLib.PersianMessageBox_Mhclass.Show(If(Kala.IsChecked, "مایلید پیکربندی کالا به حالت پیش‌فرض بازگردانده شود؟", "مایلید پیکربندی لوازم منزل به حالت پیش‌فرض بازگردانده شود؟"), "", MsgMhButton.YesNo, MsgMhIcon.Question)
         ' The delete, the insert and the closing of the window all happen only on Yes.
         If msg = MessageBoxResult.Yes Then
@@ -43,7 +44,7 @@ Partial Public Class SettingPrint_form
                 ' When no row with this Id exists, FirstOrDefault yields Nothing and Entity
                 ' Framework's Remove throws. The error is skipped, so a first-time reset goes
                 ' straight on to the insert.
-                Db.SettingPrint.Remove(Db.SettingPrint.Where(Function(i) i.Id = "tblSettingPrintMaterialHouse").FirstOrDefault)
+                Db.SettingPrint.Remove(Db.SettingPrint.Where(Function(i) i.Id = EnumReport.Factor_Kala).FirstOrDefault)
                 ' The removal is saved on its own before the new row is added, so the Id is free
                 ' by the time the insert runs.
                 Db.SaveChanges()
@@ -52,8 +53,8 @@ Partial Public Class SettingPrint_form
                 ' everything after the If block.
                 On Error Resume Next
                 ' Removes the row used when Kala is not checked, the counterpart of the
-                ' tblSettingPrintMaterialHouse row above.
-                Db.SettingPrint.Remove(Db.SettingPrint.Where(Function(i) i.Id = "tblSettingPrintDefault").FirstOrDefault)
+                ' goods (kala) row above.
+                Db.SettingPrint.Remove(Db.SettingPrint.Where(Function(i) i.Id = EnumReport.Factor_Nafti).FirstOrDefault)
                 ' Saved separately for the same reason as above: the key must be gone before the
                 ' insert.
                 Db.SaveChanges()
@@ -65,7 +66,7 @@ Partial Public Class SettingPrint_form
             ' groups run as a flag followed by four numbers. T31 to T35 set in this initializer
             ' are overwritten right after it.
             Dim UpadateDefoultSetting As New SettingPrint With {
-                    .Id = If(Kala.IsChecked, "tblSettingPrintMaterialHouse", "tblSettingPrintDefault"),
+                    .Id = If(Kala.IsChecked, EnumReport.Factor_Kala, EnumReport.Factor_Nafti),
                     .O1 = True,
                         .O2 = 35,
                         .O3 = 23,

@@ -6,7 +6,6 @@ Partial Public Class SettingPrint_form
     Inherits System.Windows.Window
 
     Private db As New QuateZaEntities
-    Friend WithEvents Kala As RadioButton
 
     Public Sub New()
         InitializeComponent()
