@@ -77,27 +77,27 @@ Public Class PrintBarnamehBatele
             table.Columns.Add(column2)
             table.Columns.Add(column7)
 
-            ' item is late-bound, so name, mo, csc, idBatel, IsDeleted, Isconfirmed and xt_d must
-            ' match the stored procedure's result columns, or the loop throws at run time.
-            For Each item In aa
+            ' Each row is one waybill of the stored procedure's result: driver and plate, number,
+            ' void state, and the date and time of issue.
+            For Each item As Sp_barnamehBatele_Result In aa
                 Dim newrow As DataRow = table.NewRow
-                newrow("مشخصات") = item.name & " " & item.mo & " " & item.csc
-                newrow("کد") = item.idBatel
+                newrow("مشخصات") = item.NameDriver1 & " " & item.FamilyDriver1 & " " & item.pelakVasile
+                newrow("کد") = item.ShomareBarnameh
                 Dim ss As String = ""
-                ' Deleted and confirmed is printed as spoiled, deleted and unconfirmed as missing,
-                ' and anything else as blank.
-                If item.IsDeleted.Equals(True) And item.Isconfirmed.Equals(True) Then
+                ' Voided in the system and at the organisation is printed as spoiled, voided in the
+                ' system only as missing, and anything else as blank.
+                If item.EbtalSystem = True And item.EbtalSazman = True Then
                     ss = "ضایع"
-                ElseIf item.IsDeleted.Equals(True) And item.Isconfirmed.Equals(False) Then
+                ElseIf item.EbtalSystem = True And item.EbtalSazman = False Then
                     ss = "کسری"
                 Else
                     ss = ""
                 End If
                 newrow("اپراتور") = ss
-                newrow("تاریخ و ساعت") = item.xt_d
+                newrow("تاریخ و ساعت") = item.tarikhsodoor & " " & item.Saat
                 table.Rows.Add(newrow)
             Next
-            Dim txt = "جدول برنامه بازدید از تاریخ" & " " & txtTarikhAz.Text & " ساعت " & txtSaatAz.Text & " لغایت تاریخ " & txtTarikhTa.Text & " ساعت " & txtSaatTa.Text
+            Dim txt = "بارنامه های باطله از تاریخ" & " " & txtTarikhAz.Text & " ساعت " & txtSaatAz.Text & " لغایت تاریخ " & txtTarikhTa.Text & " ساعت " & txtSaatTa.Text
 
             PrintChap.BatelePrint(table, txt)
         End If
