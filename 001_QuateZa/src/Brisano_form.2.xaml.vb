@@ -18,7 +18,8 @@ Imports QuateZa.PersonnelCollection
 Partial Public Class Brisano_form
     Inherits System.Windows.Window
 
-    Dim db1 As New QuateZaEntities
+    Dim db As New QuateZaEntities
+    Dim dd_data5 As New DataTable("DictionaryEngine")
     Dim objnum As New Num2Text
 
     Dim tarikh As String = ""
@@ -84,55 +85,53 @@ Partial Public Class Brisano_form
                     ' bounds must match the control names in the window, or FindName returns
                     ' Nothing and the save fails at IsChecked.
                     For i = 1 To 15
-                        Dim rb As Windows.Controls.RadioButton = Me.FindName("navarpooyesh" & i)
+                        Dim rb As Windows.Controls.RadioButton = Me.FindName("Q" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("navarpooyesh" & i)
+                            objWriter.WriteLine("Q" & i)
                         End If
 
 
                     Next
                     For i = 1 To 30
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("sat" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("O" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("sat" & i)
+                            objWriter.WriteLine("O" & i)
                         End If
                     Next
                     For i = 1 To 21
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("vaznTon" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("D" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("vaznTon" & i)
+                            objWriter.WriteLine("D" & i)
                         End If
                     Next
                     For i = 1 To 19
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("tartibat" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("V" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("tartibat" & i)
+                            objWriter.WriteLine("V" & i)
                         End If
                     Next
                     For i = 1 To 10
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("shift" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("F" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("shift" & i)
+                            objWriter.WriteLine("F" & i)
                         End If
                     Next
                     For i = 1 To 10
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("nafar" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("G" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("nafar" & i)
+                            objWriter.WriteLine("G" & i)
                         End If
                     Next
                     For i = 1 To 23
-                        ' The number is appended after "18", so i = 1 gives "Label_181" and i = 23
-                        ' gives "Label_1823".
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("Label_18" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("K" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("Label_18" & i)
+                            objWriter.WriteLine("K" & i)
                         End If
                     Next
                     For i = 1 To 36
-                        Dim rb As Windows.Controls.CheckBox = Me.FindName("j" & i)
+                        Dim rb As Windows.Controls.CheckBox = Me.FindName("M" & i)
                         If rb.IsChecked = True Then
-                            objWriter.WriteLine("j" & i)
+                            objWriter.WriteLine("M" & i)
                         End If
                     Next
 
@@ -211,13 +210,41 @@ Partial Public Class Brisano_form
             Me.IMGlOADING.Visibility = System.Windows.Visibility.Visible
             Mouse.OverrideCursor = Cursors.Wait
 
-            ' The continuation runs on the UI thread through the current synchronization context,
-            ' so it can update the grid and controls there.
+            ' The procedure runs on a pool thread with the filter read here; the continuation runs on
+            ' the UI thread through the current synchronization context, so it can update the grid
+            ' and controls there.
+            Dim az = txtTarikhAz.Text, saatAz = txtSaatAz.Text, ta = txtTarikhTa.Text, saatTa = txtSaatTa.Text, sh1 = txtSh1.Text, sh2 = txtSh2.Text
+            Dim rows As List(Of Sp_digitalPrint_Result) = Nothing
             Dim taskgrit = Task.Factory.StartNew(Sub()
-
+                                                     rows = db.Sp_digitalPrint("", az, saatAz, ta, saatTa, sh1, sh2, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList
                                                  End Sub).ContinueWith(Sub(t)
-
-                                                 End Sub, TaskScheduler.FromCurrentSynchronizationContext())
+                                                                           If t.IsFaulted Then
+                                                                               PersianMessageBox_Mhclass.Show(t.Exception.GetBaseException.Message, "", MsgMhButton.IconOk, MsgMhIcon.Error)
+                                                                           Else
+                                                                               ' Each ticked box adds the result column named in its Tag, under its caption.
+                                                                               dd_data5 = New DataTable("DictionaryEngine")
+                                                                               Dim boxes As New List(Of Windows.Controls.CheckBox)
+                                                                               For Each prefix In {"O", "D", "V", "F", "G", "K", "M"}
+                                                                                   Dim i = 1
+                                                                                   Do While FindName(prefix & i) IsNot Nothing
+                                                                                       Dim box As Windows.Controls.CheckBox = FindName(prefix & i)
+                                                                                       If box.IsChecked = True Then
+                                                                                           boxes.Add(box)
+                                                                                           dd_data5.Columns.Add(CStr(box.Content))
+                                                                                       End If
+                                                                                       i += 1
+                                                                                   Loop
+                                                                               Next
+                                                                               Dim order = (From i In Enumerable.Range(1, 15) Let q As Windows.Controls.RadioButton = FindName("Q" & i) Where q.IsChecked = True Select CStr(q.Tag)).FirstOrDefault
+                                                                               If order IsNot Nothing Then rows = rows.OrderBy(Function(r) GetType(Sp_digitalPrint_Result).GetProperty(order).GetValue(r)).ToList
+                                                                               For Each r In rows
+                                                                                   dd_data5.Rows.Add(boxes.Select(Function(b) If(GetType(Sp_digitalPrint_Result).GetProperty(CStr(b.Tag)).GetValue(r), DBNull.Value)).ToArray)
+                                                                               Next
+                                                                               datagrid.ItemsSource = dd_data5.DefaultView
+                                                                           End If
+                                                                           Me.IMGlOADING.Visibility = System.Windows.Visibility.Hidden
+                                                                           Mouse.OverrideCursor = Nothing
+                                                                       End Sub, TaskScheduler.FromCurrentSynchronizationContext())
         End If
     End Sub
 End Class
