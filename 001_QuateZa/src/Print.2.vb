@@ -733,11 +733,11 @@ Partial Public Class PrintChap
 
             End Try
             Try
-                CType(CType(report.GetComponentByName("V36"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = Data.MobileDriver2
+                CType(CType(report.GetComponentByName("V36"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = Data.MobileVasile
                 CType(CType(report.GetComponentByName("V36"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.V36
                 CType(CType(report.GetComponentByName("V36"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Left = SettingPrint.V37
                 CType(CType(report.GetComponentByName("V36"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Top = SettingPrint.V38
-                CType(CType(report.GetComponentByName("V36Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = Data.MobileDriver2
+                CType(CType(report.GetComponentByName("V36Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = Data.MobileVasile
                 CType(CType(report.GetComponentByName("V36Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.V36
                 CType(CType(report.GetComponentByName("V36Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Left = SettingPrint.V39
                 CType(CType(report.GetComponentByName("V36Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Top = SettingPrint.V40
@@ -957,7 +957,7 @@ Partial Public Class PrintChap
                 CType(CType(report.GetComponentByName("M11"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Left = SettingPrint.M12
                 CType(CType(report.GetComponentByName("M11"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Top = SettingPrint.M13
 
-                CType(CType(report.GetComponentByName("M11Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = CType(Data.HazineBaskool, Double)
+                CType(CType(report.GetComponentByName("M11Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = CType(Data.HazineBaskool, Double).ToString("#,##0")
                 CType(CType(report.GetComponentByName("M11Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.M11
                 CType(CType(report.GetComponentByName("M11Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Left = SettingPrint.M14
                 CType(CType(report.GetComponentByName("M11Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Top = SettingPrint.M15

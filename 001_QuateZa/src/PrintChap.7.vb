@@ -30,8 +30,8 @@ Partial Public Class PrintChap
                 report.Compile(sgrcFilePath)
             End If
 
-            report("zaman") = namePage
-            report("namePage") = zaman
+            report("zaman") = zaman
+            report("namePage") = namePage
             report.Dictionary.Synchronize()
             report.RegData("dtSearch", dt)
             ' StiOptions are process-wide statics, so these settings also apply to every viewer

@@ -230,13 +230,13 @@ Partial Public Class PrintChap
 
                     Case 4
                         Try
-                            report("TedadKol2") = GarveraMogeyat1.tedadkol.ToString
-                            report("Salon2") = GarveraMogeyat1.saloon
-                            report("MahsoolNumber2") = GarveraMogeyat1.mahsoolcode
-                            report("Mekanizm2") = GarveraMogeyat1.mekanizm
-                            report("MaghsadName2") = GarveraMogeyat1.maghsadcode & "-" & GarveraMogeyat1.maghsadname
-                            report("Vazn2") = item.Vazn.ToString
-                            report("RadifBarbari2") = item.RadifBarbari
+                            report("TedadKol3") = GarveraMogeyat1.tedadkol.ToString
+                            report("Salon3") = GarveraMogeyat1.saloon
+                            report("MahsoolNumber3") = GarveraMogeyat1.mahsoolcode
+                            report("Mekanizm3") = GarveraMogeyat1.mekanizm
+                            report("MaghsadName3") = GarveraMogeyat1.maghsadcode & "-" & GarveraMogeyat1.maghsadname
+                            report("Vazn3") = item.Vazn.ToString
+                            report("RadifBarbari3") = item.RadifBarbari
                         Catch ex As Exception
 
                         End Try

@@ -73,6 +73,7 @@ Partial Public Class PrintChap
             Dim f33 As New DataColumn("Image")
             Dim f34 As New DataColumn("KootajNumber")
             Dim f35 As New DataColumn("KootajTarikh")
+            rpDt.Columns.Add("PelakVasile")
             rpDt.Columns.Add(f1)
             rpDt.Columns.Add(f2)
             rpDt.Columns.Add(f3)
@@ -138,10 +139,10 @@ Partial Public Class PrintChap
 
                 row.Item("ShomSaya1") = sayaharf1.ToString.Replace("ﻱ", "ی").Replace("ﺁ", "آ").Replace("ﻕ", "ﻕ").Replace("ﻑ", "ﻑ").Replace("ﺣ", "ﺣ").Replace("ﺽ", "ﺽ").Replace("ﺩ", "ﺩ")
 
-                row.Item("startdate") = AjansCode.Stime
-                row.Item("starttime") = tarikhSplit(AjansCode.Sdate)
-                row.Item("enddate") = AjansCode.Etime
-                row.Item("endtime") = tarikhSplit(AjansCode.Edate)
+                row.Item("startdate") = tarikhSplit(AjansCode.Sdate)
+                row.Item("starttime") = AjansCode.Stime
+                row.Item("enddate") = tarikhSplit(AjansCode.Edate)
+                row.Item("endtime") = AjansCode.Etime
                 row.Item("tedadkol") = mobaMogeyat.tedadkol
                 row.Item("SALON") = mobaMogeyat.saloon
                 row.Item("CodeKala") = mobaMogeyat.mahsoolcode
@@ -149,11 +150,12 @@ Partial Public Class PrintChap
                 row.Item("shomTakhsis") = mobaMogeyat.maghsadcode & "-" & mobaMogeyat.maghsadname
                 row.Item("vazn") = kalaItem.Vazn.ToString
                 row.Item("BarbariCode") = kalaItem.RadifBarbari
-                row.Item("Vaznkol") = brn.NameDriver1 & " " & brn.FamilyDriver1
+                row.Item("Vaznkol") = mobaMogeyat.vaznkol
 
-                row.Item("nameDriver1") = Hooshmandi & " " & brn.HooshmandDriver1
-                row.Item("HooshmandiDriver1") = brn.MobileDriver1
-                row.Item("mobilDriver1") = brn.ShGavahinameDriver1
+                row.Item("nameDriver1") = brn.NameDriver1 & " " & brn.FamilyDriver1
+                row.Item("HooshmandiDriver1") = Hooshmandi & " " & brn.HooshmandDriver1
+                row.Item("mobilDriver1") = brn.MobileDriver1
+                row.Item("SerialGavahinameDriver1") = brn.ShGavahinameDriver1
 
                 Try
                     Dim pl As String
