@@ -125,7 +125,7 @@ Public Class Barnameh_KalaAdd
 
         loadPishfarz()
 
-        If Me.Tag = False Then
+        If Me.Tag = "2" Then
             Me.txtKalaAsli.Text = Barnameh_form.sendValuesKala.KalaAsli
             Me.txtCodeKala.Text = Barnameh_form.sendValuesKala.CodeKala
             Me.txtKalaFari.Text = Barnameh_form.sendValuesKala.KalaFari
@@ -169,7 +169,7 @@ Public Class Barnameh_KalaAdd
             Me.txthscode.Text = Barnameh_form.sendValuesKala.hscode
             btn.Content = "ویرایش کالا"
             lblTitle.Content = "ویرایش کالا"
-        ElseIf Me.Tag = False Or Me.Tag = False Then
+        ElseIf Me.Tag = "Edit" Or Me.Tag = "ADD_PLACES" Or Me.Tag = StringTable.Lookup(135123) Then
             Me.txtKalaAsli.Text = Barnameh_list.sendValuesKala.KalaAsli
             Me.txtCodeKala.Text = Barnameh_list.sendValuesKala.CodeKala
             Me.txtKalaFari.Text = Barnameh_list.sendValuesKala.KalaFari
@@ -211,7 +211,7 @@ Public Class Barnameh_KalaAdd
             Me.txtContainerType.Text = Barnameh_list.sendValuesKala.ContainerType
             Me.txtContainerID.Text = Barnameh_list.sendValuesKala.ContainerID
             lblTitle.Content = "افزودن کالا"
-        ElseIf Me.Tag = False Then
+        ElseIf Me.Tag = "Barnameh_Kala_Pooyesh" Then
             Me.txtKalaAsli.Text = PooyeshList.sendValuesKala.KalaAsli
             Me.txtCodeKala.Text = PooyeshList.sendValuesKala.CodeKala
             Me.txtKalaFari.Text = PooyeshList.sendValuesKala.KalaFari
@@ -254,7 +254,7 @@ Public Class Barnameh_KalaAdd
             Me.txtContainerID.Text = PooyeshList.sendValuesKala.ContainerID
 
         End If
-        If Me.Tag = False Or Me.Tag = False Then
+        If Me.Tag = "Edit" Or Me.Tag = "Barnameh_Kala_Pooyesh" Then
             txtradifsefaresh.IsEnabled = False
             txtshomarehavale.IsEnabled = False
             txtTozihat.IsEnabled = False
@@ -275,7 +275,7 @@ Public Class Barnameh_KalaAdd
             txtVaznMakhsoos.Background = New Media.SolidColorBrush(Media.Colors.Yellow)
             txtShomareBaskool.Background = New Media.SolidColorBrush(Media.Colors.Yellow)
             txtTarikhBaskool.Background = New Media.SolidColorBrush(Media.Colors.Yellow)
-            If Me.Tag = False Then
+            If Me.Tag = "Edit" Then
                 txtvazn2.Text = Barnameh_list.sendValuesKala.Vazn2
             Else
                 txtvazn2.Text = PooyeshList.sendValuesKala.Vazn2
@@ -283,7 +283,7 @@ Public Class Barnameh_KalaAdd
             End If
 
             txtvazn2.Background = New Media.SolidColorBrush(Media.Colors.Yellow)
-            If Me.Tag = False Then
+            If Me.Tag = "Edit" Then
 
                 txtnamesefaresh.Text = Barnameh_list.sendValuesKala.namesefaresh
             Else
@@ -305,7 +305,7 @@ Public Class Barnameh_KalaAdd
 
 
             Dim x As Integer  'id Pishnevis
-            If Me.Tag = False Then
+            If Me.Tag = "Edit" Then
                 x = Barnameh_list.sendValuesKala.ID
 
             Else
@@ -353,7 +353,7 @@ Public Class Barnameh_KalaAdd
 
             btn.Content = "ثبت تغییرات"
             lblTitle.Content = "ویرایش کالای پیش نویس"
-        ElseIf Me.Tag = False Then
+        ElseIf Me.Tag = StringTable.Lookup(135123) Then
             btnSelectKarkhane.IsEnabled = True
             btnSelectSazman.IsEnabled = False
             btnSelectMogheyat.IsEnabled = True
@@ -364,7 +364,7 @@ Public Class Barnameh_KalaAdd
             btnReciveBime.IsEnabled = False
             btn.Content = "جایگزینی کالای مشابه"
             lblTitle.Content = "جایگزینی کالای مشابه پیش نویس"
-        ElseIf Me.Tag = False Then
+        ElseIf Me.Tag = "2" Then
             btn.Content = "ویرایش کالای تجمیع شده"
             lblTitle.Content = "ویرایش کالای تجمیع شده"
         Else
@@ -441,7 +441,7 @@ Public Class Barnameh_KalaAdd
     End Sub
     Private Sub btnBastebandi_Click(sender As Object, e As RoutedEventArgs)
         Dim pf As New Package_form
-        pf.Tag = False
+        pf.Tag = "Id"
         txtTedadBaste.Focus()
         Dim res As Boolean? = pf.ShowDialog()
         If IsNothing(Package_form.IdM) = True Then
@@ -511,11 +511,11 @@ Public Class Barnameh_KalaAdd
         If txthscode.Text = "" Then
             txthscode.Text = "0"
         End If
-        If txtArzesh.Text = "" And Me.Tag <> 135123 Then
+        If txtArzesh.Text = "" And Me.Tag <> StringTable.Lookup(135123) Then
             Dim xx = PersianMessageBox_Mhclass.Show("ارزش کالا انتخاب نشده است.", "", MsgMhButton.OK, MsgMhIcon.Error)
             Exit Sub
         End If
-        If txtMablaghbime.Text = "" And Me.Tag <> 135123 Then
+        If txtMablaghbime.Text = "" And Me.Tag <> StringTable.Lookup(135123) Then
             Dim xx = PersianMessageBox_Mhclass.Show("مبلغ بیمه انتخاب نشده است.", "", MsgMhButton.OK, MsgMhIcon.Error)
             Exit Sub
 
@@ -597,7 +597,7 @@ Public Class Barnameh_KalaAdd
         FillDataState = True
         Try
 
-            If Me.Tag = False Or Me.Tag = False Then
+            If Me.Tag = "Edit" Or Me.Tag = "Barnameh_Kala_Pooyesh" Then
                 Dim pixelFormat As Byte()
 
                 If IsNothing(bi) Then
@@ -615,7 +615,7 @@ Public Class Barnameh_KalaAdd
                 End If
                 If IsNothing(bi) Then
                     Dim x As Integer  'id Pishnevis
-                    If Me.Tag = False Then
+                    If Me.Tag = "Edit" Then
                         x = Barnameh_list.sendValuesKala.ID
                     Else
                         x = PooyeshList.sendValuesKala.ID
@@ -626,7 +626,7 @@ Public Class Barnameh_KalaAdd
                     Dim save = db.SaveChanges
                 Else
                     Dim x As Integer  'id Pishnevis
-                    If Me.Tag = False Then
+                    If Me.Tag = "Edit" Then
                         x = Barnameh_list.sendValuesKala.ID
                     Else
                         x = PooyeshList.sendValuesKala.ID
@@ -689,7 +689,7 @@ Public Class Barnameh_KalaAdd
         Dim arzesh = db.SubTarifBime.Where(Function(w) w.ID = TarifBime_form.IdArzeshKala).Select(Function(s) s).FirstOrDefault()
 
         txtArzesh.Text = arzesh.ArzeshKala.Value
-        If txtTozihat.Tag = 135849 Then
+        If txtTozihat.Tag = StringTable.Lookup(135849) Then
             Dim maininput As Double
 
             Try
@@ -740,7 +740,7 @@ Public Class Barnameh_KalaAdd
                 Exit Sub
             End If
             If SubTarifBimeMaxValue.Tarefefale.ToString.Contains(",") And SubTarifBimeMaxValue.TarefeGfale.ToString.Contains(",") Then
-                If Me.txtTozihat.Tag = 135849 Then
+                If Me.txtTozihat.Tag = StringTable.Lookup(135849) Then
                     Dim Sum As Decimal = 0
                     Try
 

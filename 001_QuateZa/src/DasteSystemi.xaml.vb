@@ -4,27 +4,24 @@ Imports System.Windows.Input
 Partial Public Class DasteSystemi
     Inherits System.Windows.Window
 
-    Friend WithEvents txtCitySelect As System.Windows.Controls.TextBox
-    Friend WithEvents txtOstanSelect As System.Windows.Controls.TextBox
-    Friend WithEvents datagrid As System.Windows.Controls.DataGrid
-
     Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs)
         ' With an empty grid only the message is shown, and no print path runs.
         If datagrid.Items.Count = "0" Then
             PersianMessageBox_Mhclass.Show("رکوردی وجود ندارد", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
         Else
-            ' The window's Tag chooses what is printed. The match is case-sensitive, so "Show" and
-            ' "showm" are different modes, and any other Tag prints nothing.
-            If Tag = "Hide" Then
+            ' The window's Tag, set by the MainWindow button that opened it, chooses what is
+            ' printed: the system archive, the technical manager's list or the technical deputy's
+            ' list. Any other Tag prints nothing.
+            If Tag = "DasteSystemi" Then
                 systemi("Hide")
             End If
 
-            If Tag = "Show" Then
+            If Tag = "88980" Then
                 PrintDastei_Digital1("", "", "SystemList.xml")
-            End If 'tag=show
-            If Tag = "showm" Then
+            End If
+            If Tag = "89094" Then
                 PrintDastei_Digital1("", "", "ModatList.xml")
-            End If 'tag=showm
+            End If
         End If
     End Sub
 #Region "drag&close&maximum"
@@ -83,6 +80,13 @@ Partial Public Class DasteSystemi
             txtOstanSelect.Text = Ostanha.NameM
             txtOstanSelect.Tag = Ostanha.IdM
         End If
+    End Sub
+    ''' <summary>
+    ''' Prints the system archive list (SystemList.xml) with the given status. Written from its one
+    ''' caller and its siblings in BtnPrint_Click.
+    ''' </summary>
+    Private Sub systemi(status As String)
+        PrintDastei_Digital1("", status, "SystemList.xml")
     End Sub
     ''' <summary>
     ''' Maps each ASCII digit to its Persian digit, for example "105" becomes "۱۰۵". The

@@ -2,6 +2,7 @@ Imports System.Windows
 Imports MhclassLib
 
 Partial Public Class DriverAdd
+    Dim db As New QuateZaEntities
     ''' <summary>
     ''' ReceiveSazman is awaited so it finishes before either btn_Click or ReceiveImgSazman runs.
     ''' </summary>
@@ -24,6 +25,46 @@ Partial Public Class DriverAdd
             PersianMessageBox_Mhclass.Show("برای دریافت اطلاعات راننده از سازمان ورود شماره هوشمند راننده اجباری است", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             Exit Sub
         End If
+        Await ReceiveSazman()
+    End Sub
+
+    ''' <summary>
+    ''' Asks the organisation for the driver with the smart number in the box and fills the form.
+    ''' Opened to update a driver (Driver_form.UpdateServer), the form first shows that driver as
+    ''' stored, so what the organisation leaves blank keeps the stored value. With no number it does
+    ''' nothing. Written from its callers around the inquiry of btnCheckShomareHooshmand_Click.
+    ''' </summary>
+    Private Async Function ReceiveSazman() As Task
+        If Driver_form.UpdateServer And txtShomareHooshmand.Text = "" Then
+            Dim d = db.Driver.Find(CInt(Driver_form.id_driver))
+            txtShomareHooshmand.Text = d.ShomareHooshmand
+            txtCodeMelli.Text = d.CodeMelli
+            txtShomareParvande.Text = d.ShomareParvande
+            txtName.Text = d.Name
+            txtFamily.Text = d.Family
+            txtFatherName.Text = d.FatherName
+            txtTarikhTavalod.Text = d.TarikhTavalod
+            txtShahrMahalTavalod.Text = d.ShahrMahalTavalod
+            txtShomareShenasname.Text = d.ShomareShenasname
+            txtMahalSodoorShenasname.Text = d.MahalSodoorShenasname
+            txtShahrMahalSokoonat.Text = d.ShahrMahalSokoonat
+            txtAddress.Text = d.Address
+            txtmob.Text = d.ShomareMobile
+            comboTypeDriver.SelectedIndex = Val(d.TypeDriver) - 1
+            txtNoveGavahiname.Text = d.TypeGavahiname
+            txtShomareGavahiname.Text = d.ShomareGavahiname
+            txtshahrsodoorgavahiname.Text = d.MahalSodoorGavahiname
+            txtshahrsodoorgavahiname.Tag = d.Codeshahrsodoorgavahiname
+            txtSodoorCartHooshmand.Text = d.SodoorCartHooshmand
+            txtPayanEtebarCartHooshmand.Text = d.PayanEtebarCartHooshmand
+            txtCodeCartSalamat.Text = d.CodeCartSalamat
+            txtTarikhEtebarKartSalamat.Text = d.TarikhEtebarKartSalamat
+            txtShomareBime.Text = d.ShomareBime
+            txtShobeBime.Text = d.ShobeBime
+            R1.IsChecked = d.Status = True
+            R2.IsChecked = d.Status = False
+        End If
+        If txtShomareHooshmand.Text = "" Then Return
         busyIndicator.IsBusy = True
         Dim Info = Await Sazman.DriverInf(txtShomareHooshmand.Text.Trim())
         busyIndicator.IsBusy = False
@@ -34,7 +75,7 @@ Partial Public Class DriverAdd
             ' Sazman.Abort is called only on the error path.
             Sazman.Abort()
             busyIndicator.IsBusy = False
-            Exit Sub
+            Return
         End If
         Dim InfDriver As Sazman.Str_Driver = Info.Item1
 
@@ -88,6 +129,55 @@ Partial Public Class DriverAdd
         ' This forces a layout pass now so the form reflects the new values.
         Me.UpdateLayout()
 
+    End Function
+
+    ''' <summary>
+    ''' Saves the form as a new driver, or over the driver being updated (Driver_form.id_driver),
+    ''' and closes the window that hosts this control. Written from its callers.
+    ''' </summary>
+    Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
+        Dim d = If(Driver_form.UpdateServer, db.Driver.Find(CInt(Driver_form.id_driver)), db.Driver.Add(New Driver))
+        d.ShomareHooshmand = txtShomareHooshmand.Text.Trim()
+        d.CodeMelli = txtCodeMelli.Text
+        d.ShomareParvande = txtShomareParvande.Text
+        d.Name = txtName.Text
+        d.Family = txtFamily.Text
+        d.FatherName = txtFatherName.Text
+        d.TarikhTavalod = txtTarikhTavalod.Text
+        d.ShahrMahalTavalod = txtShahrMahalTavalod.Text
+        d.ShomareShenasname = txtShomareShenasname.Text
+        d.MahalSodoorShenasname = txtMahalSodoorShenasname.Text
+        d.ShahrMahalSokoonat = txtShahrMahalSokoonat.Text
+        d.Address = txtAddress.Text
+        d.ShomareMobile = txtmob.Text
+        d.TypeDriver = (comboTypeDriver.SelectedIndex + 1).ToString()
+        d.TypeGavahiname = txtNoveGavahiname.Text
+        d.ShomareGavahiname = txtShomareGavahiname.Text
+        d.MahalSodoorGavahiname = txtshahrsodoorgavahiname.Text
+        d.Codeshahrsodoorgavahiname = txtshahrsodoorgavahiname.Tag
+        d.SodoorCartHooshmand = txtSodoorCartHooshmand.Text
+        d.PayanEtebarCartHooshmand = txtPayanEtebarCartHooshmand.Text
+        d.CodeCartSalamat = txtCodeCartSalamat.Text
+        d.TarikhEtebarKartSalamat = txtTarikhEtebarKartSalamat.Text
+        d.ShomareBime = txtShomareBime.Text
+        d.ShobeBime = txtShobeBime.Text
+        d.Status = R1.IsChecked
+        db.SaveChanges()
+        Window.GetWindow(Me).Close()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the organisation's photo of the driver with the smart number in the box into
+    ''' Driver_form.bi_sazman1, from the address in ConfigApp.ServiceJpgDriver as
+    ''' EstelamDriver.ReceiveImgSazman does. Without a number, or on any failure, it is left as it was.
+    ''' </summary>
+    Private Sub ReceiveImgSazman()
+        If txtShomareHooshmand.Text = "" Then Exit Sub
+        Try
+            Dim address = CodingWindows.Decrypt(db.ConfigApp.FirstOrDefault().ServiceJpgDriver, True).Replace("JsonName", txtShomareHooshmand.Text)
+            Driver_form.bi_sazman1 = New BitmapImage(New Uri(address, UriKind.Absolute))
+        Catch ex As Exception
+        End Try
     End Sub
 
 End Class

@@ -65,7 +65,7 @@ Public Class FileFooladKarkhane_Add
 
         ' When the list form is in this state, the row whose ID is vaziatValue is loaded and the
         ' dialog turns into an edit form.
-        If FileFooladKarkhane_View.vaziarAdd = "add" Then
+        If FileFooladKarkhane_View.vaziarAdd = "ویرایش" Then
             Dim Query = db.GarveraMogeyat.Where(Function(p) p.ID = CInt(FileFooladKarkhane_View.vaziatValue)).Select(Function(p) p).FirstOrDefault()
 
 

@@ -183,6 +183,7 @@ Partial Public Class Fishvarizi_form
 			PersianMessageBox_Mhclass.Show("خطایی در سامانه سازمان بورس به شرح زیر رخ داده است ." & result.Item2, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
 			Sazman.Abort()
 			busyIndicator.IsBusy = False
+			Exit Sub
 		End If
 		Try
 			Dim s As New Fish

@@ -168,9 +168,9 @@ Public Class HavaleKarkhaneAdd
             For Each hvKala As Object In dt1
                 Dim dr5 As Object = dt.NewRow
                 dr5("ID") = hvKala.ID
-                dr5("SharhKala") = hvKala.SharhKala
+                dr5("SharhKala") = hvKala.sharh
                 dr5("Vazn") = hvKala.Vazn
-                dr5("RadifSefaresh") = hvKala.RadifSefaresh
+                dr5("RadifSefaresh") = hvKala.Radif
                 dt.Rows.Add(dr5)
             Next
             Gridkala.ItemsSource = dt.DefaultView

@@ -267,9 +267,9 @@ Public Class Mobarake_Kala
     Private Sub DataGrid_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles DataGrid.MouseDoubleClick
         Try
             Dim SelectItem As Object = DataGrid.SelectedItem
-            ' A window with no Tag returns the double-clicked row. In VB a Nothing Tag compares
-            ' equal to "", so only a non-empty Tag turns returning off.
-            If Me.Tag = "" Then
+            ' Picking only happens when the opener set Tag to "Barandaz", as FileFooladKarkhane_Add
+            ' does. Otherwise a double-click does nothing.
+            If Me.Tag = "Barandaz" Then
 
                 IdM = (TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(SelectItem), TextBlock).Text).ToString
 
@@ -291,7 +291,7 @@ Public Class Mobarake_Kala
 
     Private Sub btnKALA_Click(sender As Object, e As RoutedEventArgs)
         Dim k As New Kala_form
-        k.Tag = "md"
+        k.Tag = Tarefekeraye_comboBox.NoeKala
         ' Cleared before the picker opens so it starts with no earlier sub-goods choice.
         Kala_form.sub_kala = Nothing
 

@@ -246,9 +246,9 @@ Public Class Mobarake_Noghat
         Try
 
             Dim item As Object = DataGrid.SelectedItem
-            ' Picking only happens when the opener set Tag to 1. Otherwise a double-click does
-            ' nothing.
-            If Me.Tag = 1 Then
+            ' Picking only happens when the opener set Tag to "Barandaz", as FileFooladKarkhane_Add
+            ' does. Otherwise a double-click does nothing.
+            If Me.Tag = "Barandaz" Then
                 IdM = TryCast(TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(item), TextBlock), TextBlock).Text.ToString
                 Dim m = db.GarveraNB.Where(Function(a) a.ID = IdM).[Select](Function(a) a).FirstOrDefault
                 ' IdM first holds the row ID for the lookup, then is overwritten with the point

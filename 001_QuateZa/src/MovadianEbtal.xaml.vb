@@ -273,7 +273,9 @@ Public Class MovadianEbtal
                 Catch ex As Exception
                 End Try
                 Try
-
+                    ' The waybill number is the invoice serial that Fillcolumn builds the
+                    ' revocation's uniqueId and InvoiceNumber from.
+                    dr("SerialInvoice") = item.ShomareBarname
                 Catch ex As Exception
                 End Try
 

@@ -3,6 +3,7 @@ Imports System.Data.Entity
 Imports MhclassLib
 
 Partial Public Class NavganAdd
+    Dim db As New QuateZaEntities
     Dim Codebargir As Boolean
     Dim bargirname As String
     Dim bargirid As String
@@ -23,6 +24,34 @@ Partial Public Class NavganAdd
             PersianMessageBox_Mhclass.Show("برای دریافت اطلاعات ناوگان از سازمان ورود شماره هوشمند ناوگان اجباری است", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             Return
         End If
+        Await ReceiveSazman()
+    End Sub
+
+    ''' <summary>
+    ''' Asks the organisation for the vehicle with the smart card number in the box and fills the
+    ''' form. Opened to update a vehicle (Navgan_form.UpdateServer), the form first shows that vehicle
+    ''' as stored. With no number it does nothing. Written from its callers around the inquiry of
+    ''' btnCartTaradod_Click.
+    ''' </summary>
+    Private Async Function ReceiveSazman() As Task
+        If Navgan_form.UpdateServer And txtCartHooshmand.Text = "" Then
+            Dim n = db.Navgan.Find(CInt(Navgan_form.id_navgan))
+            txtCartHooshmand.Text = n.CartHooshmand
+            txtShomarePelak.Text = n.ShomarePelak
+            txtShomareSerial.Text = n.ShomareSerial
+            txtMahalShomareGozari.Text = n.MahalShomareGozari
+            txtMahalShomareGozari.Tag = n.CodeMahalShomareGozari
+            txtSalSakht.Text = n.SalSakht
+            txtTarikhEtebarMoayene.Text = n.TarikhEtebarMoayene
+            txtMobileMalek.Text = n.MobileMalek
+            txtVIN.Text = n.VIN
+            txtnovenavgan.Text = n.NoveNavgan
+            bargirid = n.TypeBargir_Id
+            bargirname = n.TypeBargir
+            R1.IsChecked = n.Status = True
+            R2.IsChecked = n.Status = False
+        End If
+        If txtCartHooshmand.Text = "" Then Return
         busyIndicator.IsBusy = True
         Dim tup = Await Sazman.NavganInf(txtCartHooshmand.Text.Trim)
         Dim tup1 = tup
@@ -79,6 +108,29 @@ Partial Public Class NavganAdd
         End If
 
         UpdateLayout()
+    End Function
+
+    ''' <summary>
+    ''' Saves the form as a new vehicle, or over the vehicle being updated (Navgan_form.id_navgan),
+    ''' and closes the window that hosts this control. Written from its callers.
+    ''' </summary>
+    Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
+        Dim n = If(Navgan_form.UpdateServer, db.Navgan.Find(CInt(Navgan_form.id_navgan)), db.Navgan.Add(New Navgan))
+        n.CartHooshmand = txtCartHooshmand.Text.Trim()
+        n.ShomarePelak = txtShomarePelak.Text
+        n.ShomareSerial = txtShomareSerial.Text
+        n.MahalShomareGozari = txtMahalShomareGozari.Text
+        n.CodeMahalShomareGozari = txtMahalShomareGozari.Tag
+        n.SalSakht = txtSalSakht.Text
+        n.TarikhEtebarMoayene = txtTarikhEtebarMoayene.Text
+        n.MobileMalek = txtMobileMalek.Text
+        n.VIN = txtVIN.Text
+        n.NoveNavgan = txtnovenavgan.Text
+        n.TypeBargir_Id = bargirid
+        n.TypeBargir = bargirname
+        n.Status = R1.IsChecked
+        db.SaveChanges()
+        Window.GetWindow(Me).Close()
     End Sub
 
 End Class

@@ -134,34 +134,34 @@ Public Class RadTaeid
         Dim filterSb As New System.Text.StringBuilder()
         If Not String.IsNullOrEmpty(txtshomarebarnameh.Text) Then filterSb.Append("sh_barname like '*" & EscapeLikeValue(txtshomarebarnameh.Text) & "*'")
         If Not String.IsNullOrEmpty(txttarikh.Text) Then
-            ' Clauses are joined with OR, so a row shows if any filled field matches. The status
-            ' choice is ORed in the same way.
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            ' Clauses are joined with AND, so a row shows only if every filled field matches. The
+            ' status choice narrows the result in the same way.
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("tarikh like '*" & EscapeLikeValue(txttarikh.Text) & "*'")
         End If
         If Not String.IsNullOrEmpty(txtcodepostimabda.Text) Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("code_posti like '*" & EscapeLikeValue(txtcodepostimabda.Text) & "*'")
         End If
         If Not String.IsNullOrEmpty(txtcodepostimaghsad.Text) Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("code_posti_maghsad like '*" & EscapeLikeValue(txtcodepostimaghsad.Text) & "*'")
         End If
         If Not String.IsNullOrEmpty(txtcodemelliferestande.Text) Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("code_meli_ferestande like '*" & EscapeLikeValue(txtcodemelliferestande.Text) & "*'")
         End If
         If Not String.IsNullOrEmpty(txtcodemelligirande.Text) Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("code_melli_girande like '*" & EscapeLikeValue(txtcodemelligirande.Text) & "*'")
         End If
         If ch_active.IsChecked = True Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             ' These literals must match the stored vaziat text exactly. Choosing "همه" adds no
             ' status clause.
             filterSb.Append("vaziat = 'فعال'")
         ElseIf ch_deactive.IsChecked = True Then
-            If filterSb.Length > 0 Then filterSb.Append(" OR ")
+            If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("vaziat = 'غیرفعال'")
         End If
         Dim DV = New DataView()
