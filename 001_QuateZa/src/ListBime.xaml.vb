@@ -218,8 +218,8 @@ Public Class ListBime
     End Sub
 
     Private Shared Function ConverterE(ByVal str As String) As String
-        Dim a() As String = {"", "", "", "", "", "", "", "", "", ""}
-        ' Each digit character is replaced by the entry of a at that digit's index.
+        Dim a() As String = {"۰", "۱", "۲", "۳", "۴", "۵", "۶", "۷", "۸", "۹"}
+        ' Each digit character is replaced by the Persian digit of a at that digit's index.
         For b As Integer = 0 To a.Length - 1
             str = str.Replace(b.ToString, a(b))
         Next
