@@ -14,6 +14,10 @@ Namespace Stimulsoft.Report
         CSharp
     End Enum
 
+    Public Enum StiExportFormat
+        ImageJpeg
+    End Enum
+
     Public Class StiReport
         Private ReadOnly _variables As New Dictionary(Of String, Object)
         Private ReadOnly _components As New Dictionary(Of String, StiComponent)
@@ -71,6 +75,10 @@ Namespace Stimulsoft.Report
         End Sub
 
         Public Sub Render(showProgress As Boolean)
+        End Sub
+
+        ''' <summary>The engine writes the rendered pages to the file here; the stand-in renders nothing, so it writes nothing.</summary>
+        Public Sub ExportDocument(format As StiExportFormat, fileName As String)
         End Sub
 
         ''' <summary>The engine opens its viewer here; the stand-in has none and shows nothing.</summary>
