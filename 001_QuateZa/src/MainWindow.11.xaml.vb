@@ -20,10 +20,14 @@ Imports Newtonsoft.Json
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    Dim _QuateZaEntities As QuateZaEntities
+    Dim _QuateZaEntities As New QuateZaEntities
     Dim _code As String
     Dim ValidateAppDate As Object
 
+
+    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        ValidatDateAppDate()
+    End Sub
 
     ''' <summary>
     ''' Runs the startup steps, starts a background SMS credit check, then shows a red banner when
@@ -31,13 +35,13 @@ Partial Public Class MainWindow
     ''' </summary>
     Private Sub ValidatDateAppDate()
         Try
-            PrepareStartup()
+            CheckForAlertDateActiveAsync()
             RefreshStatus()
             Dim smsAlert As Boolean = False
-            ' If CheckSmsCreditAsync throws, smsAlert keeps its False value, so the continuation
+            ' If the credit check throws, smsAlert keeps its False value, so the continuation
             ' still runs but shows no warning.
             Dim alertTask = Task.Run(Async Function()
-                                         smsAlert = Await CheckSmsCreditAsync()
+                                         smsAlert = Await CheckSimCreditForSendSokhtForOneSystem_active()
                                      End Function).ContinueWith(Function(t)
                                                                     If smsAlert Then
                                                                         Dim MyMessageBox = MhclassLib.PersianMessageBox_Mhclass.Show(ValidatKhadamat.GetString(213675), ValidatKhadamat.GetString(47959), MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Warning)
@@ -55,13 +59,21 @@ Partial Public Class MainWindow
         If remain < 5 And remain > 0 Then
             validateday.Visibility = Visibility.Visible
             validateday.Text = "تا اتمام اشتراک نرم افزار" + remain.ToString + "روز زمان باقی مانده است"
-            SlideShow()
-            ' The timer calls SlideShow every 100 ms. No reference to it is kept here.
+            ChangeBrushValidateDate()
+            ' The timer calls ChangeBrushValidateDate every 100 ms. No reference to it is kept here.
             Dim timer2 As New System.Windows.Threading.DispatcherTimer
-            AddHandler timer2.Tick, AddressOf SlideShow
+            AddHandler timer2.Tick, AddressOf ChangeBrushValidateDate
             timer2.Interval = New TimeSpan(0, 0, 0, 0, 100)
             timer2.Start()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The subscription's end date that ReciveDBOnline read from the server (yyyyMMdd, Nothing when
+    ''' the server was not reached).
+    ''' </summary>
+    Private Sub RefreshStatus()
+        ValidateAppDate = activedate
     End Sub
 
     Private Sub ShowAboutApp()
@@ -78,8 +90,8 @@ Partial Public Class MainWindow
             Try
                 Dim sqlstr As String = ValidatKhadamat.GetString(168285)
                 If conObj.State = ConnectionState.Closed Then conObj.Open()
-                Dim com As New Data.SqlClient.SqlCommand(sqlstr, conObj)
-                Dim dr As Data.SqlClient.SqlDataReader
+                Dim com As New SqlClient.SqlCommand(sqlstr, conObj)
+                Dim dr As SqlClient.SqlDataReader
                 dr = com.ExecuteReader
                 ' The result of Read is ignored. With no row, the first Item call throws and every
                 ' field stays empty.
@@ -138,8 +150,8 @@ Partial Public Class MainWindow
                 Dim sqlstr As String = ValidatKhadamat.GetString(160081) + Trim(_code).Replace("'", "''") + ValidatKhadamat.GetString(6784)
 
                 If conObj.State = ConnectionState.Closed Then conObj.Open()
-                Dim com As New Data.SqlClient.SqlCommand(sqlstr, conObj)
-                Dim dr As Data.SqlClient.SqlDataReader
+                Dim com As New SqlClient.SqlCommand(sqlstr, conObj)
+                Dim dr As SqlClient.SqlDataReader
                 dr = com.ExecuteReader
                 dr.Read()
                 Try

@@ -8,7 +8,7 @@ Partial Public Class MainWindow
         Try
             Dim CompanyInfData = db.CompanyInf.Select(Function(a) a).FirstOrDefault
 
-            Dim ret = Csms.balance(CompanyInfData.SazmanCode.ToString())
+            Dim ret = Csms.get_balance(CompanyInfData.SazmanCode.ToString())
             Dim su As Long = 0
             If ret.success Then
                 Dim qty As String

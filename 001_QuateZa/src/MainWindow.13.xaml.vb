@@ -169,11 +169,12 @@ Partial Public Class MainWindow
 
         lbldate.Content = "امروز" & " " & taghvim.SelectedDate.PersianDayOfWeek.ToString & " " & taghvim.SelectedDate.Day & " " & taghvim.SelectedDate.MonthAsPersianMonth.ToString & " " & taghvim.SelectedDate.Year
 
-        GetLoadDay()
+        ' The clock shows the load time at once; the timer below moves it on.
+        timeShow()
 
         ' Ticks once a second on the UI thread to drive the clock.
         Dim timer = New System.Windows.Threading.DispatcherTimer()
-        AddHandler timer.Tick, AddressOf TimerEventProcessor
+        AddHandler timer.Tick, AddressOf timeShow
         timer.Interval = New TimeSpan(0, 0, 0, 1, 0)
         timer.Start()
         Try
@@ -243,12 +244,11 @@ Partial Public Class MainWindow
 
 
         Dim token = New Token
-        ' DateValid returns "Expire", "Invalid", "Error" or "Forbidden", or otherwise a date
-        ' string.
-        Dim respoponse = token.DateValid("عنوان توکن شما")
+        ' DateValid("ExpDate") returns "Expired" or "Error", or otherwise the expiry date.
+        Dim respoponse = token.DateValid("ExpDate")
 
 
-        If respoponse = "Expire" Then
+        If respoponse = "Expired" Then
             lblActiceDateToken.Content = "خطا"
         ElseIf respoponse = "Invalid" Then
             lblActiceDateToken.Content = "خطا"
@@ -260,9 +260,9 @@ Partial Public Class MainWindow
         Else
             lblActiceDateToken.Content = "تاریخ اعتبار:" & respoponse
 
-            ' Called again with a different title, it returns a free-text note, which is shown
-            ' only when it is non-empty.
-            Dim response_decription = token.DateValid("توضیحات به صورت دستی")
+            ' DateValid("DaysAlarm") returns a warning when fewer than 20 days are left, else "";
+            ' it is shown only when it is non-empty.
+            Dim response_decription = token.DateValid("DaysAlarm")
             If response_decription <> "" Then
 
                 Dim everythingok = PersianMessageBox_Mhclass.Show(response_decription.ToString, "", PersianMessageBox_Mhclass.MsgMhButton.Retry, PersianMessageBox_Mhclass.MsgMhIcon.Information)

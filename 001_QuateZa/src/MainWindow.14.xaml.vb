@@ -82,6 +82,10 @@ Partial Public Class MainWindow
             MhClassLib.PersianMessageBox_Mhclass.Show(result.Item1, "", MhClassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhClassLib.PersianMessageBox_Mhclass.MsgMhIcon.Information)
         End If
     End Sub
+    Private Sub btnAbort_Click(sender As Object, e As RoutedEventArgs)
+        Sazman.Abort()
+        busyIndicator.IsBusy = False
+    End Sub
     Private Sub account_Mali_L_Click(sender As Object, e As RoutedEventArgs)
         busyIndicator.IsBusy = True
         Dim result As Boolean
@@ -102,19 +106,20 @@ Partial Public Class MainWindow
     Private Sub UpdateTarikhFaaliat_L_Click(sender As Object, e As RoutedEventArgs)
         busyIndicator.IsBusy = True
         Dim result As String = Nothing
-        ' This calls the parameterless UpdateTarikhFaaliat_L_Click overload, not this handler. If
-        ' it throws, result stays Nothing and the Case Else branch reports the error.
+        ' This calls the parameterless UpdateTarikhFaaliat_L_Click overload, not this handler, which
+        ' returns "0" (no data to update), "1" (saved) or "2" (failed). If it throws, result stays
+        ' Nothing and the Case Else branch reports the error.
         Task.Run(Sub() result = UpdateTarikhFaaliat_L_Click()).ContinueWith(
             Sub()
                 busyIndicator.IsBusy = False
-                ' Only "no_user" and "OK" get their own messages. "fail_updated", Nothing and any
-                ' other value all show the same error.
+                ' Only "0" and "1" get their own messages. "2", Nothing and any other value all show
+                ' the same error.
                 Select Case result
-                    Case "no_user"
+                    Case "0"
                         MhClassLib.PersianMessageBox_Mhclass.Show("داده ای برای بروز رسانی یافت نشد", "", MhClassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhClassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-                    Case "OK"
+                    Case "1"
                         MhClassLib.PersianMessageBox_Mhclass.Show("تاریخ آخرین فراخوانی و کدفعالیت کاربران محلی بروزرسانی شد", "", MhClassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhClassLib.PersianMessageBox_Mhclass.MsgMhIcon.Information)
-                    Case "fail_updated"
+                    Case "2"
                         MhClassLib.PersianMessageBox_Mhclass.Show("خطای در بروزرسانی !", "", MhClassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhClassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Case Else
                         MhClassLib.PersianMessageBox_Mhclass.Show("خطای در بروزرسانی !", "", MhClassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhClassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)

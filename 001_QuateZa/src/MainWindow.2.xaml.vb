@@ -84,6 +84,11 @@ Partial Public Class MainWindow
             If aa_DateDB > thisDBversion Then
                 Dim msg_result7 = PersianMessageBox_Mhclass.Show("نسخه برنامه " & thisDBversion & " و نسخه پایگاه داده " & aa_DateDB & vbCrLf & vbCrLf & "لطفا برنامه را بروزرسانی نمائید.", "", MsgMhButton.OK, MsgMhIcon.Information)
             End If
+            ' The server's ConfigApp row is kept, as the users query below reads other columns.
+            Dim serverConfig As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+            For i = 0 To reader.FieldCount - 1
+                serverConfig(reader.GetName(i)) = reader.GetValue(i)
+            Next
             reader.Close()
             Dim EnableSazpayamSql As String = ""
 
@@ -107,7 +112,7 @@ Partial Public Class MainWindow
             reader3.Read()
             Dim onlineejbari1 As Boolean
             Try
-                var_ConfigApp.UnicMessage = CStr(reader3.Item("bb_MessageThis"))
+                var_ConfigApp.UnicMessage = CStr(serverConfig("bb_MessageThis"))
                 onlineejbari = CBool(reader3.Item("onlineejbari"))
                 onlineejbari1 = CBool(reader3.Item("onlineejbari1"))
             Catch ex As Exception
@@ -115,13 +120,13 @@ Partial Public Class MainWindow
             End Try
 
             Try
-                var_CompanyInf.Name = CStr(reader3.Item("e"))
+                var_CompanyInf.Name = CStr(serverConfig("e"))
                 db.SaveChanges()
             Catch ex As Exception
 
             End Try
             Try
-                mande_saat_str = CStr(reader3.Item("e2"))
+                mande_saat_str = CStr(serverConfig("e2"))
 
                 lblActiceDate.Content = "تاریخ فعال سازی " & mande_saat_str.ToString
                 activedate = mande_saat_str.ToString.Replace("/", "").ToString
@@ -129,33 +134,33 @@ Partial Public Class MainWindow
 
             End Try
             Try
-                var_ConfigApp.FullActive = reader3.Item("FullActive")
+                var_ConfigApp.FullActive = serverConfig("FullActive")
             Catch ex As Exception
 
             End Try
             Try
-                var_ConfigApp.ServerNo = reader3.Item("ServerNo")
+                var_ConfigApp.ServerNo = serverConfig("ServerNo")
             Catch ex As Exception
 
             End Try
             Try
-                var_ConfigApp.ClientNo = reader3.Item("ClientNo")
+                var_ConfigApp.ClientNo = serverConfig("ClientNo")
 
             Catch ex As Exception
 
             End Try
             Try
-                var_ConfigApp.PoolKolliFasli = reader3.Item("Bedehkari")
+                var_ConfigApp.PoolKolliFasli = serverConfig("Bedehkari")
             Catch ex As Exception
 
             End Try
             Try
-                var_ConfigApp.Bedehkari = reader3.Item("Bestankari")
+                var_ConfigApp.Bedehkari = serverConfig("Bestankari")
             Catch ex As Exception
 
             End Try
             Try
-                var_ConfigApp.Bestankari = reader3.Item("BestanMande")
+                var_ConfigApp.Bestankari = serverConfig("BestanMande")
             Catch ex As Exception
 
             End Try
@@ -165,30 +170,30 @@ Partial Public Class MainWindow
             End Try
 
             Try
-                var_ConfigApp.BarnameOnlineId = CodingWindows.Encrypt(CStr(reader3.Item("BarnameOnlineId")), True)
+                var_ConfigApp.BarnameOnlineId = CodingWindows.Encrypt(CStr(serverConfig("BarnameOnlineId")), True)
             Catch ex As Exception
             End Try
             Try
-                var_ConfigApp.BarnameOnlinePass = CodingWindows.Encrypt(CStr(reader3.Item("BarnameOnlinePass")), True)
+                var_ConfigApp.BarnameOnlinePass = CodingWindows.Encrypt(CStr(serverConfig("BarnameOnlinePass")), True)
             Catch ex As Exception
             End Try
             Try
-                var_ConfigApp.HavaleOnlineId = CodingWindows.Encrypt(CStr(reader3.Item("HavaleOnlineId")), True)
+                var_ConfigApp.HavaleOnlineId = CodingWindows.Encrypt(CStr(serverConfig("HavaleOnlineId")), True)
 
             Catch ex As Exception
             End Try
             Try
-                var_ConfigApp.HavaleOnlinePass = CodingWindows.Encrypt(CStr(reader3.Item("HavaleOnlinePass")), True)
+                var_ConfigApp.HavaleOnlinePass = CodingWindows.Encrypt(CStr(serverConfig("HavaleOnlinePass")), True)
             Catch ex As Exception
             End Try
 
             Try
-                var_ConfigApp.BimeOnlineId = CodingWindows.Encrypt(CStr(reader3.Item("BimeOnlineId")), True)
+                var_ConfigApp.BimeOnlineId = CodingWindows.Encrypt(CStr(serverConfig("BimeOnlineId")), True)
 
             Catch ex As Exception
             End Try
             Try
-                var_ConfigApp.BimeOnlinePass = CodingWindows.Encrypt(CStr(reader3.Item("BimeOnlinePass")), True)
+                var_ConfigApp.BimeOnlinePass = CodingWindows.Encrypt(CStr(serverConfig("BimeOnlinePass")), True)
 
             Catch ex As Exception
             End Try
@@ -219,7 +224,7 @@ Partial Public Class MainWindow
             End Try
 
             Try
-                var_ConfigApp.DigitalSignType = reader3.Item("DigitalSignType")
+                var_ConfigApp.DigitalSignType = serverConfig("DigitalSignType")
             Catch ex As Exception
             End Try
 

@@ -10,7 +10,7 @@ Imports System.Windows.Input
 Partial Public Class MainWindow
     Inherits Window
 
-    Private context As QuateZaEntities
+    Private context As New QuateZaEntities
     ''' <summary>
     ''' Used as the numberconfirm query parameter in every lookup. UpdateTarikhFaaliat_L_Click also
     ''' converts it with Convert.ToInt32, so there it must be numeric text.
@@ -80,7 +80,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnBargir_Click(sender As Object, e As RoutedEventArgs)
-        Dim winBargir As Bargir = New Bargir()
+        Dim winBargir As Bargir_form = New Bargir_form()
         Dim result As Boolean? = winBargir.ShowDialog()
     End Sub
 
@@ -90,17 +90,17 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnInsuranceCompany_Click(sender As Object, e As RoutedEventArgs)
-        Dim winInsuranceCompany As InsuranceCompany = New InsuranceCompany()
+        Dim winInsuranceCompany As InsuranceCompany_form = New InsuranceCompany_form()
         winInsuranceCompany.ShowDialog()
     End Sub
 
     Private Sub btnVasileName_Click(sender As Object, e As RoutedEventArgs)
-        Dim winVasileName As VasileName = New VasileName()
+        Dim winVasileName As VasileName_form = New VasileName_form()
         Dim result As Boolean? = winVasileName.ShowDialog()
     End Sub
 
     Private Sub btnNumberingCities_Click(sender As Object, e As RoutedEventArgs)
-        Dim winNumberingCities As NumberingCities = New NumberingCities()
+        Dim winNumberingCities As NumberingCities_form = New NumberingCities_form()
         Dim result As Boolean? = winNumberingCities.ShowDialog()
     End Sub
 
@@ -111,7 +111,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnAnbarKind_Click(sender As Object, e As RoutedEventArgs)
-        Dim winAnbarKind As AnbarKind = New AnbarKind()
+        Dim winAnbarKind As AnbarKind_form = New AnbarKind_form()
         Dim result As Boolean? = winAnbarKind.ShowDialog()
     End Sub
 

@@ -27,7 +27,7 @@ Imports Microsoft.Web.WebView2.Core
 Partial Public Class MainWindow
     Inherits Window
 
-    Dim MCA As QuateZaEntities
+    Dim MCA As New QuateZaEntities
 
     Private _Code_Bargir As String
     Private _Code_Cities As String

@@ -4,7 +4,7 @@ Partial Public Class MainWindow
     Inherits System.Windows.Window
 #Region "Reload And Get Data From SQL "
 
-    Private con As QuateZaEntities
+    Private con As New QuateZaEntities
 
     ''' <summary>
     ''' متغیر ذخیره ماکزیمم شماره واردات شرکت بیمه در سی کامیون  SqlConection Var of (ShomareVaredateSherkatBimeDarCommunicator)

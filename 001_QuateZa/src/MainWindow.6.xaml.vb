@@ -181,8 +181,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Async Sub BtnZamanServer_Click(sender As Object, e As RoutedEventArgs)
-
-
+        Button_Zman_Click(sender, e)
     End Sub
 
     Private Sub lbltozihsherkat_MouseDown(sender As Object, e As Input.MouseButtonEventArgs)
@@ -291,7 +290,7 @@ Partial Public Class MainWindow
 
 
                               End Sub).ContinueWith(Sub(r)
-
+                                                        ShowAboutApp()
 
                                                     End Sub, TaskScheduler.FromCurrentSynchronizationContext())
 
@@ -327,16 +326,16 @@ Partial Public Class MainWindow
             End If
 
             ' Contains is case-sensitive, so a host name written in other casing falls through to
-            ' the Lan or CheckLan checks.
+            ' the office-machine check or the local case.
             If (StrPath.Contains("_E96.dyn.example") Or StrPath.Contains("_E552.dyn.example") Or StrPath.Contains("_E297.dyn.example") Or StrPath.Contains("main.dyn.example")) = True Then
-                IstypeSqlInternet = "Internet"
+                IstypeSqlInternet = "اینترنتی"
             Else
                 If StrPath.Contains("Office-PC") Then
-                    IstypeSqlInternet = "Lan"
+                    IstypeSqlInternet = "شبکه"
                 Else
-                    ' Neither a known internet host nor the office machine name was found, so the
-                    ' connection type is left to be checked later.
-                    IstypeSqlInternet = "CheckLan"
+                    ' Neither a known internet host nor the office machine name was found: a
+                    ' database on this machine.
+                    IstypeSqlInternet = "local"
                 End If
 
 
@@ -467,11 +466,11 @@ Partial Public Class MainWindow
     Private Sub btnTajmi_Click(sender As Object, e As RoutedEventArgs)
 
         Dim win = New ExportDataBarnameh()
-        ' Only the exact value "Import" opens in import mode. Nothing or any other value falls
-        ' back to "Export".
-        If StateExportImport = "Export" Then
+        ' The full edition opens in import mode; the introductory edition, Nothing or any other
+        ' value in export mode.
+        If StateExportImport = "MaghadamatiExportImport" Then
             win.Tag = "Export"
-        ElseIf StateExportImport = "Import" Then
+        ElseIf StateExportImport = "KamelExportImport" Then
             win.Tag = "Import"
         Else
             win.Tag = "Export"
@@ -499,7 +498,7 @@ Partial Public Class MainWindow
 
 
                               End Sub).ContinueWith(Sub(r)
-
+                                                        ShowSupport()
                                                     End Sub, TaskScheduler.FromCurrentSynchronizationContext())
 
     End Sub
@@ -584,7 +583,7 @@ Partial Public Class MainWindow
     Private Sub btnTokenRefresh_Click(sender As Object, e As RoutedEventArgs)
 
         Dim Token = New Token
-        Dim tokenDate = Token.DateValid("External")
+        Dim tokenDate = Token.DateValid("ExpDate")
         ' Three status codes share one message. Any value that is not a known code is taken to be
         ' the validity date and shown as is.
         If tokenDate = "NotDone" Then
@@ -615,7 +614,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Async Sub btnstaus_cpmpany_Click(sender As Object, e As RoutedEventArgs)
-
+        Button_mali_Click(sender, e)
     End Sub
 
     Private Sub btnDaste_systemi_Click(sender As Object, e As RoutedEventArgs)

@@ -30,11 +30,11 @@ Partial Public Class MainWindow
     Private Sub BtnSetBarname2pooyesh_Click(sender As Object, e As RoutedEventArgs)
         IMGlOADING_Plase.Visibility = 0
         Mouse.OverrideCursor = Cursors.Wait
-        ' AnbarSerial runs on a pool thread so the window stays responsive. The continuation is
-        ' queued on the UI synchronization context because it touches controls and the cursor.
-        ' ContinueWith runs even when the task faults, so the loading image and cursor are always
-        ' restored.
-        Task.Factory.StartNew(Sub() AnbarSerial()).ContinueWith(New Action(Of Task)(Sub()
+        ' The pool thread hands SetBarname2Pooyesh to the UI thread, as it touches controls and the
+        ' cursor and shows a message. The continuation is queued on the UI synchronization context
+        ' too. ContinueWith runs even when the task faults, so the loading image and cursor are
+        ' always restored.
+        Task.Factory.StartNew(Sub() Dispatcher.Invoke(AddressOf SetBarname2Pooyesh)).ContinueWith(New Action(Of Task)(Sub()
                                                                                         ' Visibility 1 is Hidden and 0 is Visible.
                                                                                         IMGlOADING_Plase.Visibility = 1
                                                                                         Mouse.OverrideCursor = Cursors.Arrow
@@ -61,7 +61,7 @@ Partial Public Class MainWindow
         Dim frm = New DialogInput
         Dim Result0 = ""
         Dim config = myDbEntities.ConfigApp.FirstOrDefault
-        Dim knownNumber = Convert.ToInt32(CodingWindows.Decrypt(config.shbimex, True))
+        Dim knownNumber = Convert.ToInt64(CodingWindows.Decrypt(config.shbimex, True))
         Dim sherkat As Integer
         Dim factor As Integer
         ' The challenge is built from the current clock and read once, so it stays the same while
@@ -69,8 +69,8 @@ Partial Public Class MainWindow
         ' 120000 at noon).
         sherkat = Convert.ToInt32(Date.Now.ToString("yyyyMMdd"))
         factor = Convert.ToInt32(Date.Now.ToString("HHmmss"))
-        ' Both operands are Integer, so the product is worked out in Integer arithmetic before it
-        ' is widened to Double.
+        ' knownNumber is a Long, so the product is worked out in Long arithmetic before it is
+        ' widened to Double.
         Dim value As Double = (sherkat + factor) * knownNumber
         ' The user sees "sherkat+factor" and must type back the product with the stored number.
         ' That number is kept encrypted in ConfigApp and never shown.
@@ -83,7 +83,7 @@ Partial Public Class MainWindow
 
         ' An empty reply is treated as a cancel and nothing else happens.
         If Result0 <> "" Then
-            Dim result = CInt(Result0)
+            Dim result = CLng(Result0)
             If value = result Then
                 Dim frms = New TokenForm
                 frms.ShowDialog()
@@ -116,9 +116,9 @@ Partial Public Class MainWindow
     Private Sub btnsms_Click(sender As Object, e As RoutedEventArgs)
         imgLoadingsms.Visibility = 0
         Mouse.OverrideCursor = Cursors.Wait
-        ' Same pattern as BtnSetBarname2pooyesh_Click: sms runs off the UI thread and the
-        ' indicator is reset on the UI thread whatever the outcome.
-        Task.Factory.StartNew(Sub() sms()).ContinueWith(New Action(Of Task)(Sub()
+        ' Same pattern as BtnSetBarname2pooyesh_Click: ShowSmsBalance opens its window on the UI
+        ' thread and the indicator is reset there whatever the outcome.
+        Task.Factory.StartNew(Sub() Dispatcher.Invoke(AddressOf ShowSmsBalance)).ContinueWith(New Action(Of Task)(Sub()
                                                                                 imgLoadingsms.Visibility = 1
                                                                                 Mouse.OverrideCursor = Cursors.Arrow
                                                                             End Sub), Tasks.TaskScheduler.FromCurrentSynchronizationContext)

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    Dim c32145e0f63a361e9f97eee7db71ef37c As QuateZaEntities
+    Dim c32145e0f63a361e9f97eee7db71ef37c As New QuateZaEntities
     Private c99232e9058baf54ec1cd98e8e61a9c3c As String
     Private c53a9de82f96a96a4122ecfce9f6ce314 As String
     Private c10dd0c922494ec6924db07f00db07dcf As String
