@@ -90,6 +90,9 @@ Partial Public Class MainWindow
     Dim bargirModifyDate, citiesModifydate, insuranceCompanyModifyDate, kalaModifyDate,
         numberingCitiesModifyDate, OstanModifyDate, PackageModifyDate, vasileNameModifyDate,
         barnameErrorModifyDate As String
+    ''' <summary>
+    ''' Read by the start's version labels; nothing in the tree sets them, so they stay False.
+    ''' </summary>
     Dim IsServerDisconnected, IsNoskheKamel As Boolean
 #End Region
 
