@@ -11,9 +11,6 @@ Imports System.Windows.Controls
 Partial Public Class Barnameh_form
     Inherits System.Windows.Window
 
-    Friend WithEvents txtNameBargir As System.Windows.Controls.TextBox
-    Friend WithEvents txtCitySend As System.Windows.Controls.TextBox
-
     Private Async Sub SaveTemporaryAsync()
         Try
             busyIndicator.IsBusy = True
@@ -32,9 +29,9 @@ Partial Public Class Barnameh_form
                 ' Me.Tag must hold the record ID as text. A missing Tag, a non-numeric Tag or no
                 ' matching row throws here, and the empty Catch lets the window still close.
                 Dim ID As Integer = Convert.ToInt32(Me.Tag.ToString())
-                Dim edb As Barnameh = dbcontext.Barnameh.Where(Function(c) c.ID = ID).[Select](Function(n) n).FirstOrDefault()
+                Dim edb As Barnameh = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Where(Function(c) c.ID = ID).[Select](Function(n) n).FirstOrDefault()
                 edb.opend = False
-                dbcontext.SaveChanges()
+                c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
 
             Catch ex As Exception
 
@@ -44,14 +41,14 @@ Partial Public Class Barnameh_form
             btnSaveTemporary.Content = "ذخیره موقت"
             btnSaveTemporary.IsEnabled = True
 
-            ' Both branches set AllowClose and close the window; only the message text differs.
+            ' Both branches set daloagFaal and close the window; only the message text differs.
             If mee <> "" Then
                 PersianMessageBox_Mhclass.Show("برنامه جدید نقش ننه باید صدف بثه", "راستی", PersianMessageBox_Mhclass.MsgMhButton.Accept, PersianMessageBox_Mhclass.MsgMhIcon.None)
-                AllowClose = True
+                daloagFaal = True
                 Me.Close()
             Else
                 PersianMessageBox_Mhclass.Show("", "راستی", PersianMessageBox_Mhclass.MsgMhButton.Accept, PersianMessageBox_Mhclass.MsgMhIcon.None)
-                AllowClose = True
+                daloagFaal = True
                 Me.Close()
             End If
             busyIndicator.IsBusy = False

@@ -24,15 +24,6 @@ Partial Public Class Barnameh_form
     Private Db As QuateZaEntities
     Private code_melli_girande As String
 
-    Friend WithEvents txtCodeMelliSend As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtcodemellishakhstahvilgirande As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtmobileshakhstahvilgirande As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txttarikhshakhstahvilgirande As Global.Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtcodemdellishakhshaghighipardakhtkonande As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtcmobildeshakhshaghighipardakhtkonande As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtlocations As Global.System.Windows.Controls.TextBox
-    Friend WithEvents btnSelectWay As Global.System.Windows.Controls.Button
-
 
     ''' <summary>
     ''' The map window hands back its route through the shared showmap.Points rather than through
@@ -69,7 +60,7 @@ Partial Public Class Barnameh_form
         If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
             ' FirstOrDefault has no ordering here, so if several rows share this ID, any one of
             ' them may be used.
-            Dim Tahvilgirande As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
+            Dim Tahvilgirande As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
             ' Each field sits in its own Try so that a failure on one still lets the others fill.
             ' If no record matches, every Try fails on its first member access, and the fields
             ' keep their previous text and colour.
@@ -106,7 +97,7 @@ Partial Public Class Barnameh_form
         ' For an 11-character ID the record holds the company, so the manager's ID, mobile and
         ' birth date come from the Modir columns. The company ID comes from CodeMS.
         If code_melli_girande <> "" And code_melli_girande.Length = 11 Then
-            Dim PEROSHANDE As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
+            Dim PEROSHANDE As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
             Try
                 If PEROSHANDE.ModirMellicode = "" Then
                     txtcodemellimodiramelsherkatpardakhtkonande.Background = Media.Brushes.Orange
@@ -149,22 +140,22 @@ Partial Public Class Barnameh_form
 
 
     Private Sub btnestelamcodemellishaskhstahvilgirande_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        Rahgiriservaks(txtcodemellishakhstahvilgirande.Text)
+        EstelamCode(txtcodemellishakhstahvilgirande.Text)
     End Sub
 
     Private Sub btdncodemellishakhshaghighipardakhtkonandeیvilgirande_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
 
-        Rahgiriservaks(txtcodemdellishakhshaghighipardakhtkonande.Text)
+        EstelamCode(txtcodemdellishakhshaghighipardakhtkonande.Text)
     End Sub
 
     Private Sub btncodemellimodiramelsherkatpardakhtkonandeیvilgirande_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
 
-        Rahgiriservaks(txtcodemellimodiramelsherkatpardakhtkonande.Text)
+        EstelamCode(txtcodemellimodiramelsherkatpardakhtkonande.Text)
     End Sub
 
     Private Sub btnshenasemellisherkatpardakhtkonandeیvilgirande_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
 
-        Rahgiriservaks(txtshenasemellisherkatpardakhtkonande.Text)
+        EstelamCode(txtshenasemellisherkatpardakhtkonande.Text)
     End Sub
 
     ''' <summary>
@@ -173,7 +164,7 @@ Partial Public Class Barnameh_form
     ''' </summary>
     Private Sub btndarjferestandebarnameh_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
         If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 10 Then
-            Dim Tahvilgirande As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
+            Dim Tahvilgirande As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
             Try
                 If Tahvilgirande.DateOfBirth = "" Then
                     txttarikhtavaldodshakhshaghighipardakhtkonande.Background = Media.Brushes.Orange
@@ -203,7 +194,7 @@ Partial Public Class Barnameh_form
             End Try
         End If
         If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 11 Then
-            Dim PEROSHANDE As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
+            Dim PEROSHANDE As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
             Try
                 If PEROSHANDE.ModirMellicode = "" Then
                     txtcodemellimodiramelsherkatpardakhtkonande.Background = Media.Brushes.Orange
@@ -262,7 +253,7 @@ Partial Public Class Barnameh_form
         Try
             ' The default receiver is the row whose CodePosti is "10". The default payer uses
             ' "12".
-            Dim x As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "10")
+            Dim x As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "10")
             If Not IsNothing(x) Then
                 txtcodemellishakhstahvilgirande.Text = x.CodeMS
                 txtmobileshakhstahvilgirande.Text = x.Hamrah
@@ -279,7 +270,7 @@ Partial Public Class Barnameh_form
 
     Private Sub btnPardakhtkonandeDefault_Click(sender As Object, e As RoutedEventArgs)
         Try
-            Dim x As ReceiverSend = Db.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "12")
+            Dim x As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "12")
             If Not IsNothing(x) Then
                 ' Only the natural-person payer fields are filled from the default. The company
                 ' payer fields are not changed.
@@ -300,8 +291,8 @@ Partial Public Class Barnameh_form
     Private Async Sub btn_otpcode_Click(sender As Object, e As RoutedEventArgs)
         ' The code is sent only for a 10-character sender ID. The mobile number comes from the
         ' stored record, not from any field on screen.
-        If code_melli_send <> "" And code_melli_send.Length = 10 Then
-            Dim Tahvilgirande = (Await Db.ReceiverSend.FirstOrDefaultAsync(Function(p) p.CodeMS = code_melli_send))
+        If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 10 Then
+            Dim Tahvilgirande = (Await c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefaultAsync(Function(p) p.CodeMS = txtCodeMelliSend.Text))
             Dim Mobile_Send = Tahvilgirande.Hamrah
             Dim Paye = New Payamak3()
             ' The template argument is the literal text {1}.
@@ -321,29 +312,29 @@ Partial Public Class Barnameh_form
     ''' not reflected until the user leaves the box.
     ''' </summary>
     Private Sub txtHazineAnbarDari_LostFocus(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles txtHazineAnbarDari.LostFocus
-        Hazinehanbarhesab()
+        Kerayepaye()
     End Sub
 
     Private Sub txtHazineBargiri_LostFocus(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles txtHazineBargiri.LostFocus
-        Hazinehanbarhesab()
+        Kerayepaye()
     End Sub
 
     Private Sub Txtinput_driver1_codemelli_KeyUp(sender As Object, e As Input.KeyEventArgs)
         If e.Key = Input.Key.Enter Then
             ' Marking Enter as handled stops the KeyUp from routing further up the element tree.
             e.Handled = True
-            Addandeditdrivers(True)
+            AddDriver1(True)
         End If
     End Sub
 
     ''' <summary>
-    ''' The second driver box goes through Addandeditdrivers2, while the first box uses
-    ''' Addandeditdrivers.
+    ''' The second driver box goes through SearchDriver2, while the first box uses
+    ''' AddDriver1.
     ''' </summary>
     Private Sub Txtinput_driver2_codemelli_KeyUp(sender As Object, e As Input.KeyEventArgs)
         If e.Key = Input.Key.Enter Then
             e.Handled = True
-            Addandeditdrivers2(True)
+            SearchDriver2(True)
         End If
     End Sub
 End Class

@@ -13,12 +13,12 @@ Partial Public Class Barnameh_form
         ferestandehid = ""
         Dim clientID As Integer
         Dim z As Object = Gridkala.SelectedItem
-        If dtKala Is Nothing OrElse dtKala.Rows.Count = 0 Then
+        If dt_Barnameh Is Nothing OrElse dt_Barnameh.Rows.Count = 0 Then
             PersianMessageBox_Mhclass.Show(My.Resources.txt_messag_SelectKala, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
             Exit Sub
         End If
 
-        If Convert.ToUInt32(dtKala.Rows.Count) = 1 And dtKala.Rows(0)(0) = 1 Then
+        If Convert.ToUInt32(dt_Barnameh.Rows.Count) = 1 And dt_Barnameh.Rows(0)(0) = 1 Then
             clientID = 1
         Else
             Try
@@ -50,9 +50,9 @@ Partial Public Class Barnameh_form
         Dim email As String = Barnameh_GirandeAdd.sendValues.email
 
         'check namayande repeted
-        If dtGirande Is Nothing OrElse dtGirande.Rows.Count = 0 Then
+        If dt_Safar Is Nothing OrElse dt_Safar.Rows.Count = 0 Then
         Else
-            For Each item_chk_girande As Object In dtGirande.Rows
+            For Each item_chk_girande As Object In dt_Safar.Rows
                 Dim clientidtxt As Integer = item_chk_girande("ClientID")
                 Dim clntid As Integer = 1
 
@@ -68,7 +68,7 @@ Partial Public Class Barnameh_form
         End If
 
         Try
-            Dim ca = (From c0 In context.ReceiverSend Where c0.CodeMS = CodeMelli Select c0).FirstOrDefault
+            Dim ca = (From c0 In c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend Where c0.CodeMS = CodeMelli Select c0).FirstOrDefault
             If ca.enzebati <> "" And Not IsNothing(ca.enzebati) Then
                 PersianMessageBox_Mhclass.Show(My.Resources.txt_filter_krvkhane_kvta & ca.enzebati, My.Resources.txt_message_kar_mavard_akhtar, PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             End If
@@ -80,7 +80,7 @@ Partial Public Class Barnameh_form
         If Barnameh_GirandeAdd.StatusAdd = True Then
 
             'add loading
-            Dim newRow = dtGirande.NewRow()
+            Dim newRow = dt_Safar.NewRow()
             newRow("ClientID") = clientID.ToString
             newRow("Name") = NameGirande
             newRow("Family") = FamImGirande
@@ -97,11 +97,11 @@ Partial Public Class Barnameh_form
             newRow("SazmanFamily") = SazmanFamily
             newRow("SazmanAddress") = SazmanAddress
             newRow("Email") = email
-            dtGirande.Rows.Add(newRow)
+            dt_Safar.Rows.Add(newRow)
         End If
 
         Dim z_kala As Object = Gridkala.SelectedItem
-        Dim mydataview As Data.DataView = dtGirande.DefaultView
+        Dim mydataview As DataView = dt_Safar.DefaultView
         mydataview.RowFilter = "clientId = " & clientID
         GridGirande.ItemsSource = mydataview
 
@@ -127,11 +127,12 @@ Partial Public Class Barnameh_form
     Private Sub btnRemoveGirande_Click(sender As Object, e As RoutedEventArgs)
         Try
             Dim rowView As System.Data.DataRowView = DirectCast(GridGirande.SelectedItem, System.Data.DataRowView)
+            emailGirande = Convert.ToString(rowView("Email"))
             rowView.Delete()
             Try
                 If txtemails.Text.Contains(emailGirande) Then
 
-                    Dim strr_email As String = txtemails.Text.Replace(emailGirande, "")
+                    txtemails.Text = txtemails.Text.Replace(emailGirande, "")
 
                 End If
 
@@ -151,7 +152,7 @@ Partial Public Class Barnameh_form
     Private Sub Gridkala_SelectedCellsChanged(sender As Object, e As SelectedCellsChangedEventArgs) Handles Gridkala.SelectedCellsChanged
 
         Dim z_kala As Object = Gridkala.SelectedItem
-        Dim mydataview As Data.DataView = dtGirande.DefaultView
+        Dim mydataview As DataView = dt_Safar.DefaultView
         Try
 
             mydataview.RowFilter = "clientId = " & Convert.ToInt32(TryCast(Gridkala.SelectedCells(0).Column.GetCellContent(z_kala), TextBlock).Text)

@@ -32,22 +32,22 @@ Partial Public Class Barnameh_form
         Dim ZarbCount As String = ""
 
 
-        For Each Girandes As DataRow In DatagridBarnameh.ItemsSource
+        For Each Girandes As DataRowView In Gridkala.ItemsSource
 
             ' The counter indexes Items in step with the For Each over ItemsSource, so both must
             ' list the rows in the same order.
-            code = DatagridBarnameh.Items(GirandeCount)(0)
+            code = Gridkala.Items(GirandeCount)(0)
 
             Dim ZarbeCount As Integer = 0
             Dim Zarbe As String = ""
-            For Each Zarb As DataRow In DatagridBarnameh_Param.ItemsSource
+            For Each Zarb As DataRowView In GridGirande.ItemsSource
 
-                If DatagridBarnameh_Param.Items(ZarbeCount)(0) = code Then
+                If GridGirande.Items(ZarbeCount)(0) = code Then
                     ' Each column has its own Try, so one failing column, such as a DBNull that
                     ' cannot become a String, leaves that field and its test_ value at whatever an
                     ' earlier match or call set.
                     Try
-                        test_Name = DatagridBarnameh_Param.Items(ZarbeCount)(1)
+                        test_Name = GridGirande.Items(ZarbeCount)(1)
                         sendValuesGirande.Name = test_Name
 
                     Catch ex As Exception
@@ -55,14 +55,14 @@ Partial Public Class Barnameh_form
                     End Try
 
                     Try
-                        test_Family = DatagridBarnameh_Param.Items(ZarbeCount)(2)
+                        test_Family = GridGirande.Items(ZarbeCount)(2)
                         sendValuesGirande.Family = test_Family
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_City = DatagridBarnameh_Param.Items(ZarbeCount)(3)
+                        test_City = GridGirande.Items(ZarbeCount)(3)
                         sendValuesGirande.City = test_City
                     Catch ex As Exception
 
@@ -70,7 +70,7 @@ Partial Public Class Barnameh_form
 
 
                     Try
-                        test_CodeCity = DatagridBarnameh_Param.Items(ZarbeCount)(4)
+                        test_CodeCity = GridGirande.Items(ZarbeCount)(4)
                         sendValuesGirande.CodeCity = test_CodeCity
                     Catch ex As Exception
 
@@ -79,70 +79,70 @@ Partial Public Class Barnameh_form
 
                     ' Column 5 is never read.
                     Try
-                        test_Address = DatagridBarnameh_Param.Items(ZarbeCount)(6)
+                        test_Address = GridGirande.Items(ZarbeCount)(6)
                         sendValuesGirande.Address = test_Address
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_CodePosti = DatagridBarnameh_Param.Items(ZarbeCount)(7)
+                        test_CodePosti = GridGirande.Items(ZarbeCount)(7)
                         sendValuesGirande.CodePosti = test_CodePosti
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_CodeMelli = DatagridBarnameh_Param.Items(ZarbeCount)(8)
+                        test_CodeMelli = GridGirande.Items(ZarbeCount)(8)
                         sendValuesGirande.CodeMelli = test_CodeMelli
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_Tel = DatagridBarnameh_Param.Items(ZarbeCount)(9)
+                        test_Tel = GridGirande.Items(ZarbeCount)(9)
                         sendValuesGirande.Tel = test_Tel
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_Mobile = DatagridBarnameh_Param.Items(ZarbeCount)(10)
+                        test_Mobile = GridGirande.Items(ZarbeCount)(10)
                         sendValuesGirande.Mobile = test_Mobile
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_CodeAnbar = DatagridBarnameh_Param.Items(ZarbeCount)(11)
+                        test_CodeAnbar = GridGirande.Items(ZarbeCount)(11)
                         sendValuesGirande.CodeAnbar = test_CodeAnbar
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_SazmanName = DatagridBarnameh_Param.Items(ZarbeCount)(12)
+                        test_SazmanName = GridGirande.Items(ZarbeCount)(12)
                         sendValuesGirande.SazmanName = test_SazmanName
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_SazmanFamily = DatagridBarnameh_Param.Items(ZarbeCount)(13)
+                        test_SazmanFamily = GridGirande.Items(ZarbeCount)(13)
                         sendValuesGirande.SazmanFamily = test_SazmanFamily
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_SazmanAddress = DatagridBarnameh_Param.Items(ZarbeCount)(14)
+                        test_SazmanAddress = GridGirande.Items(ZarbeCount)(14)
                         sendValuesGirande.SazmanAddress = test_SazmanAddress
                     Catch ex As Exception
 
                     End Try
 
                     Try
-                        test_Email = DatagridBarnameh_Param.Items(ZarbeCount)(15)
+                        test_Email = GridGirande.Items(ZarbeCount)(15)
                         sendValuesGirande.email = test_Email
                     Catch ex As Exception
 
@@ -153,7 +153,7 @@ Partial Public Class Barnameh_form
 
                     ' Tag is set before the call below, so it holds this match's column 4 value
                     ' when that call runs.
-                    Me.lblGirandeNahai.Tag = DatagridBarnameh_Param.Items(ZarbeCount)(4)
+                    Me.lblGirandeNahai.Tag = GridGirande.Items(ZarbeCount)(4)
 
                     ' Runs once for every matching row, so several matches trigger it several
                     ' times.

@@ -13,7 +13,7 @@ Partial Public Class Barnameh_form
         If mee <> "" Then
             ' A copy always becomes a new row, and the row with ID mee is never changed by it.
             If copystatus = False Then
-                Barname_sv = (From pp In EntityManager.Barnameh Where pp.ID = mee).FirstOrDefault
+                Barname_sv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where pp.ID = mee).FirstOrDefault
             Else
                 Barname_sv = New Barnameh
             End If
@@ -137,7 +137,7 @@ Partial Public Class Barnameh_form
 
             Dim idDriver1 As Integer = Convert.ToInt32(btnAddDriver1.Tag)
             Dim dv As Driver
-            dv = (From pp In EntityManager.Driver Where pp.ID = idDriver1).FirstOrDefault
+            dv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Driver Where pp.ID = idDriver1).FirstOrDefault
             If IsNothing(dv.ShabaBanki) = False And dv.ShabaBanki <> "" Then
                 Barname_sv.ShabaBankiDrv1 = dv.ShabaBanki
 
@@ -201,7 +201,7 @@ Partial Public Class Barnameh_form
             Dim dv As Driver
             ' The second driver is matched by ShomareHooshmand against the trimmed text, not by
             ' the ID in btnAddDriver2.Tag.
-            dv = (From pp In EntityManager.Driver Where pp.ShomareHooshmand = txtHooshmandDriver2.Text.Trim).FirstOrDefault
+            dv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Driver Where pp.ShomareHooshmand = txtHooshmandDriver2.Text.Trim).FirstOrDefault
 
             Barname_sv.SherkatDriver2 = dv.MakhsoosSherkat
             Barname_sv.TypeDriver2 = dv.TypeDriver.ToString
@@ -284,7 +284,7 @@ Partial Public Class Barnameh_form
 
         ' When no vehicle matches the trimmed CartHooshmand, sh is Nothing. Each field read from
         ' it below then keeps its prior value.
-        sh = (From pp In EntityManager.Navgan Where pp.CartHooshmand = txtHooshmandVasile.Text.Trim).FirstOrDefault
+        sh = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Navgan Where pp.CartHooshmand = txtHooshmandVasile.Text.Trim).FirstOrDefault
 
 
         Try
@@ -345,7 +345,7 @@ Partial Public Class Barnameh_form
         ' Only the first Pishfarz row is used. With no row, Tsabet keeps its prior value.
         Try
             Dim smm As Pishfarz
-            smm = (From pp In EntityManager.Pishfarz).FirstOrDefault
+            smm = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
             Barname_sv.Tsabet = smm.TozihSabet.ToString
         Catch ex As Exception
 
@@ -356,7 +356,7 @@ Partial Public Class Barnameh_form
             ' Only the first CompanyInf row is read. The fields are set in order, so a null field
             ' stops the rest. With a null Name, SazmanCode is written, but ShName, AdressCompany
             ' and codeEghtesadi keep their prior values.
-            pis = (From pp In EntityManager.CompanyInf).FirstOrDefault
+            pis = (From pp In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf).FirstOrDefault
             Barname_sv.SazmanCode = pis.SazmanCode.ToString
             Barname_sv.ShName = pis.Name.ToString
             Barname_sv.AdressCompany = pis.Address.ToString
@@ -423,7 +423,7 @@ Partial Public Class Barnameh_form
             ' unchanged.
             ccs = Convert.ToInt32(Mid(txtCitySend.Tag, 1, 2) & "000")
             Dim ostanSend As Ostan
-            ostanSend = (From pp In EntityManager.Ostan Where pp.Code = ccs).FirstOrDefault
+            ostanSend = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Ostan Where pp.Code = ccs).FirstOrDefault
             Barname_sv.OstanSendCode = ostanSend.Code
             Barname_sv.OstanSendName = ostanSend.Name
         Catch ex As Exception
@@ -644,11 +644,11 @@ Partial Public Class Barnameh_form
         Barname_sv.TozihBarnameh = txtTozihBarnameh.Text
         Try
             Dim bimer As Pishfarz
-            bimer = (From pp In EntityManager.Pishfarz).FirstOrDefault
+            bimer = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
             Dim salsakht As InsuranceCompany
             ' The main insurer is found by Pishfarz.maincodebimegar. If it is not found, the
             ' insurer name, contract number and code all keep their prior values.
-            salsakht = (From pp In EntityManager.InsuranceCompany Where pp.Id = bimer.maincodebimegar).FirstOrDefault
+            salsakht = (From pp In c32145e0f63a361e9f97eee7db71ef37c.InsuranceCompany Where pp.Id = bimer.maincodebimegar).FirstOrDefault
             Barname_sv.NameBimeGar = salsakht.Fname
             Barname_sv.ShomareGharardadBimegar = bimer.mainshbime
             Barname_sv.CodeBimeGar = bimer.maincodebimegar
@@ -663,7 +663,7 @@ Partial Public Class Barnameh_form
 
         Try
             Dim bimer As Pishfarz
-            bimer = (From pp In EntityManager.Pishfarz).FirstOrDefault
+            bimer = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
             Barname_sv.MablaghArzeshTambarBarnameh = bimer.MablaghArzeshTambar
             ' Decimal.Parse uses the current culture. If it fails, the stamp value above is still
             ' set but DarsadEjareMahal is not.
@@ -682,7 +682,7 @@ Partial Public Class Barnameh_form
         Try
             Dim opUserName As String = MainWindow.username
             Dim userinfffo As Account
-            userinfffo = (From pp In EntityManager.Account Where pp.UserName = opUserName).FirstOrDefault
+            userinfffo = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Account Where pp.UserName = opUserName).FirstOrDefault
             Barname_sv.NameOperator = userinfffo.Name
         Catch ex As Exception
             Barname_sv.NameOperator = ""
@@ -726,8 +726,8 @@ Partial Public Class Barnameh_form
         Barname_sv.CodeRahgiriHavale = txtCodeRahgiriHavale.Text
         Barname_sv.CodeRahgiriBarnameh = txtCodeRahgiriBarnameh.Text
         Try
-            ' With objectout unset, the warning is stored empty.
-            Barname_sv.warningMessage = objectout.ToString
+            ' With warningMessage unset, the warning is stored empty.
+            Barname_sv.warningMessage = warningMessage.ToString
         Catch ex As Exception
             Barname_sv.warningMessage = ""
 
@@ -799,9 +799,9 @@ Partial Public Class Barnameh_form
         ' Unlike the lookups above, this one runs outside a Try, so a Pishfarz row must exist when
         ' saving.
         Dim bimer2 As Pishfarz
-        bimer2 = (From pp In EntityManager.Pishfarz).FirstOrDefault
+        bimer2 = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
         Dim salsakht2 As InsuranceCompany
-        salsakht2 = (From pp In EntityManager.InsuranceCompany Where pp.Id = bimer2.internalcodebimegar).FirstOrDefault
+        salsakht2 = (From pp In c32145e0f63a361e9f97eee7db71ef37c.InsuranceCompany Where pp.Id = bimer2.internalcodebimegar).FirstOrDefault
         Try
             Barname_sv.NameBimeGarinternal = salsakht2.Fname
         Catch ex As Exception
@@ -930,18 +930,18 @@ Partial Public Class Barnameh_form
         ' has to be added first.
         If mee <> "" Then
             If copystatus = False Then
-                Dim co44 As Integer = EntityManager.SaveChanges
+                Dim co44 As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
             Else
-                EntityManager.Barnameh.Add(Barname_sv)
+                c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Add(Barname_sv)
             End If
         Else
-            Dim nv = EntityManager.Barnameh.Add(Barname_sv)
+            Dim nv = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Add(Barname_sv)
         End If
 
         Try
             ' ID is read after SaveChanges so that a newly added row carries the value it was
             ' stored with.
-            Dim co55 As Integer = EntityManager.SaveChanges
+            Dim co55 As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
             idbarnameh = Barname_sv.ID
         Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
@@ -965,11 +965,11 @@ Partial Public Class Barnameh_form
         ' waybill's lines in place and only adds its own.
         If mee <> "" Then
             If copystatus = False Then
-                Dim sds As IEnumerable(Of Barnameh_Kala) = EntityManager.Barnameh_Kala.RemoveRange(From pp In EntityManager.Barnameh_Kala Where pp.ParentID = CType(Barname_sv.ID, Long?))
-                Dim certf = EntityManager.SaveChanges
+                Dim sds As IEnumerable(Of Barnameh_Kala) = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala Where pp.ParentID = CType(Barname_sv.ID, Long?))
+                Dim certf = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
 
-                EntityManager.Barnameh_kala_khorde_DB.RemoveRange(From pp In EntityManager.Barnameh_kala_khorde_DB Where pp.idbarnameh = CType(Barname_sv.ID, Long?))
-                Dim certf3 = EntityManager.SaveChanges
+                c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB Where pp.idbarnameh = CType(Barname_sv.ID, Long?))
+                Dim certf3 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
 
             Else
 
@@ -977,153 +977,153 @@ Partial Public Class Barnameh_form
         End If
 
 
-        If mm.Rows.Count <> 0 Then
+        If dt_Barnameh.Rows.Count <> 0 Then
 
 
-            ' i moves in step with dr, so mm.Rows(i) is always the row being visited.
+            ' i moves in step with dr, so dt_Barnameh.Rows(i) is always the row being visited.
             Dim i As Integer = 0
-            For Each dr As DataRow In mm.Rows
-                If mm.Rows.IndexOf(dr) <> -1 Then
+            For Each dr As DataRow In dt_Barnameh.Rows
+                If dt_Barnameh.Rows.IndexOf(dr) <> -1 Then
                     Dim bnr As New Barnameh_Kala
                     bnr.ParentID = Convert.ToInt32(Barname_sv.ID)
                     ' Columns 1 to 14 have no Try around them. A DBNull or unconvertible cell
                     ' throws out of this method after the waybill row and any earlier lines have
                     ' already been saved.
-                    bnr.KalaAsli = mm.Rows(i)(1)
-                    bnr.CodeKala = mm.Rows(i)(2)
-                    bnr.KalaFari = mm.Rows(i)(3)
+                    bnr.KalaAsli = dt_Barnameh.Rows(i)(1)
+                    bnr.CodeKala = dt_Barnameh.Rows(i)(2)
+                    bnr.KalaFari = dt_Barnameh.Rows(i)(3)
                     ' If the cell holds a fraction, Convert.ToInt32 rounds half to even, so 12.5
                     ' gives 12 and 13.5 gives 14. CLng below rounds the same way.
-                    bnr.Vazn = Convert.ToInt32(mm.Rows(i)(4))
-                    bnr.Nahai = Convert.ToBoolean(mm.Rows(i)(5))
-                    bnr.NameBasteBandi = mm.Rows(i)(6)
-                    bnr.CodeBasteBandi = mm.Rows(i)(7)
-                    bnr.TedadBaste = CLng(mm.Rows(i)(8))
-                    bnr.ArzeshKala = CLng(mm.Rows(i)(9))
-                    bnr.MablaghBime = CLng(mm.Rows(i)(10))
-                    bnr.RadifBarbari = mm.Rows(i)(11)
-                    bnr.RadifSefareshKarkhane = mm.Rows(i)(12)
-                    bnr.Tozihat = mm.Rows(i)(13)
-                    bnr.IranCode = mm.Rows(i)(14)
+                    bnr.Vazn = Convert.ToInt32(dt_Barnameh.Rows(i)(4))
+                    bnr.Nahai = Convert.ToBoolean(dt_Barnameh.Rows(i)(5))
+                    bnr.NameBasteBandi = dt_Barnameh.Rows(i)(6)
+                    bnr.CodeBasteBandi = dt_Barnameh.Rows(i)(7)
+                    bnr.TedadBaste = CLng(dt_Barnameh.Rows(i)(8))
+                    bnr.ArzeshKala = CLng(dt_Barnameh.Rows(i)(9))
+                    bnr.MablaghBime = CLng(dt_Barnameh.Rows(i)(10))
+                    bnr.RadifBarbari = dt_Barnameh.Rows(i)(11)
+                    bnr.RadifSefareshKarkhane = dt_Barnameh.Rows(i)(12)
+                    bnr.Tozihat = dt_Barnameh.Rows(i)(13)
+                    bnr.IranCode = dt_Barnameh.Rows(i)(14)
 
 
                     Try
-                        bnr.MeghdareTabieiLitr = mm.Rows(i)(15)
+                        bnr.MeghdareTabieiLitr = dt_Barnameh.Rows(i)(15)
                     Catch ex As Exception
 
                     End Try
                     Try
-                        bnr.VaznMakhsoos = mm.Rows(i)(16)
-                    Catch ex As Exception
-
-                    End Try
-
-
-                    Try
-                        bnr.ShomareHavaleKarkhane = mm.Rows(i)(17)
+                        bnr.VaznMakhsoos = dt_Barnameh.Rows(i)(16)
                     Catch ex As Exception
 
                     End Try
 
 
                     Try
-                        bnr.RadifSefaresh = mm.Rows(i)(18)
+                        bnr.ShomareHavaleKarkhane = dt_Barnameh.Rows(i)(17)
+                    Catch ex As Exception
+
+                    End Try
+
+
+                    Try
+                        bnr.RadifSefaresh = dt_Barnameh.Rows(i)(18)
                     Catch ex As Exception
                     End Try
 
 
                     Try
-                        bnr.ShomareBaskool = mm.Rows(i)(19)
+                        bnr.ShomareBaskool = dt_Barnameh.Rows(i)(19)
                     Catch ex As Exception
                     End Try
 
                     Try
-                        bnr.TarikhBaskool = mm.Rows(i)(20)
+                        bnr.TarikhBaskool = dt_Barnameh.Rows(i)(20)
                     Catch ex As Exception
                     End Try
 
                     Try
-                        bnr.Vazn2 = mm.Rows(i)(21)
+                        bnr.Vazn2 = dt_Barnameh.Rows(i)(21)
                     Catch ex As Exception
                         bnr.Vazn2 = 0
                     End Try
 
                     Try
-                        bnr.namesefaresh = mm.Rows(i)(22)
+                        bnr.namesefaresh = dt_Barnameh.Rows(i)(22)
                     Catch ex As Exception
                     End Try
 
                     Try
-                        bnr.shakhssefaresh = mm.Rows(i)(23)
+                        bnr.shakhssefaresh = dt_Barnameh.Rows(i)(23)
                     Catch ex As Exception
 
                     End Try
                     Try
 
-                        bnr.shomarefoolad = mm.Rows(i)(24)
+                        bnr.shomarefoolad = dt_Barnameh.Rows(i)(24)
                     Catch ex As Exception
                     End Try
                     Try
-                        bnr.SahebOnlineName = mm.Rows(i)(25)
+                        bnr.SahebOnlineName = dt_Barnameh.Rows(i)(25)
                     Catch ex As Exception
                     End Try
                     Try
 
-                        bnr.ShomareDastoorPooyesh = mm.Rows(i)(26)
+                        bnr.ShomareDastoorPooyesh = dt_Barnameh.Rows(i)(26)
                     Catch ex As Exception
                         bnr.ShomareDastoorPooyesh = ""
                     End Try
 
                     Try
-                        bnr.ShomareHavalePooyesh = mm.Rows(i)(27)
+                        bnr.ShomareHavalePooyesh = dt_Barnameh.Rows(i)(27)
                     Catch ex As Exception
                         bnr.ShomareHavalePooyesh = ""
                     End Try
 
                     Try
-                        bnr.ContainerNumber = mm.Rows(i)(28)
+                        bnr.ContainerNumber = dt_Barnameh.Rows(i)(28)
                     Catch ex As Exception
                         bnr.ContainerNumber = ""
                     End Try
 
                     Try
-                        bnr.HSCode = mm.Rows(i)(29)
+                        bnr.HSCode = dt_Barnameh.Rows(i)(29)
                     Catch ex As Exception
                         bnr.HSCode = ""
                     End Try
 
 
                     Try
-                        bnr.ContainerCount = Convert.ToInt32(mm.Rows(i)(30))
+                        bnr.ContainerCount = Convert.ToInt32(dt_Barnameh.Rows(i)(30))
                     Catch ex As Exception
                         bnr.ContainerCount = 0
                     End Try
 
                     Try
-                        bnr.GrossWeight = mm.Rows(i)(31)
+                        bnr.GrossWeight = dt_Barnameh.Rows(i)(31)
                     Catch ex As Exception
                         bnr.GrossWeight = ""
                     End Try
 
                     Try
-                        bnr.ContainerType = mm.Rows(i)(32)
+                        bnr.ContainerType = dt_Barnameh.Rows(i)(32)
                     Catch ex As Exception
                         bnr.ContainerType = ""
                     End Try
 
 
                     Try
-                        bnr.ContainerID = mm.Rows(i)(33)
+                        bnr.ContainerID = dt_Barnameh.Rows(i)(33)
                     Catch ex As Exception
                         bnr.ContainerID = ""
                     End Try
 
                     ' Each goods line is saved at once so that bnr.ID exists before its receivers
                     ' are written with it as ParentID.
-                    EntityManager.Barnameh_Kala.Add(bnr)
+                    c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.Add(bnr)
 
                     Try
-                        Dim co As Integer = EntityManager.SaveChanges
+                        Dim co As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
                     Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
 
@@ -1142,26 +1142,26 @@ Partial Public Class Barnameh_form
                         If copystatus = False Then
 
 
-                            Dim sdsf2 As IEnumerable(Of Barnameh_Girande) = EntityManager.Barnameh_Girande.RemoveRange(From pp In EntityManager.Barnameh_Girande Where pp.ParentID = CType(bnr.ID, Long?))
+                            Dim sdsf2 As IEnumerable(Of Barnameh_Girande) = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande Where pp.ParentID = CType(bnr.ID, Long?))
 
-                            Dim certf2 = EntityManager.SaveChanges
+                            Dim certf2 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
                         End If
                     End If
 
 
 
 
-                    ' A goods line gets receivers only when mm5 has rows. With no row matching its
-                    ' KalaID, it gets none.
-                    If mm5.Rows.Count <> 0 Then
+                    ' A goods line gets receivers only when dt_Safar has rows. With no row matching its
+                    ' ClientID, it gets none.
+                    If dt_Safar.Rows.Count <> 0 Then
 
 
                         Dim i5 As Integer = 0
-                        Dim dv5 As DataView = mm5.DefaultView
-                        ' Receivers in mm5 belong to this goods line when their KalaID equals
-                        ' column 0 of the line. The filter stays set on mm5's DefaultView after
+                        Dim dv5 As DataView = dt_Safar.DefaultView
+                        ' Receivers in dt_Safar belong to this goods line when their ClientID equals
+                        ' column 0 of the line. The filter stays set on dt_Safar's DefaultView after
                         ' the save.
-                        dv5.RowFilter = "KalaID=" & mm.Rows(i)(0)
+                        dv5.RowFilter = "ClientID=" & dt_Barnameh.Rows(i)(0)
                         If dv5.Count > 0 Then
                             Dim D_table As DataTable
                             ' ToTable copies only the filtered rows, so i5 counts from 0 within
@@ -1214,15 +1214,15 @@ Partial Public Class Barnameh_form
                                         ' receiver's city code in column 4.
                                         ccs = Convert.ToInt32(Mid(D_table.Rows(i5)(4), 1, 2) & "000")
                                         Dim ostanSend As Ostan
-                                        ostanSend = (From pp In EntityManager.Ostan Where pp.Code = ccs).FirstOrDefault
+                                        ostanSend = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Ostan Where pp.Code = ccs).FirstOrDefault
                                         br.OstanCode = ostanSend.Code
                                         br.OstanName = ostanSend.Name
                                     Catch ex As Exception
 
                                     End Try
-                                    Dim cert2 = EntityManager.Barnameh_Girande.Add(br)
+                                    Dim cert2 = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.Add(br)
 
-                                    Dim certf2 = EntityManager.SaveChanges
+                                    Dim certf2 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
                                 End If
                                 i5 = i5 + 1
                             Next
@@ -1237,40 +1237,40 @@ Partial Public Class Barnameh_form
 
         ' Small-parcel columns are not in field order: weight is column 4, value is 5 and package
         ' count is 6.
-        If mn.Rows.Count <> 0 Then
+        If dt_Sharayet.Rows.Count <> 0 Then
             Dim inn As Integer = 0
-            For Each dr As DataRow In mn.Rows
-                If Not mn.Rows.IndexOf(dr) = -1 Then
+            For Each dr As DataRow In dt_Sharayet.Rows
+                If Not dt_Sharayet.Rows.IndexOf(dr) = -1 Then
 
                     Dim brr As New Barnameh_kala_khorde_DB
 
                     brr.idbarnameh = Convert.ToInt32(Barname_sv.ID)
                     ' None of these cells is guarded. A DBNull or unconvertible cell throws out of
                     ' the method, and the small-parcel lines saved before it stay saved.
-                    brr.CodeSazman = mn.Rows(inn)(2)
-                    brr.NameKala = mn.Rows(inn)(1)
-                    brr.CodeLojestic = mn.Rows(inn)(3)
-                    brr.Vazn = Convert.ToInt32(mn.Rows(inn)(4))
-                    brr.TedadBaste = Convert.ToInt32(mn.Rows(inn)(6))
-                    brr.ArzeshKala = CLng(mn.Rows(inn)(5))
-                    brr.NameSender = mn.Rows(inn)(7)
-                    brr.FamilySender = mn.Rows(inn)(8)
-                    brr.CodeMelliSender = mn.Rows(inn)(11)
-                    brr.CityMabdaSender = mn.Rows(inn)(9)
-                    brr.CodePostiSender = mn.Rows(inn)(10)
-                    brr.AddressSender = mn.Rows(inn)(12)
-                    brr.CodeSazmaniCityMabdaSender = mn.Rows(inn)(19)
-                    brr.NameGirande = mn.Rows(inn)(13)
-                    brr.FamilyGirande = mn.Rows(inn)(14)
-                    brr.CodeMelliGirande = mn.Rows(inn)(17)
-                    brr.CityGirandeMaghsad = mn.Rows(inn)(15)
-                    brr.CodePostiGirande = mn.Rows(inn)(16)
-                    brr.AddressGirande = mn.Rows(inn)(18)
-                    brr.CodeSazmaniCityMaghsadGirande = mn.Rows(inn)(20)
+                    brr.CodeSazman = dt_Sharayet.Rows(inn)(2)
+                    brr.NameKala = dt_Sharayet.Rows(inn)(1)
+                    brr.CodeLojestic = dt_Sharayet.Rows(inn)(3)
+                    brr.Vazn = Convert.ToInt32(dt_Sharayet.Rows(inn)(4))
+                    brr.TedadBaste = Convert.ToInt32(dt_Sharayet.Rows(inn)(6))
+                    brr.ArzeshKala = CLng(dt_Sharayet.Rows(inn)(5))
+                    brr.NameSender = dt_Sharayet.Rows(inn)(7)
+                    brr.FamilySender = dt_Sharayet.Rows(inn)(8)
+                    brr.CodeMelliSender = dt_Sharayet.Rows(inn)(11)
+                    brr.CityMabdaSender = dt_Sharayet.Rows(inn)(9)
+                    brr.CodePostiSender = dt_Sharayet.Rows(inn)(10)
+                    brr.AddressSender = dt_Sharayet.Rows(inn)(12)
+                    brr.CodeSazmaniCityMabdaSender = dt_Sharayet.Rows(inn)(19)
+                    brr.NameGirande = dt_Sharayet.Rows(inn)(13)
+                    brr.FamilyGirande = dt_Sharayet.Rows(inn)(14)
+                    brr.CodeMelliGirande = dt_Sharayet.Rows(inn)(17)
+                    brr.CityGirandeMaghsad = dt_Sharayet.Rows(inn)(15)
+                    brr.CodePostiGirande = dt_Sharayet.Rows(inn)(16)
+                    brr.AddressGirande = dt_Sharayet.Rows(inn)(18)
+                    brr.CodeSazmaniCityMaghsadGirande = dt_Sharayet.Rows(inn)(20)
 
-                    Dim adsa = EntityManager.Barnameh_kala_khorde_DB.Add(brr)
+                    Dim adsa = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.Add(brr)
                     Try
-                        Dim co As Integer = EntityManager.SaveChanges
+                        Dim co As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
                     Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
 

@@ -160,7 +160,7 @@ Partial Public Class Barnameh_form
     End Sub
     Private Sub txtDarsadKomisiomKham_PreviewTextInput(sender As Object, e As TextCompositionEventArgs) Handles txtDarsadKomisiomKham.PreviewTextInput
         Dim c = CType(sender, TextBox)
-        e.Handled = Regex.IsMatch(e.Text, "")
+        e.Handled = Regex.IsMatch(e.Text, "[^0-9.]")
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)

@@ -88,16 +88,16 @@ Partial Public Class Barnameh_form
     End Sub
 
     Private Sub Ch_AsarKhadamatPaye_Click(sender As Object, e As RoutedEventArgs)
-        ' jam() runs before hazineKhadamatPaye() when the checkbox is clicked; keep this order
+        ' jam() runs before Kerayepaye() when the checkbox is clicked; keep this order
         ' if either one reads what the other sets.
         jam()
-        hazineKhadamatPaye()
+        Kerayepaye()
     End Sub
 
     Private Sub txtHazineKhadamatPaye_TextChanged(sender As Object, e As TextChangedEventArgs)
-        ' hazineKhadamatPaye runs first, then rial_TextChanged receives this handler's own
+        ' Kerayepaye runs first, then rial_TextChanged receives this handler's own
         ' sender and event args.
-        hazineKhadamatPaye()
+        Kerayepaye()
         rial_TextChanged(sender, e)
     End Sub
 
@@ -290,11 +290,11 @@ Partial Public Class Barnameh_form
     End Sub
 
     ''' <summary>
-    ''' Changing this amount reruns hazineKhadamatPaye but not rial_TextChanged, unlike
+    ''' Changing this amount reruns Kerayepaye but not rial_TextChanged, unlike
     ''' txtHazineKhadamatPaye_TextChanged.
     ''' </summary>
     Private Sub txtBimeTakmili_TextChanged(sender As Object, e As TextChangedEventArgs)
-        hazineKhadamatPaye()
+        Kerayepaye()
 
     End Sub
 

@@ -109,7 +109,6 @@ Partial Public Class Barnameh_form
 
             End Try
             Try
-                ' CodeMelliSender and CodePostiSender below both read position 11.
                 sendValuesKalaKhorde.CodeMelliSender = Convert.ToString(TryCast(GridkalaKhorde.SelectedCells(11).Column.GetCellContent(TblkalaKhorde), TextBlock).Text)
             Catch ex As Exception
 
@@ -120,7 +119,7 @@ Partial Public Class Barnameh_form
 
             End Try
             Try
-                sendValuesKalaKhorde.CodePostiSender = Convert.ToString(TryCast(GridkalaKhorde.SelectedCells(11).Column.GetCellContent(TblkalaKhorde), TextBlock).Text)
+                sendValuesKalaKhorde.CodePostiSender = Convert.ToString(TryCast(GridkalaKhorde.SelectedCells(12).Column.GetCellContent(TblkalaKhorde), TextBlock).Text)
             Catch ex As Exception
 
             End Try
@@ -368,7 +367,7 @@ Partial Public Class Barnameh_form
 
                         ' The grid is rebound to a fresh view of KalaKhordeSource only after every
                         ' field has been written, so the grid shows the edited row.
-                        dvKalaKhorde = CType(KalaKhordeSource.ToDataView, DataView)
+                        dvKalaKhorde = CType(dt_Sharayet.DefaultView, DataView)
                         GridkalaKhorde.ItemsSource = dvKalaKhorde
                 End Select
             End If

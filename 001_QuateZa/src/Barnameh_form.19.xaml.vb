@@ -188,8 +188,8 @@ Partial Public Class Barnameh_form
         End If
     End Function
     Private Sub btnDarjGirandeBarnameh_Click(sender As Object, e As RoutedEventArgs)
-        If code_yekta_kol_mbda <> "" And code_yekta_kol_mbda.Length = 10 Then
-            Dim dbo = db.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = code_yekta_kol_mbda)
+        If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
+            Dim dbo = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = code_melli_girande)
             Try
                 If dbo.DateOfBirth = "" Then
                     txttarikhshakhstahvilgirande.Background = Brushes.Orange
@@ -224,7 +224,7 @@ Partial Public Class Barnameh_form
             End Try
         End If
 
-        If code_yekta_kol_mbda <> "" And code_yekta_kol_mbda.Length = 11 Then
+        If code_melli_girande <> "" And code_melli_girande.Length = 11 Then
             Dim sd = PersianMessageBox_Mhclass.Show("این کد متعلق به یک فرد حقیقی است و نمیتواند طرف قرار داد باشد" & vbCrLf & "لطفا مشخصات را از کسانی که به عنوان راننده تعریف شده اند انتخاب کنید", "توجه", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
         End If
     End Sub

@@ -24,9 +24,9 @@ Partial Class Barnameh_form
     ''' A single entity context serves the window for its whole lifetime.
     ''' </summary>
     Private c32145e0f63a361e9f97eee7db71ef37c As New QuateZaEntities()
-    Dim c8a3a851bb898b3ed74893e00a411b782 = New DataTable
-    Dim c7d4b19af0be9535d455b4d2dd511ef68 = New DataTable
-    Dim c906ce93fd247eece5e4ebcf2270979a5 = New DataTable
+    Dim dt_Barnameh = New DataTable
+    Dim dt_Sharayet = New DataTable
+    Dim dt_Safar = New DataTable
     ''' <summary>
     ''' These Shared fields are common to every open instance of this window. Values set by one
     ''' instance are seen by the others.
@@ -305,7 +305,7 @@ Partial Class Barnameh_form
         txtKerayePaye_LostFocus(Nothing, Nothing)
     End Sub
     Private Sub Ch_AsarHaghSazmanKolKeraye_Click(sender As Object, e As RoutedEventArgs)
-        txtKerayeSazman_LostFocus()
+        Kerayepaye()
     End Sub
 
     Private Sub Ch_AsarBimeKolKeraye_Click(sender As Object, e As RoutedEventArgs)
@@ -313,12 +313,12 @@ Partial Class Barnameh_form
     End Sub
 
     ''' <summary>
-    ''' Like the code-tracking-fee toggle, this one also reruns txtKerayeSazman_LostFocus after
+    ''' Like the code-tracking-fee toggle, this one also reruns Kerayepaye after
     ''' jam(). The other toggles only call jam().
     ''' </summary>
     Private Sub Ch_AsarArzeshafzoodeKolKeraye_Click(sender As Object, e As RoutedEventArgs)
         jam()
-        txtKerayeSazman_LostFocus()
+        Kerayepaye()
     End Sub
 
     Private Sub Ch_AsarBargiriKolKeraye_Click(sender As Object, e As RoutedEventArgs)
@@ -335,7 +335,7 @@ Partial Class Barnameh_form
 
     Private Sub Ch_AsarHazineCodeRahgiriKolKeraye_Click(sender As Object, e As RoutedEventArgs)
         jam()
-        txtKerayeSazman_LostFocus()
+        Kerayepaye()
     End Sub
 
     Private Sub Ch_PishKeraye_Click(sender As Object, e As RoutedEventArgs)

@@ -13,7 +13,7 @@ Partial Public Class Barnameh_form
     ''' Every failed check clears statusbtnF5 before leaving, so the next save is not treated as a
     ''' save-and-print request.
     ''' </summary>
-    Private Async Sub btnSaveBarnameh_Click(sender As Object, e As RoutedEventArgs)
+    Private Async Sub btnDaryaftRahgiri_Click(sender As Object, e As RoutedEventArgs)
 
         ' An admin update is refused once a tracking code exists for this waybill.
         If CBool(AdminUpdate) And Not txtCodeRahgiriBarnameh.Text = "" Then
@@ -31,7 +31,7 @@ Partial Public Class Barnameh_form
             statusbtnF5 = ""
             Exit Sub
         End If
-        If dsHeader Is Nothing Or dsHeader.Tables.Count = 0 Then
+        If dt_Barnameh Is Nothing OrElse dt_Barnameh.Rows.Count = 0 Then
             Dim result = PersianMessageBox_Mhclass.Show(" شماره پلاک وسیله نقلیه راننده را وارد نکرده اید ", "", MsgMhButton.OK, MsgMhIcon.Warning)
             statusbtnF5 = ""
             Exit Sub
@@ -46,7 +46,7 @@ Partial Public Class Barnameh_form
             statusbtnF5 = ""
             Exit Sub
         End If
-        Dim vPishfarz = db_context.Pishfarz.FirstOrDefault
+        Dim vPishfarz = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault
         Dim a1 = vPishfarz.ElzamBeTaeidSender
         If a1 = True Then
             ' Accepts an optional +98 or 0, then 9 and nine more digits, e.g. 09121234567 or
@@ -74,14 +74,14 @@ Partial Public Class Barnameh_form
         Dim F As New Barnameh_Havale
         ' The first marker found in column 13 of the first header row sets tozihatkala1; a row
         ' with none of them gets 5.
-        If Trim(dsHeader.tabHeader(0)(13)).Contains("1234567890") Then
+        If Trim(dt_Barnameh.Rows(0)(13).ToString).Contains("1234567890") Then
             F.tozihatkala1 = 3
-        ElseIf Trim(dsHeader.tabHeader(0)(13)).Contains("2345678901") Then
+        ElseIf Trim(dt_Barnameh.Rows(0)(13).ToString).Contains("2345678901") Then
             F.tozihatkala1 = 2
-        ElseIf Trim(dsHeader.tabHeader(0)(13)).Contains("3456789012") Then
+        ElseIf Trim(dt_Barnameh.Rows(0)(13).ToString).Contains("3456789012") Then
             F.tozihatkala1 = 9
         Else
-            If Trim(dsHeader.tabHeader(0)(13)).Contains("https://library.example/") Then
+            If Trim(dt_Barnameh.Rows(0)(13).ToString).Contains("https://library.example/") Then
                 Dim result = PersianMessageBox_Mhclass.Show("این لینک مربوط به سایت دیگری هست ", "", MsgMhButton.OK, MsgMhIcon.Warning)
                 statusbtnF5 = ""
                 Exit Sub
@@ -124,7 +124,7 @@ Partial Public Class Barnameh_form
         ' Any parse or conversion failure here skips the insurance check and the save continues.
         Try
 
-            If Not MainWindow.tarikhgharardadbime = "" Or Not MainWindow.tarikhgharardadbime = "___/___/___" Then
+            If Not MainWindow.tarikhgharardadbime = "" And Not MainWindow.tarikhgharardadbime = "___/___/___" Then
                 Dim P = New PersianDateTime(Now)
                 ' Both dates become yyyyMMdd integers, e.g. 14030215 against a letter dated
                 ' 14030214 counts as expired.
@@ -140,7 +140,7 @@ Partial Public Class Barnameh_form
         Catch ex As Exception
 
         End Try
-        Dim pDate = New Prirevex.PersianDate(Now)
+        Dim pDate = New PersianDateTime(Now)
         ' Waybill number precedence: type 9 uses the document number, otherwise the Kootaj number
         ' if entered, otherwise the Persian year plus this form's number.
         If F.tozihatkala1 = 9 Then

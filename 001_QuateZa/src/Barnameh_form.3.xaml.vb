@@ -31,18 +31,18 @@ Partial Public Class Barnameh_form
 
     Protected Sub UpdateDB()
         Dim IDBarname_ As Integer = Convert.ToInt32(Me.Tag.ToString())
-        Dim ItemBarname = db.Barnameh.FirstOrDefault(Function(x) x.ID = IDBarname_)
+        Dim ItemBarname = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.FirstOrDefault(Function(x) x.ID = IDBarname_)
 
         Try
             ItemBarname.opend = True
-            db.SaveChanges()
+            c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
         Catch ex As Exception
 
         End Try
 
-        SabtNahai = ItemBarname.SabtNahai
+        nahaiShode = ItemBarname.SabtNahai
 
-        Dim ItemsPishfarz = db.Pishfarz.FirstOrDefault()
+        Dim ItemsPishfarz = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault()
 
         If AdminUpdate = True Or Code200 = True Then
             txtArzeshafzoodeBime.Tag = ItemBarname.DarsadArzeshafzoodeBime
@@ -51,8 +51,8 @@ Partial Public Class Barnameh_form
             txtArzeshafzoodeBime.Tag = ItemsPishfarz.DarsadMaliatBarArzeshAfzoode
             txtMaliatKomisiomKham.Tag = ItemsPishfarz.DarsadMaliatBarArzeshAfzoode
         End If
-        txtArzeshafzoodeBime.Text = ItemsPishfarz.DarsadMaliatBarArzeshAfzoode
-        txtMaliatKomisiomKham.Text = ItemsPishfarz.DarsadKomisionAzKerayePaye
+        txtArzeshafzoodeBime.Text = ItemBarname.ArzeshafzoodeBime
+        txtMaliatKomisiomKham.Text = ItemBarname.MaliatKomisiomKham
         txtDarsadKomisiomKham.Text = ItemsPishfarz.DarsadKomisionAzKerayePaye
 
         Try
@@ -68,9 +68,9 @@ Partial Public Class Barnameh_form
             txtTarikhSodoor.Text = ItemBarname.TarikhSodoor
             txtsaat.Text = ItemBarname.saat
             Dim PakiItems As Object = Nothing
-            PakiItems = db.BarnameMasrafi.Where(Function(x) x.Vaziat = True).Select(Function(x) x).FirstOrDefault
-            txtSerialBarnamehR.Text = SplitSerial(PakiItems.SerialBarnameh).Item1
-            txtSerialBarnamehL.Text = SplitSerial(PakiItems.SerialBarnameh).Item2
+            PakiItems = c32145e0f63a361e9f97eee7db71ef37c.BarnameMasrafi.Where(Function(x) x.Vaziat = True).Select(Function(x) x).FirstOrDefault
+            txtSerialBarnamehR.Text = SplitSerial(PakiItems.Serial).Item1
+            txtSerialBarnamehL.Text = SplitSerial(PakiItems.Serial).Item2
 
             Try
                 txtelambar_sh.Tag = ItemBarname.elambar_sh
@@ -184,7 +184,7 @@ Partial Public Class Barnameh_form
         txtSooratHesabBedehiHavale.Text = ItemBarname.SooratHesabBedehiHavale
         Dim CompanyInfoItem As CompanyInf = Nothing
         Try
-            CompanyInfoItem = db.CompanyInf.Select(Function(x) x).FirstOrDefault
+            CompanyInfoItem = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(x) x).FirstOrDefault
             txtelambar_sh.Text = ItemBarname.elambar_sh
             If Not CompanyInfoItem.nobatdehi_elambar = "" And Not IsNothing(CompanyInfoItem.nobatdehi_elambar) Then
                 btnchooseelambar.IsEnabled = True
@@ -215,7 +215,7 @@ Partial Public Class Barnameh_form
 
         Try
 
-            Driver1 = db.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver1).FirstOrDefault
+            Driver1 = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver1).FirstOrDefault
             Try
                 txtdriverbank1.Text = Driver1.BankName
             Catch
@@ -232,7 +232,7 @@ Partial Public Class Barnameh_form
         Dim Driver2 As Driver
 
         Try
-            Driver2 = db.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver2).FirstOrDefault
+            Driver2 = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver2).FirstOrDefault
             Try
                 txtdriverbank2.Text = Driver2.BankName
             Catch
@@ -248,7 +248,7 @@ Partial Public Class Barnameh_form
 
         Dim Navgan As Navgan
         Try
-            Navgan = db.Navgan.Where(Function(x) x.Id = ItemBarname.IDNavgan).FirstOrDefault
+            Navgan = c32145e0f63a361e9f97eee7db71ef37c.Navgan.Where(Function(x) x.Id = ItemBarname.IDNavgan).FirstOrDefault
             If Not IsNothing(Navgan) Then
                 If Trim(Navgan.TozihatEnzebati) <> "" Then
                     Dim a = PersianMessageBox_Mhclass.Show(Navgan.TozihatEnzebati, "هشدار", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
@@ -279,7 +279,10 @@ Partial Public Class Barnameh_form
         txtTelSabetDriver2.Text = ItemBarname.TelSabetDriver2
         txtMobileDriver2.Text = ItemBarname.MobileDriver2
         txtCodeMelliDriver2.Text = ItemBarname.CodeMelliDriver2
-        txtdrivershaba2.Text = ItemBarname.ShabaBankiDrv1
+        Try
+            txtdrivershaba2.Text = Driver2.ShabaBanki
+        Catch
+        End Try
 
         Try
             btnAddNavgan.Tag = ItemBarname.IDNavgan
@@ -618,9 +621,9 @@ Partial Public Class Barnameh_form
         End If
         If ItemBarname.SherkatVasile = True Then
             lblmakhsoossherkat.Visibility = Windows.Visibility.Visible
-            ISSHerkati = True
+            sherkatVasileFlag = True
         Else
-            ISSHerkati = False
+            sherkatVasileFlag = False
             lblmakhsoossherkat.Visibility = Windows.Visibility.Hidden
 
         End If
@@ -631,7 +634,7 @@ Partial Public Class Barnameh_form
                 Ch_KolKerayeBaKomision.IsChecked = ItemBarname.kolkerayebakomision
 
                 If ItemBarname.kolkerayebakomision = True Then
-                    Sabtkomisiongerdy()
+                    calc_kol_keraye_ba_komision()
                 End If
             End If
         Catch
@@ -642,19 +645,38 @@ Partial Public Class Barnameh_form
 
         End If
 
-        Gridkala.ItemsSource = db.Barnameh_Kala.Where(Function(x) x.ParentID = IDBarname_).Select(Function(x) x).ToList()
+        ' The stored lines go into the form's tables in the column order SaveToDB reads them back.
+        For Each k In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.Where(Function(x) x.ParentID = IDBarname_).ToList()
+            dt_Barnameh.Rows.Add(k.ID, k.KalaAsli, k.CodeKala, k.KalaFari, k.Vazn, k.Nahai, k.NameBasteBandi, k.CodeBasteBandi, k.TedadBaste,
+                k.ArzeshKala, k.MablaghBime, k.RadifBarbari, k.RadifSefareshKarkhane, k.Tozihat, k.IranCode, k.MeghdareTabieiLitr,
+                k.VaznMakhsoos, k.ShomareHavaleKarkhane, k.RadifSefaresh, k.ShomareBaskool, k.TarikhBaskool, k.Vazn2, k.namesefaresh,
+                k.shakhssefaresh, k.shomarefoolad, k.SahebOnlineName, k.ShomareDastoorPooyesh, k.ShomareHavalePooyesh, k.ContainerNumber,
+                k.HSCode, k.ContainerCount, k.GrossWeight, k.ContainerType, k.ContainerID)
+        Next
+        Gridkala.ItemsSource = dt_Barnameh.DefaultView
         If copystatus = False Then
-            GridkalaKhorde.ItemsSource = db.Barnameh_kala_khorde_DB.Where(Function(x) x.idbarnameh = IDBarname_).Select(Function(x) x).ToList()
+            For Each k In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.Where(Function(x) x.idbarnameh = IDBarname_).ToList()
+                dt_Sharayet.Rows.Add(k.id, k.NameKala, k.CodeSazman, k.CodeLojestic, k.Vazn, k.ArzeshKala, k.TedadBaste, k.NameSender,
+                    k.FamilySender, k.CityMabdaSender, k.CodePostiSender, k.CodeMelliSender, k.AddressSender, k.NameGirande, k.FamilyGirande,
+                    k.CityGirandeMaghsad, k.CodePostiGirande, k.CodeMelliGirande, k.AddressGirande, k.CodeSazmaniCityMabdaSender,
+                    k.CodeSazmaniCityMaghsadGirande)
+            Next
+            GridkalaKhorde.ItemsSource = dt_Sharayet.DefaultView
         End If
 
         JamKala()
-        GridGirande.ItemsSource = db.Barnameh_Girande.Where(Function(x) x.ParentID = IDBarname_).Select(Function(x) x).ToList()
+        ' A receiver belongs to the bill through BarnamehID and to its goods line through ParentID.
+        For Each g In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.Where(Function(x) x.BarnamehID = IDBarname_).ToList()
+            dt_Safar.Rows.Add(g.ParentID, g.Name, g.Family, g.City, g.CodeCity, g.CityFari, g.Address, g.CodePosti, g.CodeMelli, g.Tel,
+                g.Mobile, g.CodeAnbar, g.SazmanName, g.SazmanFamily, g.SazmanAddress, g.email)
+        Next
+        GridGirande.ItemsSource = dt_Safar.DefaultView
         GirandeNahai()
 
         If copystatus = True Then
             Dim Email As String = ""
 
-            Dim ItemS = db.ReceiverSend.FirstOrDefault(Function(x) x.ID = ItemBarname.IDSender)
+            Dim ItemS = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.ID = ItemBarname.IDSender)
             Try
 
                 Email = ItemS.email
@@ -709,7 +731,7 @@ Partial Public Class Barnameh_form
 
             Try
                 If ItemBarname.CodeMelliDriver1 <> "" Then
-                    Dim dd = db.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver1)
+                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver1)
                     If dd.Enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.Enzebati) Then
                         s &= vbNewLine & dd.Enzebati.ToString
 
@@ -720,7 +742,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.CodeMelliDriver2 <> "" Then
-                    Dim dd = db.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver2)
+                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver2)
                     If dd.Enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.Enzebati) Then
                         s &= vbNewLine & dd.Enzebati.ToString
 
@@ -731,7 +753,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.HooshmandVasile <> "" Then
-                    Dim dd = db.Navgan.FirstOrDefault(Function(x) x.CartHooshmand = ItemBarname.HooshmandVasile)
+                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Navgan.FirstOrDefault(Function(x) x.CartHooshmand = ItemBarname.HooshmandVasile)
                     If dd.TozihatEnzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.TozihatEnzebati) Then
                         s &= vbNewLine & dd.TozihatEnzebati.ToString
 
@@ -742,7 +764,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.CodeMelliSend <> "" Then
-                    Dim dd = db.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = ItemBarname.CodeMelliSend)
+                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = ItemBarname.CodeMelliSend)
                     If dd.enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.enzebati) Then
                         s &= vbNewLine & dd.enzebati.ToString
 
@@ -752,8 +774,8 @@ Partial Public Class Barnameh_form
 
             End Try
             Try
-                If Me.CodeMelliGirande <> "" Then
-                    Dim dd = db.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = Me.CodeMelliGirande)
+                If Me.code_melli_girande <> "" Then
+                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = Me.code_melli_girande)
                     If dd.enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.enzebati) Then
                         s &= vbNewLine & dd.enzebati.ToString
 
@@ -764,7 +786,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.IDSahamdarBarnameh <> "" Then
-                    Dim ssl = db.ReceiverSend.Where(Function(x) x.ID = CInt(ItemBarname.IDSahamdarBarnameh)).Select(Function(x) x).FirstOrDefault
+                    Dim ssl = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.Where(Function(x) x.ID = CInt(ItemBarname.IDSahamdarBarnameh)).Select(Function(x) x).FirstOrDefault
 
                     Dim dd = ssl
 
@@ -783,7 +805,7 @@ Partial Public Class Barnameh_form
         End If
 
         Try
-            Dim vas As CompanyInf = db.CompanyInf.Select(Function(x) x).FirstOrDefault
+            Dim vas As CompanyInf = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(x) x).FirstOrDefault
             If vas.Pishok = False Or IsNothing(vas.Pishok) = True Then
                 txtPishKeraye.Text = "0000"
                 txtPishKeraye.IsReadOnly = True

@@ -14,7 +14,7 @@ Partial Public Class Barnameh_form
 
     Private Sub Barnameh_form_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
-        If MainWindow.StateExportImport = "StateExportImport" Then Return
+        If MainWindow.StateExportImport = Resource1.mode_Import Then Return
 
         If daloagFaal = True Then Return
 
@@ -25,10 +25,10 @@ Partial Public Class Barnameh_form
 
                 Dim vv = Convert.ToInt32(Tag.ToString())
 
-                Dim mydataC = (From c In hnevDbEntitesNan.Barnameh Where c.ID = vv).FirstOrDefault
+                Dim mydataC = (From c In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where c.ID = vv).FirstOrDefault
                 mydataC.opend = False
 
-                Dim ctt = hnevDbEntitesNan.SaveChanges
+                Dim ctt = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
             Catch ex As Exception
             End Try
         Else

@@ -113,7 +113,7 @@ Partial Public Class Barnameh_form
     End Sub
 
     Private Sub btnAddDriver1_Click(sender As Object, e As RoutedEventArgs)
-        ce669495f140186a5be1946a22cc804e2(False)
+        AddDriver1(False)
     End Sub
 
     Private Sub btnSearchDriver1_Click(sender As Object, e As RoutedEventArgs)
@@ -133,7 +133,7 @@ Partial Public Class Barnameh_form
     End Sub
 
     Private Sub btnAddDriver2_Click(sender As Object, e As RoutedEventArgs)
-        c4d7207e8b61102a64f025c29415d5102(False)
+        SearchDriver2(False)
     End Sub
 
     Private Sub btnSearchDriver2_Click(sender As Object, e As RoutedEventArgs)
@@ -150,7 +150,7 @@ Partial Public Class Barnameh_form
     End Sub
 
     Private Sub btnAddNavgan_Click(sender As Object, e As RoutedEventArgs)
-        c5dc6001f5054fa92f721175cfaeae030(False)
+        btnInsert_navgan_Click_update(False)
     End Sub
 
     Private Sub btnSearchNavgan_Click(sender As Object, e As RoutedEventArgs)
@@ -269,7 +269,7 @@ Partial Public Class Barnameh_form
             End Try
 
             ' Called only after every sender field has been filled, and before the city check.
-            c401a415c3d12e3b9cad1f922de576d93()
+            Add_hazine_thira()
             ' Only the first CompanyInf row is used. If the table is empty, Company_info is
             ' Nothing and the next line throws into the outer Catch. Both the city warning and the
             ' enzebati warning are then skipped.

@@ -6,7 +6,7 @@ Partial Public Class Barnameh_form
     Inherits Window
 
     ''' <summary>
-    ''' Opens the add-goods dialog and, when it returns data, appends one line to MADAKhal and links
+    ''' Opens the add-goods dialog and, when it returns data, appends one line to dt_Barnameh and links
     ''' copies of the first line's receivers to it. The recalculation calls at the end run whenever
     ''' the dialog returns data, even if StatusAdd was False and no row was added.
     ''' </summary>
@@ -74,15 +74,15 @@ Partial Public Class Barnameh_form
             ' Only StatusAdd = True builds a new line. Otherwise the method goes straight to the
             ' refreshes further down.
             If Barnameh_KalaAdd.StatusAdd = True Then
-                r = MADAKhal.NewRow
+                r = dt_Barnameh.NewRow
                 ' The new ID is the last row's ID plus one, not the largest ID in the table. For
                 ' example, rows with IDs 3 and 7 in that order give 8. Later lines link to this
                 ' line's receivers through rowno.
-                If Convert.ToUInt32(MADAKhal.Rows.Count) = 0 Then
+                If Convert.ToUInt32(dt_Barnameh.Rows.Count) = 0 Then
                     r("ID") = 1
-                    rowno = 0
+                    rowno = 1
                 Else
-                    rowno = Convert.ToUInt32(MADAKhal.Rows(MADAKhal.Rows.Count - 1).Item("ID") + 1)
+                    rowno = Convert.ToUInt32(dt_Barnameh.Rows(dt_Barnameh.Rows.Count - 1).Item("ID") + 1)
                     r("ID") = rowno
                 End If
                 ' Each column is assigned in its own Try, so the error message can name the field
@@ -115,13 +115,13 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    r("Nahai") = Nahai
+                    r("Nahaei") = Nahai
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("درج فیلد نام کالای نهایی با شکلک مشکل دارد", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    r("bastebandi") = bastebandi
+                    r("NameBasteBandi") = bastebandi
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("درج فیلد نام بسته بندی با شکلک مشکل دارد", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
@@ -139,7 +139,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    r("Arzesh") = Arzesh.Replace(",", "").ToString
+                    r("ArzeshKala") = Arzesh.Replace(",", "").ToString
                 Catch ex As Exception
                     ' For Arzesh only, the raw exception text is shown before the Persian message.
                     Dim exMessage = ex.Message
@@ -154,7 +154,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    r("RadifBari") = RadifBari
+                    r("radifBarbari") = RadifBari
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("درج فیلد شماره ردیف بار با شکلک مشکل دارد", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
@@ -196,7 +196,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    r("RadifSefaresh2") = RadifSefaresh2
+                    r("RadifSefareshKarkhane") = RadifSefaresh2
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("درج فیلد ردیف سفارش2 با شکلک مشکل دارد", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
@@ -226,7 +226,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    r("shakhssefaresh") = shakhssefaresh
+                    r("ShakhsemoezanSefaresh") = shakhssefaresh
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("درج فیلد نام شخص سفارش با شکلک مشکل دارد", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
@@ -287,73 +287,73 @@ Partial Public Class Barnameh_form
                 End Try
                 ' The row joins the table only after every column has been set. This is also the
                 ' point where the grid and the later lookups can see it.
-                MADAKhal.Rows.Add(r)
+                dt_Barnameh.Rows.Add(r)
                 ' When namesefaresh is given, the first receiver row's columns 1 to 15 are copied,
                 ' and column 0 links the copy to the new line. The copy needs at least 16 columns
-                ' in GirandeTable.
+                ' in dt_Safar.
                 If namesefaresh <> "" Then
-                    girandeRow = GirandeTable.NewRow
+                    girandeRow = dt_Safar.NewRow
                     girandeRow(0) = rowno
-                    ' If GirandeTable has no rows or too few columns, the exception is swallowed
+                    ' If dt_Safar has no rows or too few columns, the exception is swallowed
                     ' and no receiver is copied in this step. A failure partway through also
                     ' leaves girandeRow unadded.
                     Try
-                        girandeRow(1) = GirandeTable.Rows(0)(1)
-                        girandeRow(2) = GirandeTable.Rows(0)(2)
-                        girandeRow(3) = GirandeTable.Rows(0)(3)
-                        girandeRow(4) = GirandeTable.Rows(0)(4)
-                        girandeRow(5) = GirandeTable.Rows(0)(5)
-                        girandeRow(6) = GirandeTable.Rows(0)(6)
-                        girandeRow(7) = GirandeTable.Rows(0)(7)
-                        girandeRow(8) = GirandeTable.Rows(0)(8)
-                        girandeRow(9) = GirandeTable.Rows(0)(9)
-                        girandeRow(10) = GirandeTable.Rows(0)(10)
-                        girandeRow(11) = GirandeTable.Rows(0)(11)
-                        girandeRow(12) = GirandeTable.Rows(0)(12)
-                        girandeRow(13) = GirandeTable.Rows(0)(13)
-                        girandeRow(14) = GirandeTable.Rows(0)(14)
-                        girandeRow(15) = GirandeTable.Rows(0)(15)
-                        GirandeTable.Rows.Add(girandeRow)
+                        girandeRow(1) = dt_Safar.Rows(0)(1)
+                        girandeRow(2) = dt_Safar.Rows(0)(2)
+                        girandeRow(3) = dt_Safar.Rows(0)(3)
+                        girandeRow(4) = dt_Safar.Rows(0)(4)
+                        girandeRow(5) = dt_Safar.Rows(0)(5)
+                        girandeRow(6) = dt_Safar.Rows(0)(6)
+                        girandeRow(7) = dt_Safar.Rows(0)(7)
+                        girandeRow(8) = dt_Safar.Rows(0)(8)
+                        girandeRow(9) = dt_Safar.Rows(0)(9)
+                        girandeRow(10) = dt_Safar.Rows(0)(10)
+                        girandeRow(11) = dt_Safar.Rows(0)(11)
+                        girandeRow(12) = dt_Safar.Rows(0)(12)
+                        girandeRow(13) = dt_Safar.Rows(0)(13)
+                        girandeRow(14) = dt_Safar.Rows(0)(14)
+                        girandeRow(15) = dt_Safar.Rows(0)(15)
+                        dt_Safar.Rows.Add(girandeRow)
                     Catch ex As Exception
                     End Try
                 End If
                 ' The grid is rebound to the default view so that it shows the new row.
-                dv = MADAKhal.DefaultView
+                dv = dt_Barnameh.DefaultView
                 Gridkala.ItemsSource = dv
-                If Convert.ToUInt32(MADAKhal.Rows.Count) >= 1 Then
+                If Convert.ToUInt32(dt_Barnameh.Rows.Count) >= 1 Then
                     ' Receivers are matched against the first goods line's ID in column 0, so the
                     ' first line's receivers act as the template for every later line.
-                    firstId = MADAKhal.Rows(0)(0)
+                    firstId = dt_Barnameh.Rows(0)(0)
                     idx = 0
                     ' The upper bound of a VB For loop is evaluated once, before the first pass.
                     ' Receiver rows added inside the loop are therefore never visited, and the
                     ' loop cannot feed on its own copies.
-                    For kalano = 0 To GirandeTable.Rows.Count - 1
-                        If Convert.ToUInt32(GirandeTable.Rows.Count) >= 1 Then
+                    For kalano = 0 To dt_Safar.Rows.Count - 1
+                        If Convert.ToUInt32(dt_Safar.Rows.Count) >= 1 Then
                             ' idx moves in step with kalano, starting at 0, and indexes the same
                             ' row.
-                            If GirandeTable.Rows(idx)(0) = firstId Then
-                                newGirande = GirandeTable.NewRow
+                            If dt_Safar.Rows(idx)(0) = firstId Then
+                                newGirande = dt_Safar.NewRow
                                 ' Every matching receiver gets a copy whose column 0 is set to
                                 ' rowno, which links it to the new line. Columns 1 to 15 are
                                 ' copied as they are.
                                 newGirande(0) = rowno
-                                newGirande(1) = GirandeTable.Rows(idx)(1)
-                                newGirande(2) = GirandeTable.Rows(idx)(2)
-                                newGirande(3) = GirandeTable.Rows(idx)(3)
-                                newGirande(4) = GirandeTable.Rows(idx)(4)
-                                newGirande(5) = GirandeTable.Rows(idx)(5)
-                                newGirande(6) = GirandeTable.Rows(idx)(6)
-                                newGirande(7) = GirandeTable.Rows(idx)(7)
-                                newGirande(8) = GirandeTable.Rows(idx)(8)
-                                newGirande(9) = GirandeTable.Rows(idx)(9)
-                                newGirande(10) = GirandeTable.Rows(idx)(10)
-                                newGirande(11) = GirandeTable.Rows(idx)(11)
-                                newGirande(12) = GirandeTable.Rows(idx)(12)
-                                newGirande(13) = GirandeTable.Rows(idx)(13)
-                                newGirande(14) = GirandeTable.Rows(idx)(14)
-                                newGirande(15) = GirandeTable.Rows(idx)(15)
-                                GirandeTable.Rows.Add(newGirande)
+                                newGirande(1) = dt_Safar.Rows(idx)(1)
+                                newGirande(2) = dt_Safar.Rows(idx)(2)
+                                newGirande(3) = dt_Safar.Rows(idx)(3)
+                                newGirande(4) = dt_Safar.Rows(idx)(4)
+                                newGirande(5) = dt_Safar.Rows(idx)(5)
+                                newGirande(6) = dt_Safar.Rows(idx)(6)
+                                newGirande(7) = dt_Safar.Rows(idx)(7)
+                                newGirande(8) = dt_Safar.Rows(idx)(8)
+                                newGirande(9) = dt_Safar.Rows(idx)(9)
+                                newGirande(10) = dt_Safar.Rows(idx)(10)
+                                newGirande(11) = dt_Safar.Rows(idx)(11)
+                                newGirande(12) = dt_Safar.Rows(idx)(12)
+                                newGirande(13) = dt_Safar.Rows(idx)(13)
+                                newGirande(14) = dt_Safar.Rows(idx)(14)
+                                newGirande(15) = dt_Safar.Rows(idx)(15)
+                                dt_Safar.Rows.Add(newGirande)
                             End If
                         End If
                         idx += 1
@@ -366,7 +366,7 @@ Partial Public Class Barnameh_form
             ' Exactly one line means that the first line has just been added. Only then is the
             ' receiver entry handler triggered, so the receivers entered there become the template
             ' that later lines copy.
-            If Convert.ToUInt32(MADAKhal.Rows.Count) = 1 Then
+            If Convert.ToUInt32(dt_Barnameh.Rows.Count) = 1 Then
                 btnDarjGirande_Click(sender, e)
             End If
             ' JamKala and GirandeNahai run last so that they see the new line and any receiver

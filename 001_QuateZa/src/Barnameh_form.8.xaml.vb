@@ -299,7 +299,7 @@ Partial Public Class Barnameh_form
                 Dim NameBasteBandi = Barnameh_KalaAdd.sendValues.bastebandi
                 Dim CodeBasteBandi = Barnameh_KalaAdd.sendValues.CodeBasteBandi
                 Dim TedadBaste = Barnameh_KalaAdd.sendValues.TedadBaste
-                ' Arzesh and RadifBari map to the AarzeshKala and radifBarbari columns below.
+                ' Arzesh and RadifBari map to the ArzeshKala and radifBarbari columns below.
                 Dim ArzeshKala = Barnameh_KalaAdd.sendValues.Arzesh
                 Dim Mablaghbime = Barnameh_KalaAdd.sendValues.Mablaghbime
                 Dim RadifBarbari = Barnameh_KalaAdd.sendValues.RadifBari
@@ -335,7 +335,7 @@ Partial Public Class Barnameh_form
                 ' Writes go one column at a time and stop at the first failure with Exit Sub.
                 ' Columns already written keep their new values, and the reload and recalculation
                 ' at the end are skipped. The column names must match the DataTable exactly as
-                ' spelled here, for example AarzeshKala and ShakhsemoezanSefaresh. An unknown name
+                ' spelled here, for example ArzeshKala and ShakhsemoezanSefaresh. An unknown name
                 ' throws and ends the update at that column.
                 Try
                     selectedItm.Row("KalaAsli") = CStr(KalaAsli)
@@ -392,7 +392,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 Try
-                    selectedItm.Row("AarzeshKala") = CStr(ArzeshKala.Replace(",", "").ToString)
+                    selectedItm.Row("ArzeshKala") = CStr(ArzeshKala.Replace(",", "").ToString)
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("اشکال در بروزرسانی محتویات ارزش کالا", "عملیات به دلیل اشکال بعدی متوقف شد.", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
@@ -556,7 +556,7 @@ Partial Public Class Barnameh_form
                     Exit Sub
                 End Try
                 '========================================================================================================================
-                Dim v1 As DataView = SanadImportDetailEntity.SelectDetailBySanadId()
+                Dim v1 As DataView = dt_Barnameh.DefaultView
                 Gridkala.ItemsSource = v1
 
                 ' The freight handler is called directly. It receives this button's sender and

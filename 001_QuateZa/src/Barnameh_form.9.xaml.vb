@@ -34,7 +34,7 @@ Partial Public Class Barnameh_form
 
             ' The ID is read from the row's first selected cell before the row is deleted, so the
             ' linked order rows are found while the cell still exists.
-            x = dtbSefaresh.Select("ID='" & Convert.ToString((TryCast(Gridkala.SelectedCells(0).Column.GetCellContent(row), System.Windows.Controls.TextBlock)).Text) & "'")
+            x = dt_Safar.Select("ClientID='" & Convert.ToString((TryCast(Gridkala.SelectedCells(0).Column.GetCellContent(row), System.Windows.Controls.TextBlock)).Text) & "'")
 
             For Each r As Object In x
                 r.Delete()
@@ -63,7 +63,7 @@ Partial Public Class Barnameh_form
         Dim vaznjam As Long
 
         ' With no rows left, the labels are blanked and jam is not called.
-        If dtbBarnameh.DefaultView.Count = 0 Then
+        If dt_Barnameh.DefaultView.Count = 0 Then
             lblKolVazn.Content = " "
             lblKolArzesh.Content = " "
             lblKolBime.Content = " "
@@ -74,15 +74,15 @@ Partial Public Class Barnameh_form
         ' Each total has its own Try, so one failing total does not stop the others.
         Try
             'محاسبه جمع وزن محاسبه شده در برنامه
-            For Each dr As DataRowView In dtbBarnameh.DefaultView
+            For Each dr As DataRowView In dt_Barnameh.DefaultView
                 Dim a
                 Try
-                    a = Long.Parse(dr("vaznFaktor"))
+                    a = Long.Parse(dr("Vazn2"))
                 Catch ex As Exception
-                    a = GeneralFunctions.MyParseInt16(dr("vaznFaktor"))
+                    a = GeneralFunctions.MyParseInt16(dr("Vazn2"))
                 End Try
 
-                ' A zero vaznFaktor falls back to Vazn, so vaznFaktor 0 and Vazn 120 add 120.
+                ' A zero Vazn2 falls back to Vazn, so Vazn2 0 and Vazn 120 add 120.
                 vaznKala = If(a = 0, GeneralFunctions.MyParseInt16(dr("Vazn")), a)
                 vaznjam += vaznKala
             Next
@@ -93,19 +93,19 @@ Partial Public Class Barnameh_form
         End Try
         Try
             'محاسبه جمع ارزش کالای محاسبه شده در برنامه
-            Dim jamArzesh As Long = dtbBarnameh.DefaultView.Item(0).Row.Item("ArzeshKala")
+            Dim jamArzesh As Long = dt_Barnameh.Compute("Sum(ArzeshKala)", "")
             lblKolArzesh.Content = jamArzesh.ToString
         Catch ex As Exception
 
         End Try
         Try
             'محاسبه جمع بیمه کالای محاسبه شده در برنامه
-            Dim jamBime As Long = dtbBarnameh.DefaultView.Item(0).Row.Item("Mablagh_Bime")
+            Dim jamBime As Long = dt_Barnameh.Compute("Sum(Mablaghbime)", "")
             lblKolBime.Content = jamBime.ToString
 
             Dim tarifmohasebebime As TarifBime
             ' Only the first tariff with Vaziat = True is used.
-            tarifmohasebebime = Context.TarifBime.Where(Function(s) s.Vaziat = True).FirstOrDefault
+            tarifmohasebebime = c32145e0f63a361e9f97eee7db71ef37c.TarifBime.Where(Function(s) s.Vaziat = True).FirstOrDefault
             If tarifmohasebebime.Mohasebe_DarsadKeraye Then ' مبنای محاسبه بیمه در مقادیر بسته بندی شده
                 Dim bimematn As Decimal = Decimal.Parse(tarifmohasebebime.DarsadKeraye, CultureInfo.InvariantCulture)
                 ' DarsadKeraye is a percentage of the base fare, so 2 and 500000 give 10000.
@@ -113,8 +113,8 @@ Partial Public Class Barnameh_form
                 Try
                     ' The amount is written back to the first row and the grid is rebound to show
                     ' it.
-                    dtbBarnameh.DefaultView(0)("Mablagh_Bime") = CLng(txtMablaghBime.Text)
-                    Gridkala.ItemsSource = dtbBarnameh.DefaultView
+                    dt_Barnameh.DefaultView(0)("Mablaghbime") = CLng(txtMablaghBime.Text)
+                    Gridkala.ItemsSource = dt_Barnameh.DefaultView
 
                 Catch ex As Exception
 
@@ -132,7 +132,7 @@ Partial Public Class Barnameh_form
 
         End Try
         ' The count is taken after the deletion.
-        lblKolRecord.Content = dtbBarnameh.DefaultView.Count.ToString
+        lblKolRecord.Content = dt_Barnameh.DefaultView.Count.ToString
 
 
         Call jam()

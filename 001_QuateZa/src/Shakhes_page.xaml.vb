@@ -9,15 +9,14 @@ Partial Public Class Barnameh_form
     Inherits Window
 
     ''' <summary>
-    ''' Declared As Object, so AddNewRow_k, Rows, Item and DefaultView are all bound late. A
+    ''' Declared As Object, so Rows, Item and DefaultView are all bound late. A
     ''' misspelled member fails only at run time, when this handler runs.
     ''' </summary>
     Private dtKalaKhorde As Object
-    Friend WithEvents GridkalaKhorde As DataGrid
 
     ''' <summary>
     ''' Runs the consignment dialog and, if it reports filled data with an add request, appends one
-    ''' numbered row to dtKalaKhorde and rebinds the grid to it.
+    ''' numbered row to dt_Sharayet and rebinds the grid to it.
     ''' </summary>
     Private Sub btnDarjKalaKhordr_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
 
@@ -55,11 +54,11 @@ Partial Public Class Barnameh_form
             If Barnameh_kala_khorde.StatusAdd Then
                 ' Rows.Add is called only after every field has been stored. Any failed field
                 ' exits before it, so a partly filled row never reaches Rows.
-                Dim newRow As Object = dtKalaKhorde.AddNewRow_k
+                Dim newRow As Object = dt_Sharayet.NewRow
                 Dim newId As Integer
                 Dim DT As DataView
                 ' On an empty table the first row gets id 1.
-                If CUInt(dtKalaKhorde.Rows.Count) = 0 Then
+                If CUInt(dt_Sharayet.Rows.Count) = 0 Then
                     newRow("id") = 1
                     newId = 0
                 Else
@@ -67,7 +66,7 @@ Partial Public Class Barnameh_form
                     ' follows the last row in Rows, not the largest id, so the order of Rows
                     ' decides the numbering. CUInt throws OverflowException if the sum is
                     ' negative.
-                    newId = CUInt((dtKalaKhorde.Rows(dtKalaKhorde.Rows.Count - 1).Item("id") + 1))
+                    newId = CUInt((dt_Sharayet.Rows(dt_Sharayet.Rows.Count - 1).Item("id") + 1))
                     newRow("id") = newId
                 End If
 
@@ -76,129 +75,129 @@ Partial Public Class Barnameh_form
                 ' throws here. The first failure shows its message and exits, and no later field
                 ' is tried.
                 Try
-                    newRow("مدرک شناسایی") = CodeSazman
+                    newRow("CodeSazmankhorde") = CodeSazman
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن کالا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("نوع کالا") = NameKala
+                    newRow("NameKala") = NameKala
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن نوع کالا در سامانه رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کد کالا") = CodeLojestic
+                    newRow("CodeLojestic") = CodeLojestic
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کد کالا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("وزن(kg)") = Vazn
+                    newRow("Vazn") = Vazn
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن وزن کالا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("تعداد بسته") = TedadBaste
+                    newRow("TedadBaste") = TedadBaste
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن تعداد بسته کالا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("قیمت کالا") = ArzeshKala
+                    newRow("ArzeshKala") = ArzeshKala
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن بهای کالا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("نام پست کننده") = NameSender
+                    newRow("NameSender") = NameSender
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن نام پست کننده در سامانه رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("نام خانوادگی پستگذار") = FamilySender
+                    newRow("FamilySender") = FamilySender
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن در سامانه رخ داده استنام خانوادگی پستگذار", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کدملی پستگذار") = CodeMelliSender
+                    newRow("CodeMelliSender") = CodeMelliSender
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کدملی پستگذار در سامانه رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("شهر مبدا") = CityMabdaSender
+                    newRow("CityMabdaSender") = CityMabdaSender
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن شهر مبدا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کدپستی مبدا") = CodePostiSender
+                    newRow("CodePostiSender") = CodePostiSender
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کدپستی مبدا رخ داده استeeesssssssss", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("آدرس مبدا") = AddressSender
+                    newRow("AddressSender") = AddressSender
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن آدرس مبدا رخ داده است0", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کد سازمانی شهر مبدا") = CodeSazmaniCityMabdaSender
+                    newRow("CodeSazmaniCityMabdaSender") = CodeSazmaniCityMabdaSender
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن کد سازمانی شهرمبدا رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("نام خریدار") = NameGirande
+                    newRow("NameGirande") = NameGirande
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن نام خریدار رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("نام خانوادگی گیرنده") = FamilyGirande
+                    newRow("FamilyGirande") = FamilyGirande
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("مشکلی در افزودن نام خانوادکی گیرنده رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کدملی خریدار") = CodeMelliGirande
+                    newRow("CodeMelliGirande") = CodeMelliGirande
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کدملی خریدار رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("شهر مقصد") = CityGirandeMaghsad
+                    newRow("CityGirandeMaghsad") = CityGirandeMaghsad
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کدپستی مقصد رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کدپستی مقصد") = CodePostiGirande
+                    newRow("CodePostiGirande") = CodePostiGirande
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کدپستی گیرنده در سامانه رخ داده استd", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("آدرس مقصد") = AddressGirande
+                    newRow("AddressGirande") = AddressGirande
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن آدرس مقصد رخ داده استr", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
                 Try
-                    newRow("کد سازمانی شهر مقصد گیرنده") = CodeSazmaniCityMaghsadGirande
+                    newRow("CodeSazmaniCityMaghsadGirande") = CodeSazmaniCityMaghsadGirande
                 Catch ex As Exception
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("مشکلی در افزودن کد سازمانی شهر مقصد رخ داده است", "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     Exit Sub
                 End Try
 
                 ' The row joins the table only here, after all columns were stored without error.
-                dtKalaKhorde.Rows.Add(newRow)
-                DT = dtKalaKhorde.DefaultView
+                dt_Sharayet.Rows.Add(newRow)
+                DT = dt_Sharayet.DefaultView
                 ' Setting ItemsSource to the table's DefaultView again is what makes the grid show
                 ' the new row.
                 GridkalaKhorde.ItemsSource = DT

@@ -21,7 +21,7 @@ Partial Public Class Barnameh_form
         Public Shared Family As String
         Public Shared City As String
         Public Shared CodeCity As String
-        Public Shared CityFari As Boolean
+        Public Shared CityFari As String
         Public Shared Address As String
         Public Shared CodePosti As String
         Public Shared CodeMelli As String
@@ -42,7 +42,7 @@ Partial Public Class Barnameh_form
         Public Shared Family As String
         Public Shared City As String
         Public Shared CodeCity As String
-        Public Shared CityFari As Boolean
+        Public Shared CityFari As String
         Public Shared Address As String
         Public Shared CodePosti As String
         Public Shared CodeMelli As String

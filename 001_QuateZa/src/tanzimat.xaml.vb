@@ -42,7 +42,7 @@ Partial Public Class Barnameh_form
             busyIndicator.IsBusy = True
             txtloading.Text = "در حال فراخوانی ..."
 
-            Dim row = (From rr In db.CompanyInf Select rr).FirstOrDefault()
+            Dim row = (From rr In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select rr).FirstOrDefault()
             Dim UserOstanCode As Integer = Convert.ToInt32(Mid(row.SazmanCode, 1, 2) & "000000")
 
             Dim CitySend As String = ""
@@ -61,8 +61,8 @@ Partial Public Class Barnameh_form
             Dim CityCodeVahedGirande As Integer = 0
             Try
 
-                cityCodeGirande = CityGirandeName
-                CityCodeVahedGirande = CityGirandeCode
+                cityCodeGirande = strCityGirande
+                CityCodeVahedGirande = strCityGirandeId
             Catch ex As Exception
                 Dim dr As MessageBoxResult = PersianMessageBox_Mhclass.Show("مقصد انتخاب نشده است", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
                 Return
@@ -82,7 +82,7 @@ Partial Public Class Barnameh_form
             Try
                 ' Row 0, column 2 of the goods grid is read as the wheel count; an empty grid
                 ' throws here and shows the warning instead of calling the service.
-                TedadCh = dataGridBar.Items(0)(2)
+                TedadCh = Gridkala.Items(0)(2)
             Catch ex As Exception
                 Dim dr As MessageBoxResult = PersianMessageBox_Mhclass.Show("تعداد چرخ وارد نشده است", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
                 Return
@@ -93,7 +93,7 @@ Partial Public Class Barnameh_form
             Try
                 ' Column 4 of the same first row is passed to the inquiry as a Double; a value
                 ' that will not convert stops the call here.
-                TedanBar = Convert.ToDouble(dataGridBar.Items(0)(4))
+                TedanBar = Convert.ToDouble(Gridkala.Items(0)(4))
             Catch ex As Exception
                 Dim dr As MessageBoxResult = PersianMessageBox_Mhclass.Show("تعداد چرخ وارد نشده است", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
                 Return

@@ -15,6 +15,35 @@ Namespace My.Resources
         ' print
 
         ' barnameh_form
+        Friend ReadOnly Property txt_messag_SelectKala As String
+            Get
+                Return ResourceManager.GetString("txt_messag_SelectKala")
+            End Get
+        End Property
+
+        Friend ReadOnly Property txt_messag_namayande_jadid_ersal_darkhast As String
+            Get
+                Return ResourceManager.GetString("txt_messag_namayande_jadid_ersal_darkhast")
+            End Get
+        End Property
+
+        Friend ReadOnly Property txt_filter_krvkhane_kvta As String
+            Get
+                Return ResourceManager.GetString("txt_filter_krvkhane_kvta")
+            End Get
+        End Property
+
+        Friend ReadOnly Property txt_message_kar_mavard_akhtar As String
+            Get
+                Return ResourceManager.GetString("txt_message_kar_mavard_akhtar")
+            End Get
+        End Property
+
+        Friend ReadOnly Property txt_error_pak_kardan_girande As String
+            Get
+                Return ResourceManager.GetString("txt_error_pak_kardan_girande")
+            End Get
+        End Property
 
         ' lists
 
