@@ -86,7 +86,7 @@ Partial Public Class Barnameh_form
 
     End Sub
 
-    Private Async Function btnTrade1_Click(sender As Object, e As RoutedEventArgs) As Task
+    Private Async Sub btnTrade1_Click(sender As Object, e As RoutedEventArgs)
         busyIndicator.IsBusy = True
         txtloading.Text = "لطفا کمی صبر نمایید" ' will be still visible when untill all tasks are finished
         ' Integer.Parse throws a FormatException on empty or non-numeric text. This call goes
@@ -101,7 +101,7 @@ Partial Public Class Barnameh_form
             ' On success Item1 is shown exactly as returned.
             PersianMessageBox_Mhclass.Show(tadol.Item1, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
         End If
-    End Function
+    End Sub
 
 #End Region
 End Class
