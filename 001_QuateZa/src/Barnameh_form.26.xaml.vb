@@ -140,7 +140,7 @@ Partial Public Class Barnameh_form
         Catch ex As Exception
 
         End Try
-        Dim pDate = New PersianDateTime(Now)
+        Dim pDate = New Arash.PersianDate(Now)
         ' Waybill number precedence: type 9 uses the document number, otherwise the Kootaj number
         ' if entered, otherwise the Persian year plus this form's number.
         If F.tozihatkala1 = 9 Then
