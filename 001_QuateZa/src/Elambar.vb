@@ -81,7 +81,7 @@ Partial Public Class elambar
         Dim companyInfo = (From q In db.CompanyInf).FirstOrDefault()
 
         Dim RequestData As String()
-        RequestData = companyInfo.nobatdehi_elambar.Split("|".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+        RequestData = ConnectionString_Naver()
 
         Dim ServiceAddress, WebServiceUsername, WebServicePassword As String
 
@@ -184,7 +184,7 @@ Partial Public Class elambar
         Dim companyInfo = (From q In db.CompanyInf).FirstOrDefault()
 
         Dim RequestData As String()
-        RequestData = companyInfo.nobatdehi_elambar.Split("|".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+        RequestData = ConnectionString_Naver()
 
         Dim ServiceAddress, WebServiceUsername, WebServicePassword As String
 

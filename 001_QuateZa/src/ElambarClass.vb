@@ -12,7 +12,7 @@ Partial Public Class elambar
     ''' Returns Nothing on request or parse failure, and a default-filled permit when the reply
     ''' parses to nothing.
     ''' </summary>
-    Public Async Function BarpinNew_GetWaybillPermit(ByVal url As String, ByVal token As String, ByVal trCode As String, ByVal provineCode As String, ByVal carrierCode As String) As Task(Of BarpinNew_waybillPermitReturn)
+    Public Shared Async Function BarPinNew_waybillPermit(ByVal url As String, ByVal token As String, ByVal trCode As String, ByVal provineCode As String, ByVal carrierCode As String) As Task(Of BarpinNew_waybillPermitReturn)
         ' This setting is process-wide, so it affects every later connection made through
         ' ServicePointManager, not only this request.
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
@@ -133,6 +133,59 @@ Partial Public Class elambar
             Return permit
         Catch ex As Exception
             Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Asks the loading-permission service for a one-time nonce for this user; the reply body is
+    ''' the nonce. Any failure gives "", which the permission request then sends as it is.
+    ''' </summary>
+    Public Shared Async Function GetNonce_atis(ByVal url As String, ByVal user As String) As Task(Of String)
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
+        Try
+            Dim request As WebRequest = WebRequest.Create(New Uri(url & "?username=" & Uri.EscapeDataString(user)))
+            request.Method = "GET"
+            Using response As WebResponse = Await request.GetResponseAsync()
+                Using reader As New StreamReader(response.GetResponseStream())
+                    Return (Await reader.ReadToEndAsync()).Trim().Trim(""""c)
+                End Using
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Asks whether the permit code may be loaded by the company. The password is not sent: the
+    ''' request carries Hash_a_String of the nonce followed by the password. The reply text is
+    ''' returned as it is, ';'-separated: status, driver national code, vehicle smart card, origin
+    ''' city, destination city, goods code. A refused request returns the service's error body.
+    ''' </summary>
+    Public Shared Async Function HaveLoadingPermission(ByVal url As String, ByVal user As String, ByVal pass As String, ByVal code As String, ByVal companyCode As String, ByVal nonce As String) As Task(Of String)
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
+        Try
+            Dim body As String = "username=" & Uri.EscapeDataString(user) &
+                                 "&password=" & Hash_a_String(nonce & pass) &
+                                 "&nonce=" & Uri.EscapeDataString(nonce) &
+                                 "&code=" & Uri.EscapeDataString(code) &
+                                 "&companyCode=" & Uri.EscapeDataString(companyCode)
+            Dim bytes As Byte() = Encoding.UTF8.GetBytes(body)
+            Dim request As WebRequest = WebRequest.Create(New Uri(url))
+            request.Method = "POST"
+            request.ContentType = "application/x-www-form-urlencoded"
+            request.ContentLength = bytes.Length
+            Using requestStream As Stream = Await request.GetRequestStreamAsync()
+                requestStream.Write(bytes, 0, bytes.Length)
+            End Using
+            Using response As WebResponse = Await request.GetResponseAsync()
+                Using reader As New StreamReader(response.GetResponseStream())
+                    Return Await reader.ReadToEndAsync()
+                End Using
+            End Using
+        Catch ex As WebException When ex.Response IsNot Nothing
+            Return New StreamReader(ex.Response.GetResponseStream()).ReadToEnd()
+        Catch ex As Exception
+            Return ""
         End Try
     End Function
 

@@ -42,13 +42,14 @@ Class EstelamCode
             End If
             Dim s As New ShenaseMelli
             If s.CheckShenaseMelli(txt.Text) = False Then
-                lbltext.Content = "کد ملی وارد شده معتبر نمی باشد , لطفا دوباره سعی کنید."
+                lbltext.Content = "شناسه ملی وارد شده معتبر نمی باشد , لطفا دوباره سعی کنید."
 
                 lbltext.Foreground = Brushes.Red
                 btnshenase.Visibility = Visibility.Hidden
             Else
                 lbltext.Content = "شناسه ی ملی تایید شد."
                 lbltext.Foreground = Brushes.Green
+                btnshenase.Visibility = Visibility.Visible
             End If
         End If
         ' Shown after either result; switching modes hides it again.

@@ -212,12 +212,12 @@ Public Class EstelamCodeOnline
             city.Visibility = Visibility.Visible
             btnSearchDriver_Click(sender, e)
         End If
-        If Me.Tag = "Cod_Mellat" Then
+        If Me.Tag = "Cod_Mellat" Or Me.Tag = "Melli" Then
             Ch_1.IsChecked = True
             Ch_1_Click(sender, e)
             btnSearchDriver_Click(sender, e)
         End If
-        If Me.Tag = "Cod_Shenasnameh" Then
+        If Me.Tag = "Cod_Shenasnameh" Or Me.Tag = "Havaleh" Then
             Ch_2.IsChecked = True
             Ch_2_Click(sender, e)
             btnSearchDriver_Click(sender, e)
@@ -252,7 +252,7 @@ Public Class EstelamCodeOnline
         img.Visibility = Visibility.Hidden
         city.Visibility = Visibility.Hidden
     End Sub
-    Private Sub txt_PreviewTextInput(sender As Object, e As TextCompositionEventArgs)
+    Private Sub txt_PreviewTextInput(sender As Object, e As TextCompositionEventArgs) Handles txt.PreviewTextInput
 
         ' Only the last character of the composed text is tested for being a digit.
         If Not Char.IsDigit(e.Text, e.Text.Length - 1) Then

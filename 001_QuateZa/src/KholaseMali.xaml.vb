@@ -47,24 +47,6 @@ Partial Public Class KholaseMali
     Private tempSelected26 As String
     Public Shared cc As IEnumerable(Of Object)
 
-    Friend WithEvents txtTarikhAz As Global.Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatAz As Global.Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents txtTarikhTa As Global.Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatTa As Global.Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents HeaderCheck As Global.System.Windows.Controls.CheckBox
-    Friend WithEvents txtsendname As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtsendfamily As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txthooshmandriver As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtcodemellidriver As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtpelakvasile As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtserialvasile As Global.System.Windows.Controls.TextBox
-    Friend WithEvents txtsahamdar As Global.System.Windows.Controls.TextBox
-    Friend WithEvents BtnFilter As Global.System.Windows.Controls.Button
-    Friend WithEvents combo As Global.System.Windows.Controls.ComboBox
-    Friend WithEvents BtnPrint As Global.System.Windows.Controls.Button
-    Friend WithEvents datagrid As Global.System.Windows.Controls.DataGrid
-    Friend WithEvents lblTitle As Global.System.Windows.Controls.Label
-    Friend WithEvents IMGlOADING As Global.System.Windows.Controls.Image
 
     Public Sub New()
         InitializeComponent()

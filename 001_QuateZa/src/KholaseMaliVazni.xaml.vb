@@ -10,37 +10,6 @@ Imports System.Windows.Input
 Partial Public Class KholaseMaliVazni
     Inherits System.Windows.Window
 
-    Friend WithEvents txtTarikhAz As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatAz As Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents txtTarikhTa As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatTa As Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents txtsh1 As System.Windows.Controls.TextBox
-    Friend WithEvents txtsh2 As System.Windows.Controls.TextBox
-    Friend WithEvents txtnamesender As System.Windows.Controls.TextBox
-    Friend WithEvents txtsendfamily As System.Windows.Controls.TextBox
-    Friend WithEvents txthooshmandriver As System.Windows.Controls.TextBox
-    Friend WithEvents txtCodeMelli As System.Windows.Controls.TextBox
-    Friend WithEvents txtpelakvasile As System.Windows.Controls.TextBox
-    Friend WithEvents txtserialvasile As System.Windows.Controls.TextBox
-    Friend WithEvents txtbargir As System.Windows.Controls.TextBox
-    Friend WithEvents txtnameGirande As System.Windows.Controls.TextBox
-    Friend WithEvents txtsendfamilygirande As System.Windows.Controls.TextBox
-    Friend WithEvents txtshahrmaghsad As System.Windows.Controls.TextBox
-    Friend WithEvents txtsahamdar As System.Windows.Controls.TextBox
-    Friend WithEvents txtkala As System.Windows.Controls.TextBox
-    Friend WithEvents txtkalaTozih As System.Windows.Controls.TextBox
-    Friend WithEvents txtShomareSefaresh As System.Windows.Controls.TextBox
-    Friend WithEvents txtCitySelect As System.Windows.Controls.TextBox
-    Friend WithEvents btnCitySelect As System.Windows.Controls.Button
-    Friend WithEvents txtOstanSelect As System.Windows.Controls.TextBox
-    Friend WithEvents btnSelectOstan As System.Windows.Controls.Button
-    Friend WithEvents BtnFilter As System.Windows.Controls.Button
-    Friend WithEvents combo As System.Windows.Controls.ComboBox
-    Friend WithEvents BtnPrint As System.Windows.Controls.Button
-    Friend WithEvents BtnExportShaba As System.Windows.Controls.Button
-    Friend WithEvents datagrid As System.Windows.Controls.DataGrid
-    Friend WithEvents lblTitle As System.Windows.Controls.Label
-    Friend WithEvents IMGlOADING As System.Windows.Controls.Image
 
     Sub New()
 

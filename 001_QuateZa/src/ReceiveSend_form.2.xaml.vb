@@ -7,7 +7,7 @@ Imports MhclassLib
 Partial Public Class ReceiveSend_form
     Inherits Window
 
-    Dim db As QuateZaEntities
+    Dim db As New QuateZaEntities
     Dim IdM_ As Long
     Dim chbtn4 As Boolean
     Dim checkjostojooform As Boolean
@@ -15,6 +15,16 @@ Partial Public Class ReceiveSend_form
 #Region "Window"
     Private Sub TarifBime_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         id_barnameh1 = ""
+        ' The callers name their use of the dialog; the picking code below knows it by these
+        ' modes: "False" the bill's sender, "G" a receiver, "F" a plain pick of the row's ID.
+        Select Case Me.Tag
+            Case "اطلاعات فرستنده خرو", "دريافت کننده"
+                Me.Tag = "False"
+            Case "ارسال"
+                Me.Tag = "G"
+            Case "BarnamehList", "Sahamdar_Barnameh", "Barnameh", "0"
+                Me.Tag = "F"
+        End Select
         If MainWindow.IstypeSqlInternet = "اینترنتی" Then
             checkjostojooform = True
         Else
@@ -33,6 +43,15 @@ Partial Public Class ReceiveSend_form
         End If
         griddarj.Visibility = Visibility.Hidden
         Dim db = txtSearchfamily.Focus
+    End Sub
+    ''' <summary>
+    ''' Enter in a search box runs the search with every box's text, as the search button would.
+    ''' </summary>
+    Private Sub txtSearchfamily_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles txtSearchfamily.PreviewKeyDown, txtSearchId.PreviewKeyDown, txtSearchname.PreviewKeyDown, txtSearchcodeEkhtesasi.PreviewKeyDown, txtSearchCodeMelli.PreviewKeyDown, txtSearchCity.PreviewKeyDown, txtSearchAddres.PreviewKeyDown, txtSearchCodePosti.PreviewKeyDown, txtSearchCodeAnbarz.PreviewKeyDown, txtSearchMobile.PreviewKeyDown, txtSearchTel.PreviewKeyDown
+        If e.Key = Key.Enter Then
+            e.Handled = True
+            Search()
+        End If
     End Sub
     Protected Sub filterRefresh()
 

@@ -20,4 +20,24 @@ Partial Public Class ReceiveSend_form
         Dim changes = db.SaveChanges()
         busyIndicator.IsBusy = False
     End Sub
+
+    ''' <summary>
+    ''' Warns, before the inquiry is sent, when the postal code is not ten digits; the city, when
+    ''' given, is named in the warning. The inquiry still goes on.
+    ''' </summary>
+    Private Sub CodePosti(ByVal code As String, Optional ByVal cityCode As String = "", Optional ByVal city As String = "")
+        If code.Length <> 10 OrElse Not code.All(Function(c) Char.IsDigit(c)) Then
+            MhclassLib.PersianMessageBox_Mhclass.Show("کد پستی " & code & " " & city & " باید 10 رقم باشد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Warns, before the inquiry is sent, when the code is neither a valid national code (ten
+    ''' digits) nor a valid company national ID (eleven digits). The inquiry still goes on.
+    ''' </summary>
+    Private Sub EstelamCodeMelli(ByVal code As String)
+        If Not (New CodeMelli().CheckCodeMelli(code) OrElse New ShenaseMelli().CheckShenaseMelli(code)) Then
+            MhclassLib.PersianMessageBox_Mhclass.Show("کد ملی " & code & " معتبر نمی باشد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
+        End If
+    End Sub
 End Class

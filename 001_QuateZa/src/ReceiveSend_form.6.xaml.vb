@@ -3,7 +3,7 @@ Imports System.Data.Entity
 Imports QuateZa.Kala
 
 Partial Public Class ReceiveSend_form
-    Private Async Sub Button_Click(sender As Object, e As RoutedEventArgs)
+    Private Async Sub btnEstelam_Click(sender As Object, e As RoutedEventArgs)
         busyIndicator.IsBusy = True
         Dim tup = Await Sazman.EstelamReceiveSend(txtCodeMS.Text, txtCodePosti.Text)
         Dim tups = tup

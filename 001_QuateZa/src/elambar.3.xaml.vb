@@ -32,11 +32,10 @@ Partial Public Class elambar
         row = (From p In db.CompanyInf
                Select p).FirstOrDefault
 
-        ' The setting holds four dash-separated parts: 0 is username, 1 is the base address
-        ' without a trailing slash, 2 and 3 are the queue-service login. Empty parts are dropped,
-        ' so a doubled dash or a dash inside a value shifts every later part. Fewer than four
-        ' parts throws here.
-        Dim nb As String() = row.nobatdehi_elambar.Split("-".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+        ' The setting, read by ConnectionString_Naver, holds: 0 the username, 1 the base address
+        ' without a trailing slash, 2 and 3 the queue-service login. Fewer than four parts throws
+        ' here.
+        Dim nb As String() = ConnectionString_Naver()
 
         Dim username = nb(0)
         Dim address = nb(1)
@@ -128,7 +127,7 @@ Partial Public Class elambar
         Dim row As CompanyInf
         row = (From p In db.CompanyInf
                Select p).FirstOrDefault
-        Dim nb As String() = row.nobatdehi_elambar.Split("-".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+        Dim nb As String() = ConnectionString_Naver()
 
         Dim username = nb(0)
         Dim address = nb(1)
@@ -199,7 +198,7 @@ Partial Public Class elambar
 
         row = (From p In db.CompanyInf
                Select p).FirstOrDefault
-        Dim nb As String() = row.nobatdehi_elambar.Split("-".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+        Dim nb As String() = ConnectionString_Naver()
 
         Dim username = nb(0)
         Dim address = nb(1)

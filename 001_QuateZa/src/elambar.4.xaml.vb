@@ -30,11 +30,10 @@ Partial Public Class elambar
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Using db = New QuateZaEntities
             Dim Data = (From p In db.CompanyInf).FirstOrDefault
-            ' The company setting is one string split on "♣". Empty pieces are dropped, so an
-            ' empty field shifts every later index. Index 0 is the display name, 1 the service
-            ' base address, 2 the signing token and 3 the header value. Fewer than four non-empty
-            ' pieces throws here, as does a missing CompanyInf row.
-            Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            ' The company setting, read by ConnectionString_Naver: index 0 is the display name, 1
+            ' the service base address, 2 the signing token and 3 the header value. Fewer than
+            ' four pieces throws here, as does a missing CompanyInf row.
+            Dim res = ConnectionString_Naver()
             Dim im = res(1)
             Dim token = res(2)
             Dim barnamehCode = res(3)
@@ -133,7 +132,7 @@ Partial Public Class elambar
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Using db = New QuateZaEntities
             Dim Data = (From p In db.CompanyInf).FirstOrDefault
-            Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim res = ConnectionString_Naver()
             Dim im = res(1)
             Dim token = res(2)
             Dim barnamehCode = res(3)
@@ -217,13 +216,13 @@ Partial Public Class elambar
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Using db = New QuateZaEntities
             Dim Data = (From p In db.CompanyInf).FirstOrDefault
-            Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim res = ConnectionString_Naver()
             Dim im = res(1)
             Dim token = res(2)
             Dim barnamehCode = res(3)
             Dim uri As New Uri(im & "/imcfc/secure/application/cfc.asmx/goodsOwner_bar2_getOneAllocation")
             Dim request = WebRequest.Create(uri)
-            request.Method = "GET"
+            request.Method = "POST"
             request.ContentType = "application/json"
 
             ' The allocation queries are signed with SHA-256 through Hash_a_String, not MD5. The
@@ -248,10 +247,8 @@ Partial Public Class elambar
                 If str1.Contains("الزامی") Or str1.Contains("الأجبار") Then
                 End If
                 Dim g As New return_naver
-                g.IsSuccess = 0
-                g.Message = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
-                g.ResponseObject = 0
-                g.ErrorType = 0
+                g.Status = 0
+                g.Response = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
 
                 Return g
             End Try
@@ -259,7 +256,15 @@ Partial Public Class elambar
             Dim reader As StreamReader = New StreamReader(dataStream)
             Dim responseFromServer As String = reader.ReadToEnd()
             Dim responseJson = JsonConvert.DeserializeObject(responseFromServer)
+            ' Status 200 carries the allocation in Response; any other status carries the
+            ' service's message there.
             Dim t3 As New return_naver
+            t3.Status = CInt(responseJson("Status").ToString())
+            If t3.Status = 200 Then
+                t3.Response2 = JsonConvert.DeserializeObject(Of return_naver_response2)(responseJson("Response").ToString())
+            Else
+                t3.Response = responseJson("Response")
+            End If
             Return t3
         End Using
 
@@ -268,7 +273,7 @@ Partial Public Class elambar
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Using db = New QuateZaEntities
             Dim Data = (From p In db.CompanyInf).FirstOrDefault
-            Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim res = ConnectionString_Naver()
             Dim im = res(1)
             Dim token = res(2)
             Dim barnamehCode = res(3)
@@ -299,10 +304,8 @@ Partial Public Class elambar
                 End If
 
                 Dim g As New return_naver
-                g.IsSuccess = 0
-                g.Message = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
-                g.ResponseObject = 0
-                g.ErrorType = 0
+                g.Status = 0
+                g.Response = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
 
                 Return g
             End Try
@@ -312,6 +315,8 @@ Partial Public Class elambar
             Dim responseJson = JsonConvert.DeserializeObject(responseFromServer)
 
             Dim t3 As New return_naver
+            t3.Status = CInt(responseJson("Status").ToString())
+            t3.Response = responseJson("Response")
             Return t3
         End Using
 
@@ -320,13 +325,13 @@ Partial Public Class elambar
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Using db = New QuateZaEntities
             Dim Data = (From p In db.CompanyInf).FirstOrDefault
-            Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim res = ConnectionString_Naver()
             Dim im = res(1)
             Dim token = res(2)
             Dim barnamehCode = res(3)
             Dim uri As New Uri(im & "/imcfc/secure/application/cfc.asmx/goodsOwner_bar2_checkDispatchExemptions")
             Dim request = WebRequest.Create(uri)
-            request.Method = "GET"
+            request.Method = "POST"
             request.ContentType = "application/json"
 
             ' Same order as setBarnamehInfoForAllocation: InquiryId, BarnamehCode, the trimmed
@@ -351,10 +356,8 @@ Partial Public Class elambar
                 End If
 
                 Dim g As New return_naver
-                g.IsSuccess = 0
-                g.Message = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
-                g.ResponseObject = 0
-                g.ErrorType = 0
+                g.Status = 0
+                g.Response = "خطای در ارتباط با وب سرویس دولت رخ داده است. خطای برگشتی از سرور: " + str1
 
                 Return g
             End Try
@@ -364,6 +367,8 @@ Partial Public Class elambar
             Dim responseJson = JsonConvert.DeserializeObject(responseFromServer)
 
             Dim t3 As New return_naver
+            t3.Status = CInt(responseJson("Status").ToString())
+            t3.Response = responseJson("Response")
             Return t3
         End Using
 
@@ -443,7 +448,7 @@ Partial Public Class elambar
         Using db = New QuateZaEntities
             Try
                 Dim Data = (From p In db.CompanyInf).FirstOrDefault
-                Dim res = Data.nobatdehi_elambar.Split("♣".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+                Dim res = ConnectionString_Naver()
                 Dim nevesande = res(0)
                 lblTitle.Content = "گزارش عملیات امداد حمل و نقل " & nevesande
                 txtTarikhAz.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long

@@ -20,30 +20,17 @@ Partial Public Class elambar
     ''' </summary>
     Protected Sub Pross()
         If NoveKol = "اتباع" Then
-            Dim ConfigOtherCompany = db.CompanyInf.Select(Function(S) S).FirstOrDefault
-            Dim numbers = ConfigOtherCompany.nobatdehi_elambar.Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
-            Dim i = 0
-            Dim ServerName As String = ""
-            Dim DBName As String = ""
-            Dim UserName As String = ""
-            Dim query As String = ""
-            For Each number In numbers
-                ' Only lines containing the marker are parsed, as comma-separated fields in the
-                ' order server, database, user, procedure. If several lines match, the last one
-                ' wins. A matching line with fewer than four fields throws here.
-                If numbers(i).Contains(">>better>>") Then
-                    Dim veeess = numbers(i).Split(",".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
-                    ServerName = veeess(0)
-                    DBName = veeess(1)
-                    UserName = veeess(2)
-                    query = veeess(3)
-                End If
-                i += 1
-            Next
+            ' The setting, read by ConnectionString_Naver, holds after its mode part the server,
+            ' database, user and procedure. Fewer than five parts throws here.
+            Dim veeess = ConnectionString_Naver()
+            Dim ServerName As String = veeess(1)
+            Dim DBName As String = veeess(2)
+            Dim UserName As String = veeess(3)
+            Dim query As String = veeess(4)
             Dim ConfigApp = db.ConfigApp.Select(Function(S) S).FirstOrDefault
-            ' The server comes from ConfigApp, and the third config field is used as the Initial
-            ' Catalog. The connection uses Windows integrated security.
-            Dim con As New SqlConnection("Data Source=" & ConfigApp.IpDBServer.ToString & ";Initial Catalog=" & UserName & ";Integrated Security=True;MultipleActiveResultSets=True")
+            ' The server comes from ConfigApp and the database part is the Initial Catalog. The
+            ' connection uses Windows integrated security.
+            Dim con As New SqlConnection("Data Source=" & ConfigApp.IpDBServer.ToString & ";Initial Catalog=" & DBName & ";Integrated Security=True;MultipleActiveResultSets=True")
             Dim read As New SqlCommand(query, con)
             read.CommandType = CommandType.StoredProcedure
             Dim ConfigNaghl = db.CompanyInf.Select(Function(S) S).FirstOrDefault
@@ -153,6 +140,26 @@ Partial Public Class elambar
             Catch ex As Exception
             End Try
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The pool-thread part of the filter button. Pross reads the filter boxes and fills the grid,
+    ''' so none of the search can run here; the work is left to ShowFilterResults.
+    ''' </summary>
+    Private Sub LoadFilterResults()
+    End Sub
+
+    ''' <summary>
+    ''' Runs on the UI thread after LoadFilterResults: loads the grid, then hides the loading image
+    ''' and gives back the cursor, also when the load fails.
+    ''' </summary>
+    Private Sub ShowFilterResults(t As Task)
+        Try
+            Pross()
+        Finally
+            IMGlOADING.Visibility = Windows.Visibility.Hidden
+            Mouse.OverrideCursor = Nothing
+        End Try
     End Sub
 
     ''' <summary>

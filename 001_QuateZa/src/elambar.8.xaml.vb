@@ -56,6 +56,10 @@ Partial Public Class elambar
         Public Property BarnamehSeries As String
         Public Property BarnamehDate As String
         Public Property BarnamehTime As String
+        Public Property inquiryId As Long
+        Public Property BarnamehCode As Long
+        Public Property licenseNr_etebar As String = ""
+        Public Property sign As String
     End Class
     Public Class checkDispatchExemptionsForCompany
 
@@ -72,6 +76,10 @@ Partial Public Class elambar
         Public Property TargetCityCode As String
         Public Property VehicleSmartNumber As String
         Public Property GoodsTypeId As String
+        Public Property InquiryId As Long
+        Public Property BarnamehCode As Long
+        Public Property licenseNr_etebar As String = ""
+        Public Property Sign As String
     End Class
 
 
@@ -82,6 +90,9 @@ Partial Public Class elambar
         Public Property User As String
         Public Property Password As String
         Public Property AllocationID As String
+        Public Property inquiryId As Long
+        Public Property licenseNr_etebar As String = ""
+        Public Property sign As String
     End Class
     Public Class cancel_result
         Public Property InquiryId As Long

@@ -60,7 +60,7 @@ Partial Public Class elambar
     End Function
 
 
-    Shared Async Function Send_inquiry_carriage_Request(Base_Url_permit_carriage As String, smart_card_no As String,
+    Shared Async Function permit_carriage_inquiry(Base_Url_permit_carriage As String, smart_card_no As String,
                                                         username As String, misc As String) As Task(Of permit_carriage_inquiry_result)
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
                                                SecurityProtocolType.Tls11 Or
@@ -151,5 +151,18 @@ Partial Public Class elambar
 
 
 #End Region
+
+    ''' <summary>
+    ''' The one reading of CompanyInf.nobatdehi_elambar that every piece of this window uses. The
+    ''' setting is split on "*" and empty parts are kept, as the bill form reads it, so each value
+    ''' keeps its place: part 0 is the mode or display name, part 1 the service address and the
+    ''' parts after it the login values, e.g. "DATLP_GET_OAD*https://host*token*header".
+    ''' </summary>
+    Public Shared Function ConnectionString_Naver() As String()
+        Using db = New QuateZaEntities
+            Dim company = db.CompanyInf.Select(Function(c) c).FirstOrDefault()
+            Return company.nobatdehi_elambar.Split("*"c)
+        End Using
+    End Function
 
 End Class

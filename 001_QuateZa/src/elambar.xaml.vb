@@ -17,24 +17,6 @@ Partial Public Class elambar
     Private _dataTable As DataTable = Nothing
     Private _dataView As DataView = Nothing
 
-    Friend WithEvents busyIndicator As Xceed.Wpf.Toolkit.BusyIndicator
-    Friend WithEvents btnAbort As System.Windows.Controls.Button
-    Friend WithEvents txtTarikhAz As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtTarikhTa As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents BtnFilter As System.Windows.Controls.Button
-    Friend WithEvents BtnPrint As System.Windows.Controls.Button
-    Friend WithEvents Counter As System.Windows.Controls.Label
-    Friend WithEvents txtcodemelli As System.Windows.Controls.TextBox
-    Friend WithEvents txthooshmandnavgan As System.Windows.Controls.TextBox
-    Friend WithEvents Ch_1 As System.Windows.Controls.RadioButton
-    Friend WithEvents Ch_2 As System.Windows.Controls.RadioButton
-    Friend WithEvents Ch_3 As System.Windows.Controls.RadioButton
-    Friend WithEvents Ch_4 As System.Windows.Controls.RadioButton
-    Friend WithEvents borderasli As System.Windows.Controls.Border
-    Friend WithEvents txtTarikhSanad As System.Windows.Controls.TextBox
-    Friend WithEvents datagrid As System.Windows.Controls.DataGrid
-    Friend WithEvents lblTitle As System.Windows.Controls.Label
-    Friend WithEvents IMGlOADING As System.Windows.Controls.Image
 
     Private _isInitialized As Boolean
 
