@@ -220,7 +220,7 @@ Public Class EstelamDriver
             ' restored for later calls.
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-            Threading.Thread.Sleep(100)
+            System.Threading.Thread.Sleep(100)
 
             Dim adasdasa As String = ai
             bm.BeginInit()
@@ -234,7 +234,7 @@ Public Class EstelamDriver
             bi_sazman = bm
 
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls
-            Threading.Thread.Sleep(100)
+            System.Threading.Thread.Sleep(100)
 
         Catch ex As Exception
 

@@ -9,7 +9,7 @@ Imports System.Data.Entity
 Partial Public Class KholaseMaliVazni
     Inherits Windows.Window
 
-    Dim _db As QuateZaEntities
+    Dim _db As New QuateZaEntities
 
 ''' <summary>
 ''' Builds the report from the shared tt rows, filtered by the vehicle and national code boxes. Does
@@ -93,7 +93,7 @@ PersianMessageBox_Mhclass.MsgMhIcon.Warning)
             tt = tt.AsEnumerable().Where(
                              Function(P)
                                  Return (
-                                             (txthooshmandriver.Text = "" OrElse P.hooshmandvaseleh = txthooshmandriver.Text) _
+                                             (txthooshmandriver.Text = "" OrElse P.hooshmanVasile = txthooshmandriver.Text) _
                                               AndAlso (txtCodeMelli.Text = "" OrElse P.codemelliDriver1 = txtCodeMelli.Text) _
                                       )
                              End Function).AsQueryable()

@@ -40,11 +40,11 @@ Partial Public Class KholaseMaliVazni
         Dim pM1 As New Arash.PersianDate(Now)
         txtTarikhAz.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
         txtTarikhTa.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
-        ' The default range is the last 60 days up to today, and both times are midnight.
+        ' The default range is the last 60 days up to the end of today.
         txtTarikhAz.Text = pM1.AddDays(-60).ToString
         txtTarikhTa.Text = pM1.ToString
         txtSaatAz.Text = "00:00:00"
-        txtSaatTa.Text = "00:00:00"
+        txtSaatTa.Text = "23:59:59"
 
         ' Tag, when set, must be a Tuple(Of String, String, String). Item1 picks which filter
         ' boxes get Item2 and Item3, and then the filter runs at once. Any exception, including a
@@ -91,9 +91,11 @@ Partial Public Class KholaseMaliVazni
         IMGlOADING.Visibility = Visibility.Visible
         Mouse.OverrideCursor = Cursors.Wait
 
-        ' Proods is scheduled on the synchronization context that is current at this call, so
+        ' The first task does nothing: pross reads the boxes and fills the grid, so it runs in
+        ' Proods, which is scheduled on the synchronization context that is current at this call;
         ' BtnFilter_Click must run on the UI thread.
-        Dim ts As Task = Task.Factory.StartNew(AddressOf pross).ContinueWith(AddressOf Proods, Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
+        Dim ts As Task = Task.Factory.StartNew(Sub()
+                                               End Sub).ContinueWith(AddressOf Proods, System.Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
 
     End Sub
 
@@ -132,6 +134,11 @@ Partial Public Class KholaseMaliVazni
 
     Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs)
         dataTanzimi = Nothing
+        If datagrid.Items.Count = "0" Then
+
+            Dim xtit = MhclassLib.PersianMessageBox_Mhclass.Show("موردی جهت نمایش وجود ندارد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            Exit Sub
+        End If
         ' Indexes 0 to 4 each pick one report. Any other index prints nothing.
         If combo.SelectedIndex = 0 Then
             p_Krayehayeinahiee_Tanzimi_100Darsadii()
@@ -147,12 +154,6 @@ Partial Public Class KholaseMaliVazni
 
             p_Mosavabat_Anbar()
 
-        End If
-
-        If datagrid.Items.Count = "0" Then
-
-            Dim xtit = MhclassLib.PersianMessageBox_Mhclass.Show("موردی جهت نمایش وجود ندارد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
         End If
 
     End Sub

@@ -462,4 +462,9 @@ Public Class Sp_MaliVazni_Result
 
     Public Property ShabaBankiDrv1 As String
 
+    ''' <summary>
+    ''' The transfer-order state of the bill; rows without one are not shown in the summary.
+    ''' </summary>
+    Public Property HavaleStatus As String
+
 End Class

@@ -3,6 +3,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Text
 
+Imports A
 Imports NobatClient
 Imports Newtonsoft.Json
 Imports RibbonControlsLibrary

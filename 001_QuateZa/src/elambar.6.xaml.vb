@@ -39,7 +39,7 @@ Partial Public Class elambar
     ''' currently show. Renaming columns on that copy leaves the grid's columns unchanged.
     ''' </summary>
     Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs) Handles BtnPrint.Click
-        Dim DT As System.Data.DataTable = View.ToTable
+        Dim DT As System.Data.DataTable = dvtItems.ToTable
 
         ' nobatdehi receives the columns under these fixed names. If any resource column is
         ' missing from the view, Columns returns Nothing and the rename throws before printing.
@@ -59,7 +59,8 @@ Partial Public Class elambar
 
     ''' <summary>
     ''' Copies the selected waybill into the shared fields and closes the window, but only when Tag
-    ''' is "False". Otherwise it only clears the fields, and the window stays open.
+    ''' is "False" or the bill form's "حمل". Otherwise it only clears the fields, and the window
+    ''' stays open.
     ''' </summary>
     Protected Sub sendvalue()
 
@@ -82,7 +83,7 @@ Partial Public Class elambar
         ' If no row is selected, Row is Nothing. Every read below then fails and is swallowed,
         ' status stays empty, and the window closes with all fields empty.
         Dim Row As System.Data.DataRowView = datagrid.SelectedItem
-        If Me.Tag = "False" Then
+        If Me.Tag = "False" Or Me.Tag = "حمل" Then
 
             If (NoveKol = "ارز") Then
                 ' Each read is wrapped separately, so a missing column or a DBNull value leaves
@@ -132,8 +133,8 @@ Partial Public Class elambar
                 Catch ex As Exception
                 End Try
             Else
-                ' This branch reads the smart card and status by literal column names and never
-                ' fills the city codes or names, so those stay empty.
+                ' This branch reads the status by its literal column name and never fills the
+                ' city codes or names, so those stay empty.
                 Try
                     licenseNr = Row.Row(My.Resources.exvid)
                 Catch ex As Exception
@@ -143,7 +144,7 @@ Partial Public Class elambar
                 Catch ex As Exception
                 End Try
                 Try
-                    vehicleInfo_smartCard = Row.Row("VesmartCard")
+                    vehicleInfo_smartCard = Row.Row(My.Resources.VesmartCard)
                 Catch ex As Exception
                 End Try
                 Try

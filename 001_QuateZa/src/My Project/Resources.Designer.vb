@@ -19,6 +19,111 @@ Namespace My.Resources
         ' lists
 
         ' elambar
+        Friend ReadOnly Property WM As String
+            Get
+                Return ResourceManager.GetString("WM")
+            End Get
+        End Property
+        Friend ReadOnly Property VEST As String
+            Get
+                Return ResourceManager.GetString("VEST")
+            End Get
+        End Property
+        Friend ReadOnly Property ADF_NAME As String
+            Get
+                Return ResourceManager.GetString("ADF_NAME")
+            End Get
+        End Property
+        Friend ReadOnly Property DateAdded As String
+            Get
+                Return ResourceManager.GetString("DateAdded")
+            End Get
+        End Property
+        Friend ReadOnly Property eqw As String
+            Get
+                Return ResourceManager.GetString("eqw")
+            End Get
+        End Property
+        Friend ReadOnly Property VesmartCard As String
+            Get
+                Return ResourceManager.GetString("VesmartCard")
+            End Get
+        End Property
+        Friend ReadOnly Property SmS As String
+            Get
+                Return ResourceManager.GetString("SmS")
+            End Get
+        End Property
+        Friend ReadOnly Property exvid As String
+            Get
+                Return ResourceManager.GetString("exvid")
+            End Get
+        End Property
+        Friend ReadOnly Property VeDRIVER_NATIONAL As String
+            Get
+                Return ResourceManager.GetString("VeDRIVER_NATIONAL")
+            End Get
+        End Property
+        Friend ReadOnly Property Vekood As String
+            Get
+                Return ResourceManager.GetString("Vekood")
+            End Get
+        End Property
+        Friend ReadOnly Property raq As String
+            Get
+                Return ResourceManager.GetString("raq")
+            End Get
+        End Property
+        Friend ReadOnly Property ADFID As String
+            Get
+                Return ResourceManager.GetString("ADFID")
+            End Get
+        End Property
+        Friend ReadOnly Property ADTID As String
+            Get
+                Return ResourceManager.GetString("ADTID")
+            End Get
+        End Property
+        Friend ReadOnly Property ADT_NAME As String
+            Get
+                Return ResourceManager.GetString("ADT_NAME")
+            End Get
+        End Property
+        Friend ReadOnly Property Rene As String
+            Get
+                Return ResourceManager.GetString("Rene")
+            End Get
+        End Property
+        Friend ReadOnly Property Raghv As String
+            Get
+                Return ResourceManager.GetString("Raghv")
+            End Get
+        End Property
+        Friend ReadOnly Property KHAL As String
+            Get
+                Return ResourceManager.GetString("KHAL")
+            End Get
+        End Property
+        Friend ReadOnly Property eshtebahsodor As String
+            Get
+                Return ResourceManager.GetString("eshtebahsodor")
+            End Get
+        End Property
+        Friend ReadOnly Property TASON As String
+            Get
+                Return ResourceManager.GetString("TASON")
+            End Get
+        End Property
+        Friend ReadOnly Property MOSDENAMAASh As String
+            Get
+                Return ResourceManager.GetString("MOSDENAMAASh")
+            End Get
+        End Property
+        Friend ReadOnly Property FololS As String
+            Get
+                Return ResourceManager.GetString("FololS")
+            End Get
+        End Property
 
         ' screens
 
