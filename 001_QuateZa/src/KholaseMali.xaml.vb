@@ -85,7 +85,12 @@ Partial Public Class KholaseMali
             Dim allemDaryafte = Task.Factory.StartNew(Sub()
 
                                                       End Sub).ContinueWith(Sub()
-                                                                                pross()
+                                                                                Try
+                                                                                    pross()
+                                                                                Finally
+                                                                                    IMGlOADING.Visibility = Visibility.Hidden
+                                                                                    Mouse.OverrideCursor = Nothing
+                                                                                End Try
                                                                             End Sub, TaskScheduler.FromCurrentSynchronizationContext)
         End If
 
