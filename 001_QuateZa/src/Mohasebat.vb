@@ -55,7 +55,7 @@ Public Class Mohasebat
         dt.Columns.Add("tedad", GetType(Integer))
         dt.Columns.Add("vazn", GetType(Long))
         dt.Columns.Add("kolkeraye", GetType(Decimal))
-        For Each g In rows.Where(Function(r) r.IsVaznNahayi = True).GroupBy(Function(r) r.codemelliDriver1)
+        For Each g In rows.Where(Function(r) r.IsVaznNahayi.GetValueOrDefault()).GroupBy(Function(r) r.codemelliDriver1)
             dt.Rows.Add(g.Key, g.First().NameDriver1 & " " & g.First().FamilyDriver1, g.Count(),
                         g.Sum(Function(r) CLng(r.Vazn2Nahayi)), g.Sum(Function(r) If(r.kolkeraye, 0D)))
         Next

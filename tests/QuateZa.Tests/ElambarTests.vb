@@ -1,0 +1,78 @@
+Imports QuateZa
+Imports Xunit
+
+Public Class ElambarTests
+    ' EstelamCode checks a person's national code offline with CodeMelli before it names its place.
+    <Fact>
+    Public Sub NationalCodeIsCheckedByItsLastDigit()
+        Dim check As New CodeMelli
+        Assert.True(check.CheckCodeMelli("0084575948"))
+        Assert.False(check.CheckCodeMelli("0084575947"))
+    End Sub
+
+    ' A weighted sum of remainder 0 or 1 takes the remainder itself as the check digit, not 11 less it.
+    <Fact>
+    Public Sub NationalCodeWithSmallRemainderTakesItAsCheckDigit()
+        Assert.True(New CodeMelli().CheckCodeMelli("1234567891"))
+    End Sub
+
+    <Fact>
+    Public Sub NationalCodeMustBeTenDigits()
+        Dim check As New CodeMelli
+        Assert.False(check.CheckCodeMelli("008457594"))
+        Assert.False(check.CheckCodeMelli("00845759a8"))
+        Assert.False(check.CheckCodeMelli(Nothing))
+    End Sub
+
+    ' EstelamCode checks a company's national ID offline with ShenaseMelli.
+    <Fact>
+    Public Sub CompanyIdIsCheckedByItsLastDigit()
+        Dim check As New ShenaseMelli
+        Assert.True(check.CheckShenaseMelli("10861800002"))
+        Assert.False(check.CheckShenaseMelli("10861800003"))
+        Assert.False(check.CheckShenaseMelli("1086180000"))
+    End Sub
+
+    ' A remainder of 10 is written as the check digit 0.
+    <Fact>
+    Public Sub CompanyIdWithRemainderTenEndsInZero()
+        Assert.True(New ShenaseMelli().CheckShenaseMelli("10861800060"))
+    End Sub
+
+    Private Shared Function Bill(number As String, anbar As String, kolkeraye As Decimal?, vazn As Integer, Optional nahayi As Boolean? = True) As Sp_MaliVazni_Result
+        Return New Sp_MaliVazni_Result With {.ShomareBarname = number, .SerialBarname = "S", .codeanbarSender = anbar,
+            .kolkeraye = kolkeraye, .Vazn2Nahayi = vazn, .IsVaznNahayi = nahayi, .codemelliDriver1 = "D" & number,
+            .NameDriver1 = "N", .FamilyDriver1 = "F", .anbardariCost = 10D, .BargiriCost = 2D, .baskoolCost = 1D}
+    End Function
+
+    ' KholaseMaliVazni's fare reports print one settlement row per bill shown, the payable part
+    ' being the given percent of the total fare.
+    <Fact>
+    Public Sub SettlementPaysThePercentOfTheTotalFare()
+        Dim dt = Mohasebat.Tanzimi({Bill("7", "", 1000D, 5), Bill("8", "A1", Nothing, 6)}, 50D)
+        Assert.Equal(Mohasebat.sp_MaliVaziiSharAndTarefAnbar.Name, dt.TableName)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("7 / S", dt.Rows(0)("ShomareSerialBarname"))
+        Assert.Equal(500D, dt.Rows(0)("pardakhti"))
+        Assert.Equal(0D, dt.Rows(1)("kolkeraye"))
+    End Sub
+
+    <Fact>
+    Public Sub WarehouseReportSumsOnlyBillsFromAWarehouse()
+        Dim dt = Mohasebat.MosavabatAnbar({Bill("1", "A1", 1D, 5), Bill("2", " ", 1D, 6), Bill("3", "A1", 1D, 7)})
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("A1", dt.Rows(0)("codeanbar"))
+        Assert.Equal(2, dt.Rows(0)("tedad"))
+        Assert.Equal(12L, dt.Rows(0)("vazn"))
+        Assert.Equal(20D, dt.Rows(0)("anbardari"))
+    End Sub
+
+    <Fact>
+    Public Sub DriverWorkCountsOnlyFinalWeights()
+        Dim dt = Mohasebat.KarkardVaznNahayi({Bill("1", "", 100D, 5), Bill("1", "", 50D, 6, Nothing), Bill("1", "", 25D, 7, False)})
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(1, dt.Rows(0)("tedad"))
+        Assert.Equal(5L, dt.Rows(0)("vazn"))
+        Assert.Equal(100D, dt.Rows(0)("kolkeraye"))
+    End Sub
+End Class
