@@ -10,37 +10,6 @@ Imports System.Windows.Input
 Partial Public Class KholaseMaliVazni
     Inherits System.Windows.Window
 
-    Friend WithEvents txtTarikhAz As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatAz As Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents txtTarikhTa As Microsoft.Windows.Controls.DatePicker
-    Friend WithEvents txtSaatTa As Xceed.Wpf.Toolkit.TimePicker
-    Friend WithEvents txtsh1 As System.Windows.Controls.TextBox
-    Friend WithEvents txtsh2 As System.Windows.Controls.TextBox
-    Friend WithEvents txtnamesender As System.Windows.Controls.TextBox
-    Friend WithEvents txtsendfamily As System.Windows.Controls.TextBox
-    Friend WithEvents txthooshmandriver As System.Windows.Controls.TextBox
-    Friend WithEvents txtCodeMelli As System.Windows.Controls.TextBox
-    Friend WithEvents txtpelakvasile As System.Windows.Controls.TextBox
-    Friend WithEvents txtserialvasile As System.Windows.Controls.TextBox
-    Friend WithEvents txtbargir As System.Windows.Controls.TextBox
-    Friend WithEvents txtnameGirande As System.Windows.Controls.TextBox
-    Friend WithEvents txtsendfamilygirande As System.Windows.Controls.TextBox
-    Friend WithEvents txtshahrmaghsad As System.Windows.Controls.TextBox
-    Friend WithEvents txtsahamdar As System.Windows.Controls.TextBox
-    Friend WithEvents txtkala As System.Windows.Controls.TextBox
-    Friend WithEvents txtkalaTozih As System.Windows.Controls.TextBox
-    Friend WithEvents txtShomareSefaresh As System.Windows.Controls.TextBox
-    Friend WithEvents txtCitySelect As System.Windows.Controls.TextBox
-    Friend WithEvents btnCitySelect As System.Windows.Controls.Button
-    Friend WithEvents txtOstanSelect As System.Windows.Controls.TextBox
-    Friend WithEvents btnSelectOstan As System.Windows.Controls.Button
-    Friend WithEvents BtnFilter As System.Windows.Controls.Button
-    Friend WithEvents combo As System.Windows.Controls.ComboBox
-    Friend WithEvents BtnPrint As System.Windows.Controls.Button
-    Friend WithEvents BtnExportShaba As System.Windows.Controls.Button
-    Friend WithEvents datagrid As System.Windows.Controls.DataGrid
-    Friend WithEvents lblTitle As System.Windows.Controls.Label
-    Friend WithEvents IMGlOADING As System.Windows.Controls.Image
 
     Sub New()
 
@@ -71,11 +40,11 @@ Partial Public Class KholaseMaliVazni
         Dim pM1 As New Arash.PersianDate(Now)
         txtTarikhAz.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
         txtTarikhTa.SelectedDateFormat = Microsoft.Windows.Controls.DatePickerFormat.Long
-        ' The default range is the last 60 days up to today, and both times are midnight.
+        ' The default range is the last 60 days up to the end of today.
         txtTarikhAz.Text = pM1.AddDays(-60).ToString
         txtTarikhTa.Text = pM1.ToString
         txtSaatAz.Text = "00:00:00"
-        txtSaatTa.Text = "00:00:00"
+        txtSaatTa.Text = "23:59:59"
 
         ' Tag, when set, must be a Tuple(Of String, String, String). Item1 picks which filter
         ' boxes get Item2 and Item3, and then the filter runs at once. Any exception, including a
@@ -122,9 +91,11 @@ Partial Public Class KholaseMaliVazni
         IMGlOADING.Visibility = Visibility.Visible
         Mouse.OverrideCursor = Cursors.Wait
 
-        ' Proods is scheduled on the synchronization context that is current at this call, so
+        ' The first task does nothing: pross reads the boxes and fills the grid, so it runs in
+        ' Proods, which is scheduled on the synchronization context that is current at this call;
         ' BtnFilter_Click must run on the UI thread.
-        Dim ts As Task = Task.Factory.StartNew(AddressOf pross).ContinueWith(AddressOf Proods, Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
+        Dim ts As Task = Task.Factory.StartNew(Sub()
+                                               End Sub).ContinueWith(AddressOf Proods, System.Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
 
     End Sub
 
@@ -163,6 +134,11 @@ Partial Public Class KholaseMaliVazni
 
     Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs)
         dataTanzimi = Nothing
+        If datagrid.Items.Count = "0" Then
+
+            Dim xtit = MhclassLib.PersianMessageBox_Mhclass.Show("موردی جهت نمایش وجود ندارد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            Exit Sub
+        End If
         ' Indexes 0 to 4 each pick one report. Any other index prints nothing.
         If combo.SelectedIndex = 0 Then
             p_Krayehayeinahiee_Tanzimi_100Darsadii()
@@ -178,12 +154,6 @@ Partial Public Class KholaseMaliVazni
 
             p_Mosavabat_Anbar()
 
-        End If
-
-        If datagrid.Items.Count = "0" Then
-
-            Dim xtit = MhclassLib.PersianMessageBox_Mhclass.Show("موردی جهت نمایش وجود ندارد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
         End If
 
     End Sub
