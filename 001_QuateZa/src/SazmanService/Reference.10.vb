@@ -206,4 +206,46 @@ Namespace SazmanService
         NotSupported = 5
     End Enum
     
+    ''' <summary>
+    ''' The members are read from the program: the receipt window tags cash deposit 0 and other 1.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data", Name:="ReceiptType")>  _
+    Public Enum ReceiptType
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        CashDeposit = 0
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Other = 1
+    End Enum
+    
+    ''' <summary>
+    ''' Nothing in the program reads this value; the two members follow the RealPerson and LegalPerson contracts.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data.Response", Name:="PersonType")>  _
+    Public Enum PersonType
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Real = 0
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Legal = 1
+    End Enum
+    
+    ''' <summary>
+    ''' Nothing in the program reads this value; the two members follow ResponseType.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data.Response", Name:="PostalCodeInquiryResponseType")>  _
+    Public Enum PostalCodeInquiryResponseType
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Valid = 0
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Invalid = 1
+    End Enum
+    
 End Namespace

@@ -44,7 +44,7 @@ Namespace SazmanService
         ''' still raises CardValidationDate.
         ''' </summary>
         <System.Runtime.Serialization.OptionalFieldAttribute()>  _
-        Private CardValidationDateField As Global.PersianDate
+        Private CardValidationDateField As PersianDate
         
         ''' <summary>
         ''' The spelling "Certifcate" is part of the wire name. DataMember takes the property name,
@@ -162,7 +162,7 @@ Namespace SazmanService
         End Property
         
         <System.Runtime.Serialization.DataMemberAttribute()>  _
-        Public Property CardValidationDate() As Global.PersianDate
+        Public Property CardValidationDate() As PersianDate
             Get
                 Return Me.CardValidationDateField
             End Get
