@@ -6,14 +6,45 @@ Imports QuateZa.BimeService
 Imports MhclassLib
 
 ''' <summary>
-''' All instances share one database context, created when the type is first used.
+''' All calls share one database context and settings row, loaded when the type is first used.
 ''' </summary>
 Public Class Bime
 
 #Region "intial"
 
-    Shared db As New DBQuateZaEntities(Sql.ConStrEntity)
-    Shared co As ConfigBime
+    Shared db As New QuateZaEntities
+    Shared co As ConfigApp = db.ConfigApp.FirstOrDefault()
+
+    ''' <summary>
+    ''' One bill of lading as the insurer's Save takes it, every value as text.
+    ''' </summary>
+    Public Structure Str_Bime
+        Public ShGharardad As String
+        Public CodeDaftar As String
+        Public SerialBarnameh As String
+        Public ShomareBarnameh As String
+        Public TarikhSodoor As String
+        Public Saat As String
+        Public NoveMahmoole As String
+        Public VasileHaml As String
+        Public NoveBasteBandi As String
+        Public SenderNAme As String
+        Public CitySend As String
+        Public SenderAddress As String
+        Public ReciveName As String
+        Public CityGirandeh As String
+        Public ReciveAddress As String
+        Public ShomarePelak As String
+        Public SerialPelak As String
+        Public CityPelak As String
+        Public ArzeshMahmoole As String
+        Public KerayeBar As String
+        Public HaghBimeDaryafti As String
+        Public NameDriver As String
+        Public OperatorBarnameh As String
+        Public CodeEbtal As String
+        Public Key As String
+    End Structure
 
 
 
@@ -24,7 +55,7 @@ Public Class Bime
     ''' Returns (msg, Errors, simplemsg): msg is the report for the user, Errors the collected error
     ''' text, and simplemsg the server reply after "ok:".
     ''' </summary>
-    Public Async Function Send_Data_To_Server(namfanni As String, ekhterazi As Boolean, takhfif As Boolean, barnamehID As String, Kala As String, GirandeID As String, Bimeh_Girande As Boolean, CodeHavale As String) As Task(Of Tuple(Of String, String, String))
+    Public Shared Async Function Save(data As Str_Bime) As Task(Of Tuple(Of String, String, String))
 
 
         Dim msg As String = ""
@@ -32,7 +63,6 @@ Public Class Bime
         Dim simplemsg As String = ""
         Dim tuplRresult As Tuple(Of String, String, String)
 
-        Dim data As Sp_BarnamehForBimeResult = Nothing
         Dim activeTarif As TarifBime = Nothing
         Try
             ' The first tariff with Vaziat True is taken as the active insurer; a query failure

@@ -18,7 +18,7 @@ Partial Public Class Sazman
         ' The Catch blocks run from the specific fault types to FaultException and then Exception,
         ' so each fault type reaches its own handler and not a broader one.
         Try
-            EventLoger(StringTable.GetText(4452))
+            Log(StringTable.GetText(4452))
 
             Dim cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
             cl.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -88,7 +88,7 @@ Partial Public Class Sazman
         Dim errors As String = ""
 
         Try
-            EventLoger(StringTable.GetText(4452))
+            Log(StringTable.GetText(4452))
 
             Dim cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
             cl.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)

@@ -7,7 +7,7 @@ Partial Public Class Sazman
     ''' Never throws. On success it returns the new receipt id with an empty message. On any failure
     ''' the id stays "" and the message holds the collected error text.
     ''' </summary>
-    Private Shared Async Function SavePayAsync(ByVal receipt As Receipt) As Task(Of Tuple(Of String, String))
+    Public Shared Async Function Addfish(ByVal receipt As Receipt) As Task(Of Tuple(Of String, String))
         Dim msg = ""
         Dim Result = ""
         ' The catch clauses are tested in order. FaultException(Of T) derives from FaultException,
@@ -59,7 +59,7 @@ Partial Public Class Sazman
     ''' Returns False unless the service confirms the delete. Failures never throw and are reported
     ''' only in the message.
     ''' </summary>
-    Private Shared Async Function DeletePayAsync(ByVal receiptId As Long) As Task(Of Tuple(Of Boolean, String))
+    Public Shared Async Function deletefish(ByVal receiptId As Long) As Task(Of Tuple(Of Boolean, String))
         Dim msg = ""
         Dim Result = False
         Try
@@ -95,47 +95,5 @@ Partial Public Class Sazman
             msg &= e.Message + " "
         End Try
         Return New Tuple(Of Boolean, String)(Result, msg)
-    End Function
-    ''' <summary>
-    ''' Same credential and error handling as the receipt calls. The result stays "" when the call
-    ''' fails.
-    ''' </summary>
-    Public Shared Async Function StartNowAsync() As Task(Of Tuple(Of String, String))
-        Dim msg = ""
-        Dim Result = ""
-        Try
-            Console.WriteLine($"----------------start of StartNowAsync-----------------")
-            Dim soap As New TRNServiceClient(binding, adress)
-            soap.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
-            soap.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
-            soap.Open()
-            Dim serverTime = Await soap.StartNowAsync()
-            soap.Close()
-            Result = serverTime.ToFa
-        Catch ex As FaultException(Of ValidationFault)
-            ''validation fault 
-            Dim validationFault = ex
-            For Each validitem As ValidaitonFaultItem In validationFault.Detail.ValidaitonFaultItems
-                msg &= validitem.ErrorCode & "" & validitem.ErrorDescription.ToString & "  \n"
-            Next
-
-        Catch ex As FaultException(Of AccessControlFault)
-            ''AccessControl issues by IP or failed login attemps 
-            Dim acessControlFault = ex
-            msg &= acessControlFault.Message + " "
-        Catch ex As FaultException(Of ServiceInternalFault)
-            ''internal service issue
-            Dim serviceInternalFault = ex
-            msg &= serviceInternalFault.Message + " "
-        Catch soapEx As FaultException
-            ''Untyped Fault
-            Dim exceptionDetails = soapEx
-            msg &= exceptionDetails.Message + " "
-
-        Catch ex As Exception
-            Dim e = ex
-            msg &= e.Message + " "
-        End Try
-        Return New Tuple(Of String, String)(Result, msg)
     End Function
 End Class

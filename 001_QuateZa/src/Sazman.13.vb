@@ -22,7 +22,7 @@ Partial Public Class Sazman
     ''' Service failures are returned, not thrown. The first item is the service date text and stays
     ''' empty when the call fails. The second item holds one line per error message.
     ''' </summary>
-    Public Shared Async Function GetRmtoCurrentDate() As Task(Of Tuple(Of String, String))
+    Public Shared Async Function ZamanServer() As Task(Of Tuple(Of String, String))
 
         Dim res = ""
         Dim resErrors = ""

@@ -7,13 +7,13 @@ Partial Public Class Sazman
     ''' Returns (report text, error text, policy end date). The first and third stay empty whenever
     ''' a fault or exception occurs, so callers should test the error text.
     ''' </summary>
-    Public Shared Async Function InquiryBimeOnline(InsuranceCompany As String, BarnameOnlineNameCode As String) As Task(Of Tuple(Of String, String, String))
+    Public Shared Async Function SeSehatSanjiBime(InsuranceCompany As String, BarnameOnlineNameCode As String) As Task(Of Tuple(Of String, String, String))
         Dim msg01 As String = ""
         Dim st As String = ""
         Dim shmarandeposshperio As String = ""
         Dim doneTasefi As Boolean = False
         Try
-            AppLog.Write(StringTable.GetString(4452))
+            Log(StringTable.GetString(4452))
             Dim trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
             ' The company's credentials are stored encrypted and decrypted here on every call.
             trnServiceClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -106,12 +106,12 @@ Partial Public Class Sazman
     ''' <summary>
     ''' Returns (status text, error text). The status text is empty after an error.
     ''' </summary>
-    Public Shared Async Function InquiryBimeONlineService() As Task(Of Tuple(Of String, String))
+    Public Shared Async Function status_complany() As Task(Of Tuple(Of String, String))
         Dim msg01 As String = ""
         Dim shmarandeposshbody As String = ""
         Dim doneTasefi As Boolean = False
         Try
-            AppLog.Write(StringTable.GetString(4452))
+            Log(StringTable.GetString(4452))
             Dim trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
             trnServiceClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             trnServiceClient.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)

@@ -10,7 +10,7 @@ Partial Public Class Sazman
     ''' the count left empty and the table holding only the rows added before the failure. An
     ''' empty message means the call succeeded.
     ''' </summary>
-    Private Shared Async Function K_Barnamehrizi_Sazman(ByVal CNasnadiPrj As String, ByVal Serial_Rad As String) As Task(Of Tuple(Of DataTable, String, String))
+    Public Shared Async Function RadTaeid(ByVal CNasnadiPrj As String, ByVal Serial_Rad As String) As Task(Of Tuple(Of DataTable, String, String))
         Dim Msg As String = ""
         Dim sh_Count As String = ""
         Dim dt As New DataTable("Grd")
@@ -55,7 +55,7 @@ Partial Public Class Sazman
         dt.Columns.Add(col17)
 
         Try
-            Tools.WriteLog("K_Barnamehrizi_Sazman")
+            Log("K_Barnamehrizi_Sazman")
             Dim kc As New QuateZa.SazmanService.TRNServiceClient(binding, adress)
             ' Credentials must be set before Open; WCF makes ClientCredentials read-only once
             ' the channel is open.

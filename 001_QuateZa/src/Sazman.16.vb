@@ -9,7 +9,7 @@ Partial Public Class Sazman
     ''' <param name="mobilNo">شماره موبایل</param>
     ''' <param name="bedehkarId">وامخواه ملی</param>
     ''' <returns>محتوا پیغام و در صورت بروز خطا متن خطا را برمی گرداند</returns>
-    Private Shared Async Function SendOTPAsync(mobilNo As String, bedehkarId As Integer) As Task(Of Tuple(Of String, String))
+    Public Shared Async Function otpSMS(mobilNo As String, bedehkarId As Integer) As Task(Of Tuple(Of String, String))
         Dim recivedOtp As Object
         Dim innerExMessage As String = ""
         Try
@@ -80,7 +80,7 @@ Partial Public Class Sazman
                 ' empty.
                 KeyPriceCode = ts.Inquiry_OrfOstanPriceAsync(TakingServiceCode, TakingServiceRelNo, BedehkarId, Year, Quantity, Nothing, visitCaseDataGridCorrect).Result.Price.ToString
             Catch ex As Exception
-                ' Unlike SendOTPAsync, a call failure here goes into the second tuple item.
+                ' Unlike otpSMS, a call failure here goes into the second tuple item.
                 innerExMessage = "پیغام خطا : " & ex.Message.ToString
             End Try
             ts.Close()

@@ -13,7 +13,7 @@ Partial Public Class Sazman
     ''' Marks a waybill as damaged with the authority. Returns (confirmation text, collected errors,
     ''' damage flag). Faults are gathered into the error text rather than thrown.
     ''' </summary>
-    Public Shared Async Function RegisterBillDamage(ByVal InvoiceNumber As String, ByVal ShomareBeyanname As String, ByVal ShomareHavale As String, ByVal JadvalKalaCode As String) As Task(Of Tuple(Of String, String, Boolean))
+    Public Shared Async Function EbtalBarnameh(ByVal ShomareBeyanname As String, ByVal JadvalKalaCode As String, Optional ByVal InvoiceNumber As String = "", Optional ByVal ShomareHavale As String = "") As Task(Of Tuple(Of String, String, Boolean))
         Dim DamagedReporting As Boolean = False
         ' CInt normalises the number, so "00123" is sent as "123". This runs before the Try, so
         ' non-numeric text or a value beyond the Int32 range throws to the caller instead of
@@ -22,7 +22,7 @@ Partial Public Class Sazman
         Dim striError As String = ""
         Dim strShomarePRO As String = ""
         Try
-            Call WriteToLogFile(My.Resources.str_SazmanConnection)
+            Call Log(My.Resources.str_SazmanConnection)
             Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
             ' The stored credentials are decrypted on every call. A new client is built and opened
             ' for each request.
@@ -66,12 +66,12 @@ Partial Public Class Sazman
     ''' <summary>
     ''' Looks up a truck by smart-card number. Returns (vehicle fields, collected errors).
     ''' </summary>
-    Public Shared Async Function receiveFreighter(ByVal SmartCardNumber As String) As Task(Of Tuple(Of Str_Navgan, String))
+    Public Shared Async Function NavganInf(ByVal SmartCardNumber As String) As Task(Of Tuple(Of Str_Navgan, String))
         Dim str_Freighter As Str_Navgan = Nothing
         Dim striError As String = ""
         Try
             Dim smartCardNumberVal As String = SmartCardNumber
-            Call WriteToLogFile(My.Resources.str_SazmanConnection)
+            Call Log(My.Resources.str_SazmanConnection)
             Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
@@ -134,64 +134,5 @@ Partial Public Class Sazman
         ' Check the error string first. On a fault, the first item holds whatever was filled
         ' before the exception.
         Return New Tuple(Of Str_Navgan, String)(str_Freighter, striError)
-    End Function
-    ''' <summary>
-    ''' Looks up a driver by smart-card number. Returns (driver fields, collected errors).
-    ''' </summary>
-    Public Shared Async Function receiveDriver(ByVal SmartCardNumber As String) As Task(Of Tuple(Of Str_Driver, String))
-        Dim str_Driver As Str_Driver = Nothing
-        Dim striError As String = ""
-        Try
-            Dim smartCardNumberVal As String = SmartCardNumber
-            Call WriteToLogFile("در حال اتصال به سازمان بار...")
-            Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
-            client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
-            client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
-            client.Open()
-            Dim information As New DriverInfo()
-
-            information = Await client.GetDriverBySmartCardNoAsync(smartCardNumberVal)
-
-            If information Is Nothing Then
-                striError += "اخطار : شماره هوشمند راننده وجود ندارد!"
-            Else
-                str_Driver.CartHooshmand = Convert.ToString(information.CardNumber.ToString)
-                str_Driver.Name = Convert.ToString(information.FirstName & " " & information.LastName)
-                str_Driver.Code = Convert.ToString(information.DutyCode)
-                str_Driver.CodeMeli = Convert.ToString(information.NationalCode)
-                str_Driver.Mobile = Convert.ToString(information.Mobile)
-                str_Driver.Telephone = Convert.ToString(information.MobileNumber)
-                str_Driver.Avatag = Convert.ToString(information.Carriage)
-                str_Driver.Coorporation = Convert.ToString(information.AgencyDutyTitle)
-                str_Driver.NoveKart = Convert.ToString(information.DriverCardType)
-                str_Driver.ModirFaaliat = Convert.ToString(information.AgentName)
-
-                ' This second call depends on the card and national numbers from the first
-                ' response, so it is made only when the driver was found. If it faults, the fields
-                ' already filled are still returned with the error.
-                Dim ff = Await client.GetDriverPersianBirthDateAsync(Convert.ToString(information.CardNumber.ToString), Convert.ToString(information.NationalCode))
-                ' The parts are joined without padding. Year 1365, month 3, day 7 gives
-                ' "1365/3/7".
-                str_Driver.TarikhTavaloed = Convert.ToString(ff.Year & "/" & ff.Month & "/" & ff.Day)
-            End If
-        Catch ex As FaultException(Of SazmanService.ValidationFault)
-            Dim FaultMessage As FaultException(Of SazmanService.ValidationFault) = ex
-            For Each item In FaultMessage.Detail.ValidaitonFaultItems
-                striError &= item.ErrorCode & " --> " & item.ErrorDescription.ToString & vbCrLf
-            Next
-        Catch ex As FaultException(Of SazmanService.AccessControlFault)
-            Dim FaultMessage As FaultException(Of SazmanService.AccessControlFault) = ex
-            striError &= FaultMessage.Message & vbCrLf
-        Catch ex As FaultException(Of SazmanService.ServiceInternalFault)
-            Dim FaultMessage As FaultException(Of SazmanService.ServiceInternalFault) = ex
-            striError &= FaultMessage.Message & vbCrLf
-        Catch ex As FaultException
-            Dim FaultMessage As FaultException = ex
-            striError &= FaultMessage.Message & vbCrLf
-        Catch ex As Exception
-            striError &= ex.Message & vbCrLf
-        End Try
-
-        Return New Tuple(Of Str_Driver, String)(str_Driver, striError)
     End Function
 End Class

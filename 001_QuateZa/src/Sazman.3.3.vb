@@ -19,7 +19,7 @@ Partial Public Class Sazman
     ''' IsSuccessful. Any caught exception leaves it False and puts the message in the error text
     ''' instead of propagating.
     ''' </summary>
-    Public Shared Async Function InquiryRealPerson(pAccountName As String, pCodeMeli As String) As Task(Of Tuple(Of String, String, Boolean))
+    Public Shared Async Function EstelamCodeMelli(pCodeMeli As String) As Task(Of Tuple(Of String, String, Boolean))
 
         Dim err As String = ""
         Dim exm As String = ""
@@ -66,8 +66,8 @@ Partial Public Class Sazman
         Catch ex As FaultException(Of SazmanService.ValidationFault)
             ' Validation items are joined as "code :  description , ", each ending with a
             ' separator. For example, two items give "A :  x , B :  y , ".
-            Dim faults As SazmanService.ValidationFaultItem() = ex.Detail.ValidaitonFaultItems
-            For Each item As SazmanService.ValidationFaultItem In faults
+            Dim faults As SazmanService.ValidaitonFaultItem() = ex.Detail.ValidaitonFaultItems
+            For Each item As SazmanService.ValidaitonFaultItem In faults
                 err = err & item.ErrorCode & " :  " & item.ErrorDescription.ToString() & " , "
             Next
         Catch ex As FaultException(Of SazmanService.AccessControlFault)
@@ -83,10 +83,10 @@ Partial Public Class Sazman
 
     End Function
     ''' <summary>
-    ''' Same result shape and error handling as InquiryRealPerson, but for a company registration
+    ''' Same result shape and error handling as EstelamCodeMelli, but for a company registration
     ''' number.
     ''' </summary>
-    Public Shared Async Function InquiryLegalPerson(pAccountName As String, pShenaseMelli As String) As Task(Of Tuple(Of String, String, Boolean))
+    Public Shared Async Function EstelamShenaseMelli(pShenaseMelli As String) As Task(Of Tuple(Of String, String, Boolean))
 
         Dim err As String = ""
         Dim exm As String = ""
@@ -126,8 +126,8 @@ Partial Public Class Sazman
             If tempres.WarningDesc <> "" Then exm = exm & tempres.WarningDesc & vbNewLine
             If tempres.ErrorDesc <> "" Then exm = exm & tempres.ErrorDesc & vbNewLine
         Catch ex As FaultException(Of SazmanService.ValidationFault)
-            Dim faults As SazmanService.ValidationFaultItem() = ex.Detail.ValidaitonFaultItems
-            For Each item As SazmanService.ValidationFaultItem In faults
+            Dim faults As SazmanService.ValidaitonFaultItem() = ex.Detail.ValidaitonFaultItems
+            For Each item As SazmanService.ValidaitonFaultItem In faults
                 err = err & item.ErrorCode & " :  " & item.ErrorDescription.ToString() & " , "
             Next
         Catch ex As FaultException(Of SazmanService.AccessControlFault)
@@ -148,7 +148,7 @@ Partial Public Class Sazman
     ''' Unlike the person inquiries, this summary puts SuccessfulDesc and the service messages
     ''' before the name and address.
     ''' </summary>
-    Public Shared Async Function InquiryPostalCode(pAccountName As String, pPostCode As String, Optional pShenaseMelli As String = Nothing) As Task(Of Tuple(Of String, String, Boolean))
+    Public Shared Async Function EstelamCodePosti(pPostCode As String, Optional pShenaseMelli As String = Nothing) As Task(Of Tuple(Of String, String, Boolean))
 
         Dim err As String = ""
         Dim exm As String = ""
@@ -189,8 +189,8 @@ Partial Public Class Sazman
             If tempres.FullAddress <> "" Or Not IsNothing(tempres.FullAddress) Then exm = exm & vbNewLine & tempres.FullAddress
 
         Catch ex As FaultException(Of SazmanService.ValidationFault)
-            Dim faults As SazmanService.ValidationFaultItem() = ex.Detail.ValidaitonFaultItems
-            For Each item As SazmanService.ValidationFaultItem In faults
+            Dim faults As SazmanService.ValidaitonFaultItem() = ex.Detail.ValidaitonFaultItems
+            For Each item As SazmanService.ValidaitonFaultItem In faults
                 err = err & item.ErrorCode & " :  " & item.ErrorDescription.ToString() & " , "
             Next
         Catch ex As FaultException(Of SazmanService.AccessControlFault)
@@ -229,8 +229,8 @@ Partial Public Class Sazman
             com.Close()
             exm = tempres.ToString()
         Catch ex As FaultException(Of SazmanService.ValidationFault)
-            Dim faults As SazmanService.ValidationFaultItem() = ex.Detail.ValidaitonFaultItems
-            For Each item As SazmanService.ValidationFaultItem In faults
+            Dim faults As SazmanService.ValidaitonFaultItem() = ex.Detail.ValidaitonFaultItems
+            For Each item As SazmanService.ValidaitonFaultItem In faults
                 err = err & item.ErrorCode & " :  " & item.ErrorDescription.ToString() & " , "
             Next
         Catch ex As FaultException(Of SazmanService.AccessControlFault)

@@ -7,12 +7,12 @@ Partial Public Class Sazman
     ''' Callers always get a Str_Driver, never Nothing. Check the message first: if it is non-empty,
     ''' the driver fields may be unset.
     ''' </summary>
-    Public Shared Async Function GetDriverAsync(ByVal CodeMeli As String) As Task(Of Tuple(Of Str_Driver, String))
+    Public Shared Async Function DriverInf(ByVal CodeMeli As String) As Task(Of Tuple(Of Str_Driver, String))
 
         Dim strDriver As New Str_Driver
         Dim ErrMSG As String = ""
         Try
-            LogIt("u8000")
+            Log("u8000")
             Dim client As New TRNServiceClient(binding, adress)
             ' Credentials must be set before Open, because WCF does not accept credential changes
             ' on an opened client.

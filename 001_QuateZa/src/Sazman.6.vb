@@ -13,7 +13,7 @@ Partial Public Class Sazman
     ''' report text and Item2 is the error text. Both can be non-empty when a failure happens
     ''' partway through the report.
     ''' </summary>
-    Private Shared Async Function FactoryServices_GetBillOfLadingByDriver(driverNationalId As String) As Task(Of Tuple(Of String, String))
+    Public Shared Async Function DriverInf10Day(driverNationalId As String) As Task(Of Tuple(Of String, String))
 
         Dim NationalCode As String = driverNationalId
         ' The names are easy to mix up: text collects error messages for Item2, and text_ collects

@@ -8,7 +8,7 @@ Partial Public Class Sazman
         ''' an exception thrown inside the ValidationFault handler, every error is caught and
         ''' reported through the second tuple item rather than thrown.
         ''' </summary>
-        Public Async Function deed(NumberKeshti As String, bilNumberText As String) As Task(Of Tuple(Of String, String, String))
+        Public Shared Async Function EstelamBarnameCS(bilNumberText As String, NumberKeshti As String) As Task(Of Tuple(Of String, String, String))
 
             Dim bilNumber As String = bilNumberText
             Dim result As String = ""
@@ -637,7 +637,7 @@ Partial Public Class Sazman
                 End If
 
             Catch ex As FaultException(Of ValidationFault)
-                For Each f As ValidationFaultItem In ex.Detail.ValidaitonFaultItems
+                For Each f As ValidaitonFaultItem In ex.Detail.ValidaitonFaultItems
                     ' An exception thrown inside this Catch block, for example when Detail or
                     ' ErrorDescription is Nothing, is not handled by the later Catch clauses. It
                     ' leaves the method and faults the returned task instead of being added to

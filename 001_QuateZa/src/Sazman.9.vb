@@ -21,7 +21,7 @@ Partial Public Class Sazman
         Dim result As Boolean = False
         Try
             'step=0.3
-            Log.Write("Check_Eslahiye_Real beging.")
+            Log("Check_Eslahiye_Real beging.")
 
             ' Credentials must be set before Open, because WCF locks client credentials once the
             ' channel is opened.

@@ -9,20 +9,21 @@ Partial Public Class Sazman
 
 
     ''' <summary>
-    ''' Returns (status, price). The price is filled only when the service status is exactly "OK";
-    ''' any other status comes back with an empty price.
+    ''' Returns (price, error text). The price is filled only when the status is "OK", that is when
+    ''' the inquiry brought no error text; otherwise the price is empty and the error text comes
+    ''' back.
     ''' </summary>
     Public Shared Async Function OrfOstanPrice_Inquiry(OriginCode As Integer, DestCode As Integer, BargirCode As Long, KalaCode As Integer, weight As Double, isteraffic As Boolean) As Task(Of Tuple(Of String, String))
         Dim Result As Tuple(Of String, String)
         Dim r1 As String, r2 As String, r3 As String
-        Dim r = Await API.OrfOstanPrice_Inquiry(OriginCode, DestCode, BargirCode, KalaCode, weight, isteraffic)
+        Dim r = Await Inquiry_OrfOstanPriceAsync(OriginCode, DestCode, BargirCode, KalaCode, weight, isteraffic)
         r1 = r.Item1
         r2 = r.Item2
-        r3 = r.Item3
+        r3 = If(r2 = "", "OK", r2)
         If r3 = "OK" Then
-            Result = New Tuple(Of String, String)(r3, r1)
+            Result = New Tuple(Of String, String)(r1, "")
         Else
-            Result = New Tuple(Of String, String)(r3, "")
+            Result = New Tuple(Of String, String)("", r3)
         End If
         Return Result
     End Function
@@ -36,7 +37,7 @@ Partial Public Class Sazman
         Dim Result As Tuple(Of String, String)
         Dim str As String = ""
         Dim bl As New BillOfLading
-        Dim r As InquiryResponse = New InquiryResponse
+        Dim r As String = ""
         Dim list = db.CompanyInf
         Dim item As CompanyInf = list.FirstOrDefault()
         Dim p = New MD.PersianDateTime.PersianDateTime(Now)
@@ -67,8 +68,8 @@ Innercall:
         Try
 
 
-            Config_Lib.WriteConfigRun("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
-            Dim strAdress As String = adress
+            Log("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
+            Dim strAdress = adress
             Dim b = binding
             Dim v As New TRNServiceClient(b, strAdress)
             ' Credentials are decrypted from the stored settings on every call, before the channel
@@ -76,7 +77,7 @@ Innercall:
             v.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             v.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             v.Open()
-            r = Await v.InsertBillOfLadingAsync(bl)
+            r = Await v.Inquiry_BarnamehTraceCodeAsync(CInt(shomarebarnameh), serialbarnameh)
             v.Close()
         Catch ex As FaultException(Of ValidationFault)
             Dim fault = ex
@@ -115,8 +116,8 @@ Innercall:
 
         End Try
 #End Region
-        ' If the call failed, r is still the freshly created InquiryResponse. Callers must check
-        ' the message text to tell failure from success.
+        ' If the call failed, r is still empty. Callers must check the message text to tell
+        ' failure from success.
         Result = New Tuple(Of String, String)(r.ToString(), str)
         Return Result
 
@@ -149,7 +150,7 @@ Innercall:
         End If
         '--------------------------------------------
         Try
-            Config_Lib.WriteConfigRun("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
+            Log("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
             Dim v As New TRNServiceClient(binding, adress)
             v.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             v.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)

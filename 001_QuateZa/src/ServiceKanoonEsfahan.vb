@@ -40,7 +40,8 @@ Public Class ServiceKanoonEsfahan
                 Dim content As String = New StreamReader(ex.Response.GetResponseStream()).ReadToEnd().ToString()
                 If content.Contains("Authorization has been denied for this request") Or content.Contains("شما به این قسمت دسترسی ندارید") Then
                     Dim newtoken As String = gettoken()
-                    SendBarnameh = SendBarnameh(Idbarnameh, "")
+                    If newtoken = "error" Then Return "توکن یافت نشد"
+                    SendBarnameh = SendBarnameh(Idbarnameh, statusmain)
                     Exit Function
                 End If
                 SendBarnameh = ex.Message.ToString
@@ -58,7 +59,7 @@ Public Class ServiceKanoonEsfahan
                     If newtoken = "error" Then
                         Return "توکن یافت نشد"
                     Else
-                        Dim newbar As String = SendBarnameh(Idbarnameh, "")
+                        Dim newbar As String = SendBarnameh(Idbarnameh, statusmain)
                         Return newbar
                     End If
                 End If

@@ -18,7 +18,7 @@ Public Class email
         _SmtpClient.Host = emailaddress(0)
         _SmtpClient.EnableSsl = True
         Dim _MailMessage As New MailMessage()
-        _MailMessage.From = New MailAddress("پشتیبان سامانه")
+        _MailMessage.From = New MailAddress(emailaddress(2), "پشتیبان سامانه")
         Dim emailresult As String = Nothing
         Dim passwoedresult As String = Nothing
         Dim s As String = emails

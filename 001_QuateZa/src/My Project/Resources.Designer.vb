@@ -11,6 +11,36 @@ Namespace My.Resources
         End Property
 
         ' services
+        Friend ReadOnly Property str_SazmanConnection As String
+            Get
+                Return ResourceManager.GetString("str_SazmanConnection")
+            End Get
+        End Property
+
+        Friend ReadOnly Property str_InvalidSmartCardNumber As String
+            Get
+                Return ResourceManager.GetString("str_InvalidSmartCardNumber")
+            End Get
+        End Property
+
+        Friend ReadOnly Property str_CodeMahalShomareGozariPakeNashode As String
+            Get
+                Return ResourceManager.GetString("str_CodeMahalShomareGozariPakeNashode")
+            End Get
+        End Property
+
+        Friend ReadOnly Property str_MahalShomareGozariPakeNashode As String
+            Get
+                Return ResourceManager.GetString("str_MahalShomareGozariPakeNashode")
+            End Get
+        End Property
+
+        Friend ReadOnly Property str_RequestNumber As String
+            Get
+                Return ResourceManager.GetString("str_RequestNumber")
+            End Get
+        End Property
+
 
         ' print
 

@@ -40,10 +40,16 @@ Namespace SazmanService
         End Sub
         
         ''' <summary>
+        ''' The client made last, which Sazman.Abort drops.
+        ''' </summary>
+        Friend Shared Last As TRNServiceClient
+        
+        ''' <summary>
         ''' Needs no config entry, because the binding and the address fully define the endpoint.
         ''' </summary>
         Public Sub New(ByVal binding As System.ServiceModel.Channels.Binding, ByVal remoteAddress As System.ServiceModel.EndpointAddress)
             MyBase.New(binding, remoteAddress)
+            Last = Me
         End Sub
         
         ''' <summary>
