@@ -420,26 +420,26 @@ Partial Public Class Sazman
             Try
                 text_ += "کد عضویت : " & NewBill.secondDriver.NationalId & " " + VBCrLf
                 Try
-                    text_ += "نام  راننده اول : " & NewBill.secondDriver.Name & " " + VBCrLf
+                    text_ += "نام  راننده دوم : " & NewBill.secondDriver.Name & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "نام  راننده اول : " & NewBill.secondDriver.Name & " " + VBCrLf
+                    text_ += "نام  راننده دوم : " & NewBill.secondDriver.Name & " " + VBCrLf
                 End Try
                 Try
-                    text_ += "نام خانوادگی راننده اول : " & NewBill.secondDriver.Family & " " + VBCrLf
+                    text_ += "نام خانوادگی راننده دوم : " & NewBill.secondDriver.Family & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "نام خانوادگی راننده اول : ----------"
-                End Try
-
-                Try
-                    text_ += "نام پدر راننده اول : " & NewBill.secondDriver.FatherName & " " + VBCrLf
-                Catch ex As Exception
-                    text_ += "نام پدر راننده اول : ----------"
+                    text_ += "نام خانوادگی راننده دوم : ----------"
                 End Try
 
                 Try
-                    text_ += "محل تولد راننده اول : " & NewBill.secondDriver.BirthCityName & " " + VBCrLf
+                    text_ += "نام پدر راننده دوم : " & NewBill.secondDriver.FatherName & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "محل تولد راننده اول : ----------"
+                    text_ += "نام پدر راننده دوم : ----------"
+                End Try
+
+                Try
+                    text_ += "محل تولد راننده دوم : " & NewBill.secondDriver.BirthCityName & " " + VBCrLf
+                Catch ex As Exception
+                    text_ += "محل تولد راننده دوم : ----------"
                 End Try
 
 
@@ -451,9 +451,9 @@ Partial Public Class Sazman
                 End Try
 
                 Try
-                    text_ += "شماره سند خودرو راننده اول : " & NewBill.secondDriver.CertifcateNumber & " " + VBCrLf
+                    text_ += "شماره سند خودرو راننده دوم : " & NewBill.secondDriver.CertifcateNumber & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "شماره سند خودرو راننده اول : ----------"
+                    text_ += "شماره سند خودرو راننده دوم : ----------"
                 End Try
                 Try
                     Dim NewPersianDate As New QuateZa.SazmanService.PersianDate
@@ -462,15 +462,15 @@ Partial Public Class Sazman
                     NewPersianDate.Month = NewBill.secondDriver.CardValidationDate.Month
                     NewPersianDate.Year = NewBill.secondDriver.CardValidationDate.Year
 
-                    text_ += "زمان انقضای گواهینامه  راننده اول : " & Convert.ToString(NewPersianDate.Year & "/" & NewPersianDate.Month & "/" & NewPersianDate.Day) & " " + VBCrLf
+                    text_ += "زمان انقضای گواهینامه  راننده دوم : " & Convert.ToString(NewPersianDate.Year & "/" & NewPersianDate.Month & "/" & NewPersianDate.Day) & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "زمان انقضای گواهینامه  راننده اول : ----------"
+                    text_ += "زمان انقضای گواهینامه  راننده دوم : ----------"
                 End Try
 
                 Try
-                    text_ += "شهر صدور گواهینامه  راننده اول : " & NewBill.secondDriver.CertifcateIssueCityName & " " + VBCrLf
+                    text_ += "شهر صدور گواهینامه  راننده دوم : " & NewBill.secondDriver.CertifcateIssueCityName & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "شهر صدور گواهینامه  راننده اول : ----------"
+                    text_ += "شهر صدور گواهینامه  راننده دوم : ----------"
                 End Try
 
                 Try
@@ -478,19 +478,19 @@ Partial Public Class Sazman
                     Select Case statu
 
                         Case "1"
-                            text_ += "وضعیت راننده اول:فعال " & " " + VBCrLf
+                            text_ += "وضعیت راننده دوم:فعال " & " " + VBCrLf
                         Case "2"
-                            text_ += "وضعیت راننده اول:فعال " & " " + VBCrLf
+                            text_ += "وضعیت راننده دوم:فعال " & " " + VBCrLf
                         Case "3"
-                            text_ += "وضعیت راننده اول:غیر فعال " & " " + VBCrLf
+                            text_ += "وضعیت راننده دوم:غیر فعال " & " " + VBCrLf
                         Case "4"
-                            text_ += "وضعیت راننده اول:غیر فعال " & " " + VBCrLf
+                            text_ += "وضعیت راننده دوم:غیر فعال " & " " + VBCrLf
                         Case Else
-                            text_ += "وضعیت راننده اول:" & Convert.ToString(NewBill.secondDriver.IsActive) & " " + VBCrLf
+                            text_ += "وضعیت راننده دوم:" & Convert.ToString(NewBill.secondDriver.IsActive) & " " + VBCrLf
 
                     End Select
                 Catch ex As Exception
-                    text_ += "وضعیت سرویس راننده اول : ----------"
+                    text_ += "وضعیت سرویس راننده دوم : ----------"
                 End Try
 
                 Try
@@ -499,26 +499,26 @@ Partial Public Class Sazman
                     ' non-numeric value lands in the catch, not in Case Else.
                     Select Case Dri2TypeStr
                         Case 1
-                            text_ += "نوع راننده اول:راننده کشنده " & " " + VBCrLf
+                            text_ += "نوع راننده دوم:راننده کشنده " & " " + VBCrLf
                         Case 2
-                            text_ += "نوع راننده اول:راننده تریلی " & " " + VBCrLf
+                            text_ += "نوع راننده دوم:راننده تریلی " & " " + VBCrLf
                         Case 3
-                            text_ += "نوع راننده اول:راننده کفی " & " " + VBCrLf
+                            text_ += "نوع راننده دوم:راننده کفی " & " " + VBCrLf
                         Case 4
-                            text_ += "نوع راننده اول:راننده کانتینر چی " & " " + VBCrLf
+                            text_ += "نوع راننده دوم:راننده کانتینر چی " & " " + VBCrLf
                         Case Else
-                            text_ += "نوع راننده اول : " & Convert.ToString(NewBill.secondDriver.Driver_Type) & " " + VBCrLf
+                            text_ += "نوع راننده دوم : " & Convert.ToString(NewBill.secondDriver.Driver_Type) & " " + VBCrLf
                     End Select
 
                 Catch ex As Exception
-                    text_ += "نوع راننده اول : ----------"
+                    text_ += "نوع راننده دوم : ----------"
                 End Try
 
 
                 Try
-                    text_ += "نوع گواهینامه راننده اول : " & Convert.ToString(NewBill.secondDriver.NOVE_GAVAHINAMEH) & " " + VBCrLf
+                    text_ += "نوع گواهینامه راننده دوم : " & Convert.ToString(NewBill.secondDriver.NOVE_GAVAHINAMEH) & " " + VBCrLf
                 Catch ex As Exception
-                    text_ += "نوع گواهینامه راننده اول : ----------"
+                    text_ += "نوع گواهینامه راننده دوم : ----------"
                 End Try
 
                 Try
