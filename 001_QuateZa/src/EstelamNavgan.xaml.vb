@@ -42,6 +42,7 @@ Public Class EstelamNavgan
                 busyIndicator.IsBusy = False
                 txtcodehooshmand.Tag = txtcodehooshmand.Text
                 txt.Text = NavganText(info.Item1)
+                txtnovekeshande.Text = info.Item1.NoveKeshande
                 lbltime.Content = "تاریخ استخراج اطلاعات:‌" + New MD.PersianDateTime.PersianDateTime(Now).ToString()
             End If
         End If
