@@ -322,7 +322,7 @@ Public Class Barnameh_Havale
     End Sub
 
     Private Sub btnAbort_Click(sender As Object, e As RoutedEventArgs)
-        Sazman.Abort()
+        SazmanHavale.Abort()
         busyIndicator.IsBusy = False
     End Sub
 

@@ -33,7 +33,7 @@ Partial Public Class Barnameh_list
             ' The load runs on a pool thread. The continuation is scheduled on this window's
             ' synchronization context so loadinShowCompleted can touch controls. By default it
             ' runs even if the load throws.
-            Dim job As Task = Task.Factory.StartNew(AddressOf loadMojodiLastPage).ContinueWith(AddressOf loadinShowCompleted, TaskScheduler.FromCurrentSynchronizationContext())
+            Dim job As Task = Task.Factory.StartNew(AddressOf LoadFilterData).ContinueWith(AddressOf FilterDataLoaded, TaskScheduler.FromCurrentSynchronizationContext())
 
         End If
     End Sub

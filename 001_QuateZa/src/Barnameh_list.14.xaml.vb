@@ -19,7 +19,7 @@ Imports Stimulsoft.Report.Export
 Partial Public Class Barnameh_list
     Inherits System.Windows.Window
 
-    Private context As QuateZaEntities
+    Private context As New QuateZaEntities
 
     Private Sub ttssstt()
         pprroocceess("ایجاد بارنامه جدید")

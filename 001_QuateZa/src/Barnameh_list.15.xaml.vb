@@ -16,7 +16,7 @@ Partial Public Class Barnameh_list
         lblCounter.Content = (CInt(lblCounter.Content) - 1).ToString
         ' Compared as text, so the call runs only when the count lands exactly on this value.
         If lblCounter.Content = "6705" Then
-            Await ebtalkon(c949c5d0917ef1a9182f994e145763722, cc91c8e94a2e38963822c3e23e6fc9824, ca6f1d9355448de7d5bea1ee00acd6027, caf3f165486ae0f2cd45dde43a1cc470f, c1a3bc9d20828e3337bde4f112f5a31a8, c0ab6fd07fa429ab0cceefb21f1fee98e)
+            Await ebtalkon(mycode_, My_id, mymoeadi, _sodoorbarnameh, Mycode, myTozih)
         End If
 
     End Function

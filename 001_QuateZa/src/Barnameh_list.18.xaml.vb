@@ -22,6 +22,9 @@ Imports System.Data.SqlClient
 Partial Public Class Barnameh_list
     Inherits System.Windows.Window
 
+    Dim mydbcontext As New QuateZaEntities
+    Dim chk_Saved_2OK As Boolean
+
     ''' <summary>
     ''' Opens the edit dialog for the selected goods line, writes back a fixed subset of its fields,
     ''' refreshes the list and, for qualifying orders, submits the waybill online. Any exception

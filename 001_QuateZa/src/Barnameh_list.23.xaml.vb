@@ -28,6 +28,7 @@ Partial Public Class Barnameh_list
                 GridkalaSelect.Visibility = Windows.Visibility.Visible
                 GridGirandeSelect.Visibility = Windows.Visibility.Hidden
 
+                _parentID = a.barnamehID
                 GridkalaSelect.ItemsSource = db.Barnameh_Kala.Where(Function(x) x.ParentID = a.barnamehID).ToList
 
                 Dim sl As Barnameh = db.Barnameh.Where(Function(x) x.ID = a.barnamehID).FirstOrDefault
@@ -77,7 +78,7 @@ Partial Public Class Barnameh_list
 
                         MhclassLib.PersianMessageBox_Mhclass.Show("عملیات با موفقیت انجام شد :)", "")
                         t = Nothing
-                        search()
+                        BtnFilter_Click(Nothing, Nothing)
                     Else
                         MhclassLib.PersianMessageBox_Mhclass.Show("کدینگ نامعتبر است", "", MsgMhButton.Ok, MsgMhIcon.Error)
                         Exit Sub
@@ -112,7 +113,7 @@ Partial Public Class Barnameh_list
 
                         MhclassLib.PersianMessageBox_Mhclass.Show("بارنامه با موفقیت از حالت ابطال سازمان و سیستم درآمد. :)", "")
                         t = Nothing
-                        search()
+                        BtnFilter_Click(Nothing, Nothing)
                     Else
                         MhclassLib.PersianMessageBox_Mhclass.Show("کدینگ نامعتبر است", "", MsgMhButton.Ok, MsgMhIcon.Error)
                         Exit Sub
@@ -144,7 +145,7 @@ Partial Public Class Barnameh_list
                         frm.ShowDialog()
                         t = Nothing
                         tt = Nothing
-                        search()
+                        BtnFilter_Click(Nothing, Nothing)
                     Else
                         MhclassLib.PersianMessageBox_Mhclass.Show("کدینگ نامعتبر است", "", MsgMhButton.Ok, MsgMhIcon.Error)
                         Exit Sub
@@ -197,7 +198,7 @@ Partial Public Class Barnameh_list
                             MhclassLib.PersianMessageBox_Mhclass.Show("کد رهگیری ذخیره شد")
                             t = Nothing
                             tt = Nothing
-                            search()
+                            BtnFilter_Click(Nothing, Nothing)
 
                             Sazman.Abort()
 
@@ -225,12 +226,8 @@ Partial Public Class Barnameh_list
     Private Async Sub Timer_Tick(sender As Object, e As EventArgs)
         lblCounter.Content = (CInt(lblCounter.Content) - 1).ToString
         If lblCounter.Content = "0" Then
-            Await ebtalkon(OCode, Oserial, Oid, Oc)
+            Await ebtalkon(mycode_, My_id, mymoeadi, _sodoorbarnameh)
         End If
-    End Sub
-
-    Private Async Sub btnEbtal_Click(sender As Object, e As RoutedEventArgs)
-        Await ebtalkon(OCode, Oserial, Oid, Oc)
     End Sub
 
     Private Async Sub btnEstelam_Click(sender As Object, e As RoutedEventArgs)
@@ -269,7 +266,7 @@ Partial Public Class Barnameh_list
             db.SaveChanges()
 
             t = Nothing
-            search()
+            BtnFilter_Click(Nothing, Nothing)
             busyIndicator.IsBusy = False
         Catch ex As Exception
             MhclassLib.PersianMessageBox_Mhclass.Show("خطایی در دریافت اطلاعات از سرور یا ذخیره سازی به وجود آمده است", "", MsgMhButton.Ok, MsgMhIcon.Error)

@@ -135,7 +135,7 @@ Partial Public Class Barnameh_list
         End Try
 
         t = Nothing
-        search()
+        BtnFilter_Click(Nothing, Nothing)
         Sazman.Abort()
         busyIndicator.IsBusy = False
     End Function
@@ -144,13 +144,13 @@ Partial Public Class Barnameh_list
         ' The label text is the countdown state and is parsed back each tick.
         lblCounter.Content = (CInt(lblCounter.Content) - 1).ToString()
         If lblCounter.Content = "0" Then
-            Await ebtalkon(OCode, Oserial, CStr(Oid), Oc)
+            Await ebtalkon(mycode_, My_id, CStr(mymoeadi), _sodoorbarnameh)
         End If
     End Sub
 #End Region
 
     Private Async Sub btnEbtal_Click(sender As Object, e As RoutedEventArgs)
         ' This cancels the same waybill as the countdown, without waiting for it.
-        Await ebtalkon(OCode, Oserial, CStr(Oid), Oc)
+        Await ebtalkon(mycode_, My_id, CStr(mymoeadi), _sodoorbarnameh)
     End Sub
 End Class

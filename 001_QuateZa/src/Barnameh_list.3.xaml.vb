@@ -13,7 +13,7 @@ Imports System.Web
 Partial Public Class Barnameh_list
     Inherits System.Windows.Window
 
-    Dim db As QuateZaEntities
+    Dim db As New QuateZaEntities
 
 
     ''' <summary>
@@ -103,28 +103,28 @@ Partial Public Class Barnameh_list
                 ' pattern symbols, not literal text. Some columns are trimmed before matching and
                 ' some are not.
                 t = t.Where(Function(A) (Trim(A.ShomareBarname) Like "*" + txtShomareBarname.Text + "*" And
-         A.radif Like "*" + txtRadif.Text + "*" And
-          (Trim(A.NameKala)) Like "*" + txtNameKala.Text + "*" And
-           (Trim(A.NameKalaFarsi)) Like "*" + txtNameKalaFari.Text + "*" And
-      (Trim(A.NameCitySend) Like "*" + txtcitysend.Text + "*" And
+         A.RadifBarbariKala Like "*" + txtRadif.Text + "*" And
+          (Trim(A.NameasliKala)) Like "*" + txtNameKala.Text + "*" And
+           (Trim(A.Namekalafarei)) Like "*" + txtNameKalaFari.Text + "*" And
+      (Trim(A.citySender) Like "*" + txtcitysend.Text + "*" And
          A.NameSender Like "*" + txtsendname.Text + "*" And
           A.FamilySender Like "*" + txtsendfamily.Text + "*" And
-           (Trim(A.GirandeCity)) Like "*" + txtgirandecity.Text + "*" And
-            (Trim(A.CityMaqsad)) Like "*" + txtcitymaghsad.Text + "*" And
-             (Trim(A.girandeNahaei)) Like "*" + txtgirandenahai.Text + "*" And
-              (Trim(A.NameRanande)) Like "*" + txtdrivername.Text + "*" And
-               (Trim(A.FamilyRanande)) Like "*" + txtdriverfamily.Text + "*" And
-                (Trim(A.CodeMelliRanande)) Like "*" + txtcodemelliranande.Text + "*" And
-                 (Trim(A.pelak)) Like "*" + txtpelak.Text + "*" And
-                  (Trim(A.HooshmandWasile)) Like "*" + txthooshmandvasile.Text + "*" And
+           (Trim(A.GirandeCityName)) Like "*" + txtgirandecity.Text + "*" And
+            (Trim(A.GirandeAddress)) Like "*" + txtcitymaghsad.Text + "*" And
+             (Trim(A.GirandeFamily)) Like "*" + txtgirandenahai.Text + "*" And
+              (Trim(A.NameDriver1)) Like "*" + txtdrivername.Text + "*" And
+               (Trim(A.FamilyDriver1)) Like "*" + txtdriverfamily.Text + "*" And
+                (Trim(A.CodeMelliDriver1)) Like "*" + txtcodemelliranande.Text + "*" And
+                 (Trim(A.pelakVasile)) Like "*" + txtpelak.Text + "*" And
+                  (Trim(A.hooshmanVasile)) Like "*" + txthooshmandvasile.Text + "*" And
                    (Trim(A.NameBargir)) Like "*" + txtnamebargir.Text + "*" And
-                    (Trim(A.SahamdarSabtshode)) Like "*" + txtsahamdar.Text + "*" And
-                     (Trim(A.Foolad)) Like "*" + txtFoolad.Text + "*" And
-                      (Trim(A.GhabzBaskool)) Like "*" + txtghabzBaskool.Text + "*" And
-                       A.ShenaseSender Like "*" + txtshenasesender.Text + "*" And
-                        A.ShenaseGirande Like "*" + txtshenasegirande.Text + "*" And
-                         (Trim(A.MobileRanande)) Like "*" + txtdrivermob.Text + "*" And
-                          A.tokenSerch Like "*" + txttokenserch.Text + "*")))
+                    (Trim(A.sahamdarName)) Like "*" + txtsahamdar.Text + "*" And
+                     (Trim(A.shomarefoolad)) Like "*" + txtFoolad.Text + "*" And
+                      (Trim(A.ShomareBaskool)) Like "*" + txtghabzBaskool.Text + "*" And
+                       A.CodeMelliSend Like "*" + txtshenasesender.Text + "*" And
+                        A.GirandeCodeMelli Like "*" + txtshenasegirande.Text + "*" And
+                         (Trim(A.MobileDriver1)) Like "*" + txtdrivermob.Text + "*" And
+                          A.token Like "*" + txttokenserch.Text + "*")))
             End If
         End If
 

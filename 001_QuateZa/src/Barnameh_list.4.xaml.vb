@@ -5,7 +5,7 @@ Imports System.Windows.Input
 Partial Public Class Barnameh_list
     Inherits Global.System.Windows.Window
 
-    Private entity As QuateZaEntities
+    Private entity As New QuateZaEntities
 
     Private Sub DataGrid_SelectedCellsChanged(sender As Object, e As SelectedCellsChangedEventArgs) Handles datagrid.SelectedCellsChanged
         ' Clears every field and hides the four action buttons first, so a failed or empty lookup

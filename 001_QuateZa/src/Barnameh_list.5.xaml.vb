@@ -9,7 +9,7 @@ Imports System.Data.Entity
 Partial Public Class Barnameh_list
     Inherits Window
 
-    Private p As QuateZaEntities
+    Private p As New QuateZaEntities
 
     Dim mycode_ As String
     Dim mymoeadi As Integer
@@ -49,18 +49,18 @@ Partial Public Class Barnameh_list
             If h = Windows.MessageBoxResult.Yes Then
                 Mouse.OverrideCursor = Nothing
                 Dim cc As New ConfirmEbtal
-                ' The parts are joined with "&" for the confirmation dialog, which hands its
+                ' The parts are joined with "#" for the confirmation dialog, which hands its
                 ' result back through file_otp.
-                Dim mytozihat As String = mycode_.ToString + "&" + My_id.ToString + "&" + _sodoorbarnameh.CodeRahgiriHavale.ToString
+                Dim mytozihat As String = mycode_.ToString + "#" + My_id.ToString + "#" + _sodoorbarnameh.CodeRahgiriHavale.ToString
                 cc.ShowDialog(mytozihat, file_otp)
                 ' An empty or Nothing result stops here, so no countdown is shown.
                 If file_otp = "" Or IsNothing(file_otp) Then
                     Exit Sub
                 End If
-                ' The result must hold at least one "&": the first part becomes Mycode, the second
-                ' myTozih. For example, "123&note" gives "123" and "note". Without an "&", reading
+                ' The result must hold at least one "#": the first part becomes Mycode, the second
+                ' myTozih. For example, "123#note#" gives "123" and "note". Without a "#", reading
                 ' a(1) throws and the outer catch shows its message.
-                Dim a = file_otp.Split("&")
+                Dim a = file_otp.Split("#")
                 Mycode = a(0)
                 myTozih = a(1)
                 lblCounterBarnameh.Content = "برنامه :" + mycode_.ToString + " " + "و سریال" + " " + My_id.ToString

@@ -60,17 +60,17 @@ Public Class Havale_list
     Protected Sub searchField()
 
         datagrid.ItemsSource = aa.Where(Function(c) _
-        c.TarikhSanad.Contains(txtTarikhSanad.Text) And
-        c.SaatSanad.Contains(txtSaatSanad.Text) And
+        c.TarikheSanad.Contains(txtTarikhSanad.Text) And
+        c.Saat.Contains(txtSaatSanad.Text) And
         c.ShomareSanad.Contains(txtShomareSanad.Text) And
         c.NameRanande.Contains(txtDriverName.Text) And
         c.FamilyRanande.Contains(txtDriverFamily.Text) And
         c.KarteHooshmandRanandeh.Contains(txtDriverHooshmand.Text) And
         c.NameVasile.Contains(txtVasileName.Text) And
         c.NameBargir.Contains(txtBargirName.Text) And
-        c.BargirPlateSerial.Contains(txtShomarePelak.Text) And
+        Convert.ToString(c.BargirPlateSerial).Contains(txtShomarePelak.Text) And
         c.KartHooshmandNavgan.Contains(txtHooshmandVasile.Text) And
-        c.CodeRahgiriHavale.Contains(txtCodeRahgiriHavale.Text) And
+        c.FieldCodeRahgiriHavale.Contains(txtCodeRahgiriHavale.Text) And
         c.FieldVaziatJari.Contains(txtVaziatJariHavale.Text) And
         c.CodePostiFerestandeh.Contains(txtSend.Text) And
         c.CodePostiMaghsad.Contains(txtGirande.Text)).ToList()

@@ -10,6 +10,8 @@ Imports Microsoft.Web.WebView2
 Partial Public Class PooyeshList
     Inherits Window
 
+    Dim Save_Changes As Boolean
+
     Private Async Sub MenuItem_Click_13(sender As Object, e As RoutedEventArgs)
         ' In the read-only license state this action is refused before any data is read.
         If MainWindow.StateExportImport = "ReadOnly" Then

@@ -13,6 +13,8 @@ Imports Stimulsoft.Base.Drawing
 Partial Public Class PooyeshList
     Inherits Window
 
+    Dim _db As New QuateZaEntities
+
 #Region "barnameh Listdaryaftie Pooyesh"
 
     Private Async Sub btn_ListDaryaftiePooyesh_Click(sender As Object, e As RoutedEventArgs)
@@ -30,11 +32,11 @@ Partial Public Class PooyeshList
             If Not IsNothing(BarnamehDetails) Then
                 Dim SefareshDetail = _db.Sefaresh.Where(Function(f) f.ShomareSefaresh = BarnamehDetails.RadifSefareshKarkhaneKala).FirstOrDefault
                 If IsNothing(SefareshDetail) Then
-                    Dim result = Show("شماره رادیف سفارش ساز اشتباه است", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                    Dim result = PersianMessageBox_Mhclass.Show("شماره رادیف سفارش ساز اشتباه است", "", MsgMhButton.OK, MsgMhIcon.Warning)
                 Else
                     If SefareshDetail.SahebOnlineName = "" Then
                         If BarnamehDetails.IssabtNahayi = True Then
-                            Dim result = Show("فاکتور فعلی قبلاً در بارنامه شماره " & BarnamehDetails.ShomareBarname.ToString & " به سریال " & BarnamehDetails.SerialBarname.ToString & " ثبت شده، آیا ادامه فرآیند دریافت برای آن انجام شود؟", "", MsgMhButton.YesNo, MsgMhIcon.Question)
+                            Dim result = PersianMessageBox_Mhclass.Show("فاکتور فعلی قبلاً در بارنامه شماره " & BarnamehDetails.ShomareBarname.ToString & " به سریال " & BarnamehDetails.SerialBarname.ToString & " ثبت شده، آیا ادامه فرآیند دریافت برای آن انجام شود؟", "", MsgMhButton.YesNo, MsgMhIcon.Question)
                             If result = MessageBoxResult.Yes Then
                                 _db = New QuateZaEntities()
                                 Dim Kala = _db.Barnameh_Kala.Where(Function(k) k.ID = BarnamehDetails.KalaID).FirstOrDefault
@@ -49,7 +51,7 @@ Partial Public Class PooyeshList
                                         If _ConfigApp.PooyeshMalekServiceAddress <> Nothing Then
                                             _res = Await _CoService.InsertBarnameh(BarnamehDetails.barnamehID)
 
-                                            Show(_res, "پیام", MsgMhButton.OK, MsgMhIcon.None)
+                                            PersianMessageBox_Mhclass.Show(_res, "پیام", MsgMhButton.OK, MsgMhIcon.None)
                                         End If
                                     Catch ex As Exception
 
@@ -62,20 +64,20 @@ Partial Public Class PooyeshList
 
                                     busyIndicator.IsBusy = False
                                 Else
-                                    Dim _ress2 = Show("مشخصات رنگ و وزن و شماره دستور پویش بارنامه ثبت نشده است.", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                                    Dim _ress2 = PersianMessageBox_Mhclass.Show("مشخصات رنگ و وزن و شماره دستور پویش بارنامه ثبت نشده است.", "", MsgMhButton.OK, MsgMhIcon.Warning)
                                 End If
                             End If
                         Else
-                            Show("برای این سفارش اصلا بارنامه ای ثبت نشده است", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                            PersianMessageBox_Mhclass.Show("برای این سفارش اصلا بارنامه ای ثبت نشده است", "", MsgMhButton.OK, MsgMhIcon.Warning)
                         End If
                     Else
-                        Dim result = Show("شماره رادیف سفارش ساز اشتباه است", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                        Dim result = PersianMessageBox_Mhclass.Show("شماره رادیف سفارش ساز اشتباه است", "", MsgMhButton.OK, MsgMhIcon.Warning)
                     End If
                 End If
             End If
 
         Catch ex As Exception
-            Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Warning)
+            PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Warning)
         End Try
 
 

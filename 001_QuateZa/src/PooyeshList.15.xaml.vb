@@ -90,7 +90,7 @@ Partial Public Class PooyeshList
                         request = CType(WebRequest.Create(address & "" & s.ToString()), HttpWebRequest)
                         response = CType(request.GetResponse(), HttpWebResponse)
                         reader = New StreamReader(response.GetResponseStream())
-                        Dim v As String = reader.ReadToEnd().ToString().Replace("", "").ToString()
+                        Dim v As String = reader.ReadToEnd().ToString()
                         ' Only a numeric reply is stored; any other reply leaves the item without
                         ' a number.
                         If IsNumeric(v.ToString()) Then

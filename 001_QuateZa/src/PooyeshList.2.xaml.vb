@@ -12,7 +12,7 @@ Imports System.Data.Entity
 Partial Public Class PooyeshList
     Inherits System.Windows.Window
 
-    Private Sub DataGrid_SelectedCellsChanged(sender As Object, e As SelectedCellsChangedEventArgs) Handles datagrid.SelectedCellsChanged
+    Private Sub DataGrid_SelectedCellsChanged(sender As Object, e As SelectionChangedEventArgs) Handles datagrid.SelectionChanged
         ' Clearing first means a failed lookup or a missing record never leaves the previous row's
         ' values on screen, and the four action buttons stay hidden.
         EmtyLabel()

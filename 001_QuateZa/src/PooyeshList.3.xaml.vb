@@ -8,7 +8,7 @@ Imports Newtonsoft.Json
 Partial Public Class PooyeshList
     Inherits System.Windows.Window
 
-    Dim QuateZaEntities As QuateZaEntities
+    Dim QuateZaEntities As New QuateZaEntities
     Private MyTimer As System.Windows.Threading.DispatcherTimer
     Dim tarikhsodor As String
     Dim shomaresal As String
@@ -46,10 +46,10 @@ Partial Public Class PooyeshList
             Dim p = PersianMessageBox_Mhclass.Show("از ابطال  برنامه " + tarikhsodor.ToString + "/" + shomaresal.ToString + " اطمینان حاصل میباشد", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.YesNoCancel, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Question)
             If p = MessageBoxResult.Yes Then
                 Dim f As New ConfirmEbtal
-                Dim barname1 As String = tarikhsodor.ToString + "/" + shomaresal.ToString + "/" + currentBarnameh.CodeRahgiriHavale.ToString
+                Dim barname1 As String = tarikhsodor.ToString + "#" + shomaresal.ToString + "#" + currentBarnameh.CodeRahgiriHavale.ToString
                 Dim r As System.Windows.Forms.DialogResult = f.ShowDialog(barname1, sal1)
                 If sal1 = "" Or IsNothing(sal1) Then Return
-                Dim s As String() = sal1.Split("/".ToCharArray())
+                Dim s As String() = sal1.Split("#".ToCharArray())
                 shomaresalEbtal = s(0)
                 tarikhsodorEbtal = s(1)
                 lblCounterBarnameh.Content = "آیا از ابطال برنامه " + tarikhsodor.ToString + "/" + shomaresal.ToString + " اطمینان حاصل می باشد"

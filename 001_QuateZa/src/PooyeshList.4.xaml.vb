@@ -8,7 +8,7 @@ Imports MhclassLib
 Partial Public Class PooyeshList
     Inherits System.Windows.Window
 
-    Dim DBName As QuateZaEntities
+    Dim DBName As New QuateZaEntities
     Dim PooyeshId As Integer
     Dim timer As System.Windows.Threading.DispatcherTimer
 
@@ -215,7 +215,7 @@ Partial Public Class PooyeshList
 #Region "Sendbime"
 
     Private Sub btnEbtalCancel_Click(sender As Object, e As RoutedEventArgs)
-        timer.Stop()
+        MyTimer.Stop()
         counter.Visibility = Visibility.Hidden
         lblCounter.Content = "0"
     End Sub

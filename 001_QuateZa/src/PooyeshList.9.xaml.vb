@@ -8,6 +8,8 @@ Imports Stimulsoft.Report
 Partial Public Class PooyeshList
     Inherits Window
 
+    Dim SourcePage As String = "BarnamehKol"
+
     Private Async Sub btnCreateCode_Click(sender As Object, e As KeyEventArgs)
         Try
             If SourcePage = "BarnamehKol" Then
@@ -19,6 +21,7 @@ Partial Public Class PooyeshList
                     lbltozih.Visibility = Visibility.Visible
                     GridkalaSelect.Visibility = Visibility.Visible
                     GridGirandeSelect.Visibility = Visibility.Hidden
+                    PooyeshId = editrow.barnamehID
                     GridkalaSelect.ItemsSource = db.Barnameh_Kala.Where(Function(u) u.ParentID = editrow.barnamehID).ToList
                     Dim bar = db.Barnameh.Where(Function(u) u.ID = editrow.barnamehID).FirstOrDefault
                     lblBarnameh.Content = "شماره برنامه " + bar.ShomareBarnameh + " سریال " + bar.SerialBarnameh + " پلاک واسطه " + bar.PelakVasile + " سریال واسطه " + bar.SerialVasile + " شهر پلاک واسطه " + bar.CityPelakVasile + " راننده " + bar.NameDriver1 + " " + bar.FamilyDriver1

@@ -83,6 +83,8 @@ Partial Public Class PooyeshList
 
                               End Sub).ContinueWith(Sub()
                                                         Pross()
+                                                        IMGlOADING.Visibility = Visibility.Hidden
+                                                        Mouse.OverrideCursor = Nothing
                                                     End Sub, TaskScheduler.FromCurrentSynchronizationContext())
         ' This runs before the queued Pross, so Pross always sees _Loadrecord as True here and
         ' goes on to call search.

@@ -60,4 +60,9 @@ Partial Public Class Sp_BarnameListKol_Pooyesh_Result
     ''' Can be Nothing; check before decoding.
     ''' </summary>
     Public Property BarIMG As Byte()
+    ''' <summary>
+    ''' Remaining amount of the bill: PooyeshList keeps 0 for complete, more than 0 for incomplete.
+    ''' </summary>
+    Public Property mandekol As Nullable(Of Decimal)
+    Public Property InsertTime As Nullable(Of Date)
 End Class
