@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Windows.Controls
-Imports System.Windows.Input
 Imports System.Xml.Serialization
 Imports MhclassLib
 
