@@ -192,7 +192,7 @@ Partial Public Class Barnameh_form
             busyIndicator.IsBusy = True
             txtloading.Text = "در حال فراخوانی ..."
 
-            Dim ret = Await SazmanHavale.HavaleBijak(HavaleRahgiri)
+            Dim ret = Await SazmanHavale.EbtalHavale(HavaleRahgiri)
 
             busyIndicator.IsBusy = False
 
