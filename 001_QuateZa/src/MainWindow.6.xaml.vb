@@ -584,9 +584,11 @@ Partial Public Class MainWindow
 
         Dim Token = New Token
         Dim tokenDate = Token.DateValid("ExpDate")
-        ' Three status codes share one message. Any value that is not a known code is taken to be
-        ' the validity date and shown as is.
-        If tokenDate = "NotDone" Then
+        ' DateValid("ExpDate") gives the expiry date, or "Expired" or "Error", shown as at start.
+        ' Any value that is not a known code is taken to be the validity date and shown as is.
+        If tokenDate = "Expired" Or tokenDate = "Error" Then
+            lblActiceDateToken.Content = "خطا"
+        ElseIf tokenDate = "NotDone" Then
 
             lblActiceDateToken.Content = "توکن گرفته نشده است"
         ElseIf tokenDate = "NotActive" Then

@@ -9,8 +9,8 @@ Partial Public Class Barnameh_form
     Inherits Window
 
     ''' <summary>
-    ''' Declared As Object, so Rows, Item and DefaultView are all bound late. A
-    ''' misspelled member fails only at run time, when this handler runs.
+    ''' Another name of the small-parcel table; the handler below uses dt_Sharayet, the one that
+    ''' is created.
     ''' </summary>
     Private dtKalaKhorde As Object
 

@@ -22,10 +22,10 @@ Partial Public Class elambar
         ' FirstOrDefault returns Nothing when CompanyInf has no row, and the split below then
         ' throws, so a company row with this setting must exist.
         Dim comp = db.CompanyInf.Select(Function(c) c).FirstOrDefault()
-        ' The setting, read by ConnectionString_Naver, must yield at least four pieces, in this
-        ' order: link, service base address, user name, password. Fewer pieces throw
-        ' IndexOutOfRangeException.
-        Dim confs = ConnectionString_Naver()
+        ' RemoveEmptyEntries drops empty pieces, so doubled or trailing separators do not shift
+        ' the positions. The setting must yield at least four pieces, in this order: link, service
+        ' base address, user name, password. Fewer pieces throw IndexOutOfRangeException.
+        Dim confs = comp.nobatdehi_elambar.Split(StringTable.GetText(4452).ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
         Dim linkparsi = confs(0)
         Dim nobatdehi_elambar = confs(1)
         Dim uname = confs(2)

@@ -10,13 +10,11 @@ Public Class PrintTests
         Assert.Equal("۱۲ب۳۴۵", PrintChap.toPersianNumber("12ب345"))
     End Sub
 
-    ' The offline print code (PassChapOffline) reads characters 3, 6 and 9 of the converted Persian
-    ' year: each Persian digit becomes a four-character code, so those places must exist.
+    ' The steel transfer print (ZobPrint) writes today's Persian date into its barcode line through
+    ' toEnglishNumber: each Persian digit becomes its four-character code, other characters stay.
     <Fact>
-    Public Sub PersianYearGivesTheCodeOfflinePrintReads()
-        Dim year = PrintChap.toEnglishNumber("۱۴۰۳")
-        Assert.Equal("1585158815841587", year)
-        Assert.Equal("585", year.Substring(3, 1) & year.Substring(6, 1) & year.Substring(9, 1))
+    Public Sub PersianDateDigitsBecomeTheirCodesInTheBarcodeLine()
+        Assert.Equal("1585158815841587/1584", PrintChap.toEnglishNumber("۱۴۰۳/۰"))
     End Sub
 
     ' The steel loading slip prints the permit's stored date (yyyyMMdd) with slashes; other lengths
