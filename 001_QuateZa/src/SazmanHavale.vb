@@ -71,14 +71,28 @@ Public Class SazmanHavale
     End Sub
 
     ''' <summary>
-    ''' Registers a transfer order. Returns (tracking code, error text, tracking code).
+    ''' One call on a new client with the stored user: (its answer, "") or, when anything fails,
+    ''' (failed, the error text).
     ''' </summary>
-    Public Shared Async Function HavaleInsert(h As str_Havale) As Task(Of Tuple(Of String, String, String))
-        Dim code As String = ""
+    Private Shared Async Function Ask(Of T)(callService As Func(Of WSCompanySoapClient, Task(Of T)), failed As T) As Task(Of Tuple(Of T, String))
+        Dim value As T = failed
         Dim err As String = ""
         Try
             Dim c = NewClient()
-            code = Await c.InsertIntroduceAsync(UserID(), Password(), New RcwIntroduceInfoCnt With {
+            Dim answer = Await callService(c)
+            c.Close()
+            value = answer
+        Catch ex As Exception
+            err = ex.Message
+        End Try
+        Return New Tuple(Of T, String)(value, err)
+    End Function
+
+    ''' <summary>
+    ''' Registers a transfer order. Returns (tracking code, error text, tracking code).
+    ''' </summary>
+    Public Shared Async Function HavaleInsert(h As str_Havale) As Task(Of Tuple(Of String, String, String))
+        Dim r = Await Ask(Function(c) c.InsertIntroduceAsync(UserID(), Password(), New RcwIntroduceInfoCnt With {
                 .AnyType = h.AnyType, .DocWithOwningAndPlaceTransportation = h.DocWithOwningAndPlaceTransportation,
                 .ShomareSanad = h.ShomareSanad, .AnbCode = h.AnbCode, .KarteHooshmandRanandeh = h.KarteHooshmandRanandeh,
                 .KartHooshmandNavgan = h.KartHooshmandNavgan, .BargirPlateSerial = h.BargirPlateSerial,
@@ -89,131 +103,78 @@ Public Class SazmanHavale
                 .Adresesender = h.Adresesender, .hooshmandYadak = h.hooshmandYadak, .CodeMaghsad = h.CodeMaghsad,
                 .CodePostiMaghsad = h.CodePostiMaghsad, .CodeMabdaa = h.CodeMabdaa, .AnbCodeReceive = h.AnbCodeReceive,
                 .HavaleBargashti = h.HavaleBargashti, .DriverPassword = h.DriverPassword, .NavganPassword = h.NavganPassword,
-                .codemelliDriver1 = h.codemelliDriver1, .TrafficLoad = h.TrafficLoad, .IsRobari = h.IsRobari})
-            c.Close()
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of String, String, String)(code, err, code)
+                .codemelliDriver1 = h.codemelliDriver1, .TrafficLoad = h.TrafficLoad, .IsRobari = h.IsRobari}), "")
+        Return New Tuple(Of String, String, String)(r.Item1, r.Item2, r.Item1)
     End Function
 
     ''' <summary>
     ''' Cancels a transfer order. Returns (confirmation text, error text).
     ''' </summary>
-    Public Shared Async Function EbtalHavale(traceCode As String) As Task(Of Tuple(Of String, String))
-        Dim done As String = ""
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            Await c.CancelIntroduceAsync(UserID(), Password(), traceCode)
-            c.Close()
-            done = "حواله با کد رهگیری " & traceCode & " باطل شد"
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of String, String)(done, err)
+    Public Shared Function EbtalHavale(traceCode As String) As Task(Of Tuple(Of String, String))
+        Return Ask(Async Function(c)
+                       Await c.CancelIntroduceAsync(UserID(), Password(), traceCode)
+                       Return "حواله با کد رهگیری " & traceCode & " باطل شد"
+                   End Function, "")
     End Function
 
     ''' <summary>
     ''' The consignments of a transfer order, one "label : value" line per field and a blank line
     ''' between consignments; "" when it has none. Returns (text, error text).
     ''' </summary>
-    Public Shared Async Function HavaleBijak(traceCode As String) As Task(Of Tuple(Of String, String))
-        Dim text As String = ""
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            Dim items = Await c.GetBijakInfo2Async(UserID(), Password(), traceCode)
-            c.Close()
-            For Each b In If(items, New BijakInfoCnt2() {})
-                If text <> "" Then text &= vbCrLf
-                text &= "کد بیجک : " & b.CodeBijak & vbCrLf &
-                    "نوع بیجک : " & b.BijakType & vbCrLf &
-                    "کد سند : " & b.CodeSanad & vbCrLf &
-                    "تاریخ سند : " & b.TarikhSanad & vbCrLf &
-                    "کد واحد شمارش : " & b.CodeVahedeShomaresh & vbCrLf &
-                    "واحد شمارش : " & b.VahedeShomaresh & vbCrLf &
-                    "شرح کالا : " & b.SharheKala & vbCrLf &
-                    "کد کالا : " & b.CodeKala & vbCrLf &
-                    "تعداد : " & b.Tedad & vbCrLf &
-                    "وزن خالص : " & b.VazneKhales & vbCrLf &
-                    "وزن ناخالص : " & b.VazneNaKhales & vbCrLf &
-                    "وزن مخصوص : " & b.VazneMakhsoos & vbCrLf &
-                    "مقدار طبیعی لیتر : " & b.MeghdareTabieiLitr & vbCrLf &
-                    "شماره کانتینر : " & b.ShomareKantinar & vbCrLf &
-                    "اندازه کانتینر : " & b.AndazeKantiner & vbCrLf
-            Next
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of String, String)(text, err)
+    Public Shared Function HavaleBijak(traceCode As String) As Task(Of Tuple(Of String, String))
+        Return Ask(Async Function(c)
+                       Dim text As String = ""
+                       For Each b In If(Await c.GetBijakInfo2Async(UserID(), Password(), traceCode), New BijakInfoCnt2() {})
+                           If text <> "" Then text &= vbCrLf
+                           text &= "کد بیجک : " & b.CodeBijak & vbCrLf &
+                               "نوع بیجک : " & b.BijakType & vbCrLf &
+                               "کد سند : " & b.CodeSanad & vbCrLf &
+                               "تاریخ سند : " & b.TarikhSanad & vbCrLf &
+                               "کد واحد شمارش : " & b.CodeVahedeShomaresh & vbCrLf &
+                               "واحد شمارش : " & b.VahedeShomaresh & vbCrLf &
+                               "شرح کالا : " & b.SharheKala & vbCrLf &
+                               "کد کالا : " & b.CodeKala & vbCrLf &
+                               "تعداد : " & b.Tedad & vbCrLf &
+                               "وزن خالص : " & b.VazneKhales & vbCrLf &
+                               "وزن ناخالص : " & b.VazneNaKhales & vbCrLf &
+                               "وزن مخصوص : " & b.VazneMakhsoos & vbCrLf &
+                               "مقدار طبیعی لیتر : " & b.MeghdareTabieiLitr & vbCrLf &
+                               "شماره کانتینر : " & b.ShomareKantinar & vbCrLf &
+                               "اندازه کانتینر : " & b.AndazeKantiner & vbCrLf
+                       Next
+                       Return text
+                   End Function, "")
     End Function
 
     ''' <summary>
     ''' The state number the service holds for a transfer order, as text. Returns (state, error text).
     ''' </summary>
-    Public Shared Async Function HavaleCurrentState(traceCode As String) As Task(Of Tuple(Of String, String))
-        Dim state As String = ""
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            state = (Await c.GetCurrentStateAsync(UserID(), Password(), traceCode)).ToString()
-            c.Close()
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of String, String)(state, err)
+    Public Shared Function HavaleCurrentState(traceCode As String) As Task(Of Tuple(Of String, String))
+        Return Ask(Async Function(c) (Await c.GetCurrentStateAsync(UserID(), Password(), traceCode)).ToString(), "")
     End Function
 
     ''' <summary>
     ''' The name of the loading place registered under a postal code in a county. Returns (name,
     ''' error text).
     ''' </summary>
-    Public Shared Async Function GetSourcePlaceName(postCode As String, cityCode As Integer) As Task(Of Tuple(Of String, String))
-        Dim name As String = ""
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            name = Await c.GetSourcePlaceNameAsync(UserID(), Password(), postCode, cityCode)
-            c.Close()
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of String, String)(name, err)
+    Public Shared Function GetSourcePlaceName(postCode As String, cityCode As Integer) As Task(Of Tuple(Of String, String))
+        Return Ask(Function(c) c.GetSourcePlaceNameAsync(UserID(), Password(), postCode, cityCode), "")
     End Function
 
     ''' <summary>
     ''' Asks the service to send the driver a one-time password. Returns (the service's answer,
     ''' error text).
     ''' </summary>
-    Public Shared Async Function CodeYekBarMasrafDriver(nationalID As String) As Task(Of Tuple(Of Boolean, String))
-        Dim sent As Boolean = False
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            sent = Await c.SendPasswordForDriverByNationalIDAsync(UserID(), Password(), nationalID)
-            c.Close()
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of Boolean, String)(sent, err)
+    Public Shared Function CodeYekBarMasrafDriver(nationalID As String) As Task(Of Tuple(Of Boolean, String))
+        Return Ask(Function(c) c.SendPasswordForDriverByNationalIDAsync(UserID(), Password(), nationalID), False)
     End Function
 
     ''' <summary>
     ''' Asks the service to send the vehicle's one-time password, by its smart card number. Returns
     ''' (the service's answer, error text).
     ''' </summary>
-    Public Shared Async Function CodeYekBarMasrafNavgan(cardNo As String) As Task(Of Tuple(Of Boolean, String))
-        Dim sent As Boolean = False
-        Dim err As String = ""
-        Try
-            Dim c = NewClient()
-            sent = Await c.SendPasswordForFreighterBySmartCardNoAsync(UserID(), Password(), cardNo)
-            c.Close()
-        Catch ex As Exception
-            err = ex.Message
-        End Try
-        Return New Tuple(Of Boolean, String)(sent, err)
+    Public Shared Function CodeYekBarMasrafNavgan(cardNo As String) As Task(Of Tuple(Of Boolean, String))
+        Return Ask(Function(c) c.SendPasswordForFreighterBySmartCardNoAsync(UserID(), Password(), cardNo), False)
     End Function
 
 End Class
