@@ -1,7 +1,6 @@
 ''' <summary>
-''' The Barnameh_states module (imported by Barnameh_list.20, not in the tree): the Tag values of the
-''' transfer/trip states Barnameh_list can be opened for and the titles it shows for them. Each value
-''' differs from the Tags MainWindow passes ("0", "1", "3", "8" to "16").
+''' The Tag values of the transfer/trip states Barnameh_list can be opened for and the titles it
+''' shows for them. Each value differs from the Tags MainWindow passes ("0", "1", "3", "8" to "16").
 ''' </summary>
 Public Module Barnameh_states
     Public Const Havaleh_Sar_Resid As String = "Havaleh_Sar_Resid"

@@ -1,8 +1,8 @@
 ''' <summary>
 ''' The encoding of the settings the program keeps in its database (service addresses, user names and
 ''' passwords, dates): Encrypt writes a value, Decrypt reads it back. It is the program's own class, not
-''' MhclassLib's: files name it bare where they write MhclassLib's types in full. It was not in the tree
-''' and is written from its callers; the value is kept as the Base64 of its UTF-8 bytes.
+''' MhclassLib's: files name it bare where they write MhclassLib's types in full. The value is kept as
+''' the Base64 of its UTF-8 bytes.
 ''' </summary>
 Public Class CodingWindows
     ''' <summary>The value as stored. Every caller passes True as the second argument.</summary>

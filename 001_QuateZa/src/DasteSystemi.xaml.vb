@@ -82,8 +82,7 @@ Partial Public Class DasteSystemi
         End If
     End Sub
     ''' <summary>
-    ''' Prints the system archive list (SystemList.xml) with the given status. Written from its one
-    ''' caller and its siblings in BtnPrint_Click.
+    ''' Prints the system archive list (SystemList.xml) with the given status.
     ''' </summary>
     Private Sub systemi(status As String)
         PrintDastei_Digital1("", status, "SystemList.xml")
@@ -103,8 +102,7 @@ Partial Public Class DasteSystemi
     ''' <summary>
     ''' Prints digital waybills as one batch with the template Reports\template (".mrt" added when it
     ''' has no extension): the waybill with this id, or every finally registered one when id is empty.
-    ''' Written from its callers (PrintChap.Digital1/Digital2, BtnPrint_Click); status goes to the
-    ''' report as it is given.
+    ''' Status goes to the report as it is given.
     ''' </summary>
     Public Shared Sub PrintDastei_Digital1(id As String, status As String, template As String)
         Try

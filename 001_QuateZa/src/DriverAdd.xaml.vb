@@ -32,7 +32,7 @@ Partial Public Class DriverAdd
     ''' Asks the organisation for the driver with the smart number in the box and fills the form.
     ''' Opened to update a driver (Driver_form.UpdateServer), the form first shows that driver as
     ''' stored, so what the organisation leaves blank keeps the stored value. With no number it does
-    ''' nothing. Written from its callers around the inquiry of btnCheckShomareHooshmand_Click.
+    ''' nothing.
     ''' </summary>
     Private Async Function ReceiveSazman() As Task
         If Driver_form.UpdateServer And txtShomareHooshmand.Text = "" Then
@@ -133,7 +133,7 @@ Partial Public Class DriverAdd
 
     ''' <summary>
     ''' Saves the form as a new driver, or over the driver being updated (Driver_form.id_driver),
-    ''' and closes the window that hosts this control. Written from its callers.
+    ''' and closes the window that hosts this control.
     ''' </summary>
     Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
         Dim d = If(Driver_form.UpdateServer, db.Driver.Find(CInt(Driver_form.id_driver)), db.Driver.Add(New Driver))

@@ -91,7 +91,7 @@ Partial Public Class MainWindow
         numberingCitiesModifyDate, OstanModifyDate, PackageModifyDate, vasileNameModifyDate,
         barnameErrorModifyDate As String
     ''' <summary>
-    ''' Read by the start's version labels; nothing in the tree sets them, so they stay False.
+    ''' Read by the start's version labels; they stay False.
     ''' </summary>
     Dim IsServerDisconnected, IsNoskheKamel As Boolean
 #End Region

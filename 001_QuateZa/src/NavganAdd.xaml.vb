@@ -30,8 +30,7 @@ Partial Public Class NavganAdd
     ''' <summary>
     ''' Asks the organisation for the vehicle with the smart card number in the box and fills the
     ''' form. Opened to update a vehicle (Navgan_form.UpdateServer), the form first shows that vehicle
-    ''' as stored. With no number it does nothing. Written from its callers around the inquiry of
-    ''' btnCartTaradod_Click.
+    ''' as stored. With no number it does nothing.
     ''' </summary>
     Private Async Function ReceiveSazman() As Task
         If Navgan_form.UpdateServer And txtCartHooshmand.Text = "" Then
@@ -112,7 +111,7 @@ Partial Public Class NavganAdd
 
     ''' <summary>
     ''' Saves the form as a new vehicle, or over the vehicle being updated (Navgan_form.id_navgan),
-    ''' and closes the window that hosts this control. Written from its callers.
+    ''' and closes the window that hosts this control.
     ''' </summary>
     Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
         Dim n = If(Navgan_form.UpdateServer, db.Navgan.Find(CInt(Navgan_form.id_navgan)), db.Navgan.Add(New Navgan))

@@ -1,4 +1,4 @@
-' Another version of the server-time call, moved out of Sazman.12.vb and kept out of the build: it calls
+' Another version of the server-time call, kept out of the build: it calls
 ' an operation (StartNowAsync) that the service proxy does not have and a Date.ToFa that exists
 ' nowhere. ZamanServer (Sazman.13.vb) is built.
 Imports System.ServiceModel

@@ -1,4 +1,4 @@
-' Another version of the driver lookup, moved out of Sazman.2.vb and kept out of the build: it reads
+' Another version of the driver lookup, kept out of the build: it reads
 ' DriverInfo members and calls an operation (GetDriverPersianBirthDateAsync) that the service
 ' proxy does not have, and fills Str_Driver fields that do not exist. DriverInf (Sazman.3.vb) is built.
 Imports System.ServiceModel

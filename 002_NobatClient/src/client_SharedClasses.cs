@@ -1,5 +1,4 @@
-// Types the generated classes in CSharpClient.cs and client_Classes.cs and the VB callers (elambar.2.xaml.vb,
-// elambar.3.xaml.vb) name but that no file held. Written from those callers: only the members they read or set.
+// Types shared by the generated classes in CSharpClient.cs and client_Classes.cs and by elambar's calls.
 // JSON names follow the generated classes (C# name with a lower-case first letter).
 namespace NobatClient
 {

@@ -2,7 +2,7 @@ Imports System.Data.Entity
 Imports Xunit
 
 Public Class DataLayerTests
-    ' The five tables that used to share their class with a window must map to plain row classes:
+    ' AnbarKind, Bargir, InsuranceCompany, NumberingCities and VasileName must map to plain row classes:
     ' Entity Framework cannot materialise a Window as a row.
     <Fact>
     Public Sub EverySetOfTheContextHoldsPlainRows()

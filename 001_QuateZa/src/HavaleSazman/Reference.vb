@@ -5,7 +5,7 @@ Namespace HavaleSazman
     
     ''' <summary>
     ''' The transfer order sent by InsertIntroduce. Its members are the fields SazmanHavale.str_Havale
-    ''' carries, the names the program gives them.
+    ''' carries.
     ''' </summary>
     <System.SerializableAttribute(),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
@@ -41,7 +41,7 @@ Namespace HavaleSazman
     End Class
     
     ''' <summary>
-    ''' Reply item of GetBijakInfo. The program reads none of its members.
+    ''' Reply item of GetBijakInfo.
     ''' </summary>
     <System.SerializableAttribute(),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _

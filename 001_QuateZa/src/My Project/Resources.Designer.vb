@@ -199,13 +199,5 @@ Namespace My.Resources
             End Get
         End Property
 
-        ' screens
-
-        ' operations
-
-        ' missing_windows
-
-        ' mainwindow
-
     End Module
 End Namespace

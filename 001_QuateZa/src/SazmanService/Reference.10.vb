@@ -207,7 +207,7 @@ Namespace SazmanService
     End Enum
     
     ''' <summary>
-    ''' The members are read from the program: the receipt window tags cash deposit 0 and other 1.
+    ''' The kind of a receipt: the receipt window tags cash deposit 0 and other 1.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
      System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data", Name:="ReceiptType")>  _
@@ -221,7 +221,7 @@ Namespace SazmanService
     End Enum
     
     ''' <summary>
-    ''' Nothing in the program reads this value; the two members follow the RealPerson and LegalPerson contracts.
+    ''' The kind of a person: real or legal, as the RealPerson and LegalPerson contracts.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
      System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data.Response", Name:="PersonType")>  _
@@ -235,7 +235,7 @@ Namespace SazmanService
     End Enum
     
     ''' <summary>
-    ''' Nothing in the program reads this value; the two members follow ResponseType.
+    ''' Whether a postal code inquiry found the code valid.
     ''' </summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
      System.Runtime.Serialization.DataContractAttribute(Namespace:="http://schemas.datacontract.org/2004/07/IGS.TRN.Service.Contracts.Data.Response", Name:="PostalCodeInquiryResponseType")>  _

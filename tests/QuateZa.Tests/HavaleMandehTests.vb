@@ -1,7 +1,7 @@
 Imports QuateZa
 Imports Xunit
 
-Public Class MissingWindowsTests
+Public Class HavaleMandehTests
     ' The order-remainder report: a transfer line's weight less what the bills loaded against the
     ' same transfer number and order row; loads of another row or transfer do not count.
     <Fact>

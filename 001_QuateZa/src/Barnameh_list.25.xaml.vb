@@ -3,8 +3,7 @@ Imports System.Xml.Serialization
 Imports MhclassLib
 
 ''' <summary>
-''' Members of Barnameh_list that the other pieces call and no file holds, written from their callers,
-''' and the handler of datagrid.MouseDoubleClick for the modes MainWindow opens the list in (Tag).
+''' Fields and helpers the pieces of Barnameh_list share, and the handler of datagrid.MouseDoubleClick for the modes MainWindow opens the list in (Tag).
 ''' </summary>
 Partial Public Class Barnameh_list
 

@@ -2,7 +2,8 @@ Imports System.ServiceModel
 Imports System.ServiceModel.Channels
 Imports QuateZa.SazmanService
 
-' The state of Sazman and the members its callers use that no piece defines.
+' The state of Sazman (database, settings, binding, log) and its inquiries of persons, waybills
+' and trade documents.
 Partial Public Class Sazman
 
     Private Shared _db As QuateZaEntities

@@ -1,6 +1,5 @@
-' Prints that the bill form and the bill lists call on PrintChap but that no piece of PrintChap holds:
-' written from their callers (Barnameh_form.16, Barnameh_list.7, PooyeshList.4/.5) and from the sibling
-' routines (FooladPrint, Digitalthermal), with the same template, cache and viewer handling.
+' Prints of the bill form and the bill lists (Barnameh_form.16, Barnameh_list.7, PooyeshList.4/.5),
+' with the template, cache and viewer handling of FooladPrint and Digitalthermal.
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports Stimulsoft.Report

@@ -1,44 +1,7 @@
 Imports QuateZa
 Imports Xunit
 
-Public Class ElambarTests
-    ' EstelamCode checks a person's national code offline with CodeMelli before it names its place.
-    <Fact>
-    Public Sub NationalCodeIsCheckedByItsLastDigit()
-        Dim check As New CodeMelli
-        Assert.True(check.CheckCodeMelli("0084575948"))
-        Assert.False(check.CheckCodeMelli("0084575947"))
-    End Sub
-
-    ' A weighted sum of remainder 0 or 1 takes the remainder itself as the check digit, not 11 less it.
-    <Fact>
-    Public Sub NationalCodeWithSmallRemainderTakesItAsCheckDigit()
-        Assert.True(New CodeMelli().CheckCodeMelli("1234567891"))
-    End Sub
-
-    <Fact>
-    Public Sub NationalCodeMustBeTenDigits()
-        Dim check As New CodeMelli
-        Assert.False(check.CheckCodeMelli("008457594"))
-        Assert.False(check.CheckCodeMelli("00845759a8"))
-        Assert.False(check.CheckCodeMelli(Nothing))
-    End Sub
-
-    ' EstelamCode checks a company's national ID offline with ShenaseMelli.
-    <Fact>
-    Public Sub CompanyIdIsCheckedByItsLastDigit()
-        Dim check As New ShenaseMelli
-        Assert.True(check.CheckShenaseMelli("10861800002"))
-        Assert.False(check.CheckShenaseMelli("10861800003"))
-        Assert.False(check.CheckShenaseMelli("1086180000"))
-    End Sub
-
-    ' A remainder of 10 is written as the check digit 0.
-    <Fact>
-    Public Sub CompanyIdWithRemainderTenEndsInZero()
-        Assert.True(New ShenaseMelli().CheckShenaseMelli("10861800060"))
-    End Sub
-
+Public Class KholaseMaliVazniTests
     Private Shared Function Bill(number As String, anbar As String, kolkeraye As Decimal?, vazn As Integer, Optional nahayi As Boolean? = True) As Sp_MaliVazni_Result
         Return New Sp_MaliVazni_Result With {.ShomareBarname = number, .SerialBarname = "S", .codeanbarSender = anbar,
             .kolkeraye = kolkeraye, .Vazn2Nahayi = vazn, .IsVaznNahayi = nahayi, .codemelliDriver1 = "D" & number,

@@ -1,5 +1,4 @@
-' Members that Brisano_form.3 (btnExcel_Click, btnPrint_Click) uses and no file holds, written from
-' those callers.
+' What Brisano_form.3's Excel export and print (btnExcel_Click, btnPrint_Click) call.
 Imports System.IO
 Imports System.Windows.Input
 Imports MhclassLib

@@ -1,8 +1,7 @@
 Imports System.Windows
 
 ''' <summary>
-''' Members the pieces of Barnameh_form call or read that no piece held, written from their
-''' callers.
+''' The state the pieces of Barnameh_form share, and the handlers and helpers they call.
 ''' </summary>
 Partial Public Class Barnameh_form
     Inherits Window
