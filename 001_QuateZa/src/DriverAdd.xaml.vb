@@ -133,7 +133,7 @@ Partial Public Class DriverAdd
 
     ''' <summary>
     ''' Saves the form as a new driver, or over the driver being updated (Driver_form.id_driver),
-    ''' and closes the window that hosts this control.
+    ''' puts the saved driver's ID in Driver_form.id_driver and closes the window that hosts this control.
     ''' </summary>
     Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
         Dim d = If(Driver_form.UpdateServer, db.Driver.Find(CInt(Driver_form.id_driver)), db.Driver.Add(New Driver))
@@ -163,6 +163,7 @@ Partial Public Class DriverAdd
         d.ShobeBime = txtShobeBime.Text
         d.Status = R1.IsChecked
         db.SaveChanges()
+        Driver_form.id_driver = d.ID.ToString
         Window.GetWindow(Me).Close()
     End Sub
 

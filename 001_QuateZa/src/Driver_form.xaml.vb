@@ -7,13 +7,14 @@ Imports System.Windows.Media.Imaging
 ''' <summary>
 ''' The driver list (Driver). New drivers and the organisation's update are entered in DriverAdd,
 ''' which returns here. A caller that wants a driver sets Tag; a double-click or Enter then puts
-''' the row's ID in id_driver and closes.
+''' the row's ID in id_driver and closes. The driver the caller hands over is acted on first (handOver).
 ''' </summary>
 Public Class Driver_form
     Dim db As New QuateZaEntities
 
     ''' <summary>
-    ''' Shared: the picked driver's ID, "" when the window closed without a pick.
+    ''' Shared: the picked driver's ID, or that of the driver last saved through DriverAdd; "" when
+    ''' the window closed without either.
     ''' </summary>
     Public Shared id_driver As String = ""
     ''' <summary>
@@ -31,10 +32,34 @@ Public Class Driver_form
 
     Private Sub Driver_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         id_driver = ""
+        If Tag IsNot Nothing AndAlso handOver() Then Exit Sub
         search()
         DataGrid.SelectedIndex = 0
         txt1.Focus()
     End Sub
+
+    ''' <summary>
+    ''' Acts on the driver the caller hands over by national code or ID (Barnameh_form.driver2 under
+    ''' editDriver, AddDriver and AddEnzebati, driver1 under the other Tags): a code not stored opens
+    ''' DriverAdd for it; a stored driver is updated under editDriver and Barnameh_form, and is
+    ''' listed for the pick under the other Tags. True when the window has closed.
+    ''' </summary>
+    Private Function handOver() As Boolean
+        Dim v As String = If({"editDriver", "AddDriver", "AddEnzebati"}.Contains(Tag.ToString), Barnameh_form.driver2, Barnameh_form.driver1)
+        If v = "" Then Return False
+        Dim id As Integer
+        Integer.TryParse(v, id)
+        Dim d = If(db.Driver.FirstOrDefault(Function(x) x.CodeMelli = v), db.Driver.Find(id))
+        If d IsNot Nothing AndAlso Tag <> "editDriver" AndAlso Tag <> "Barnameh_form" Then
+            txt1.Text = d.CodeMelli
+            Return False
+        End If
+        UpdateServer = d IsNot Nothing
+        If UpdateServer Then id_driver = d.ID.ToString
+        showDriverAdd(If(UpdateServer, "", v))
+        Close()
+        Return True
+    End Function
 
     Private Sub search()
         Dim s = txt1.Text
@@ -84,11 +109,12 @@ Public Class Driver_form
     End Sub
 
     ''' <summary>
-    ''' Shows DriverAdd modally, in a window of its own when it is a control, then lists the drivers
-    ''' again.
+    ''' Shows DriverAdd modally, in a window of its own when it is a control, with codeMelli in its
+    ''' national code box, then lists the drivers again.
     ''' </summary>
-    Private Sub showDriverAdd()
+    Private Sub showDriverAdd(Optional codeMelli As String = "")
         Dim view As Object = New DriverAdd()
+        DirectCast(view, DriverAdd).txtCodeMelli.Text = codeMelli
         Dim win = TryCast(view, Window)
         If win Is Nothing Then win = New Window With {.Content = view, .Owner = Me, .SizeToContent = SizeToContent.WidthAndHeight, .WindowStartupLocation = WindowStartupLocation.CenterOwner}
         win.ShowDialog()

@@ -111,7 +111,7 @@ Partial Public Class NavganAdd
 
     ''' <summary>
     ''' Saves the form as a new vehicle, or over the vehicle being updated (Navgan_form.id_navgan),
-    ''' and closes the window that hosts this control.
+    ''' puts the saved vehicle's Id in Navgan_form.id_navgan and closes the window that hosts this control.
     ''' </summary>
     Private Sub btn_Click(sender As Object, e As RoutedEventArgs)
         Dim n = If(Navgan_form.UpdateServer, db.Navgan.Find(CInt(Navgan_form.id_navgan)), db.Navgan.Add(New Navgan))
@@ -129,6 +129,7 @@ Partial Public Class NavganAdd
         n.TypeBargir = bargirname
         n.Status = R1.IsChecked
         db.SaveChanges()
+        Navgan_form.id_navgan = n.Id.ToString
         Window.GetWindow(Me).Close()
     End Sub
 

@@ -5,13 +5,15 @@ Imports System.Windows.Input
 ''' <summary>
 ''' The vehicle list (Navgan). New vehicles and the organisation's update are entered in
 ''' NavganAdd, which returns here. A caller that wants a vehicle sets Tag; a double-click or Enter
-''' then puts the row's Id in id_navgan and closes.
+''' then puts the row's Id in id_navgan and closes. The vehicle the caller hands over is acted on
+''' first (handOver).
 ''' </summary>
 Public Class Navgan_form
     Dim db As New QuateZaEntities
 
     ''' <summary>
-    ''' Shared: the picked vehicle's Id, "" when the window closed without a pick.
+    ''' Shared: the picked vehicle's Id, or that of the vehicle last saved through NavganAdd; "" when
+    ''' the window closed without either.
     ''' </summary>
     Public Shared id_navgan As String = ""
     ''' <summary>
@@ -22,10 +24,33 @@ Public Class Navgan_form
 
     Private Sub Navgan_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         id_navgan = ""
+        If Tag IsNot Nothing AndAlso handOver() Then Exit Sub
         search()
         DataGrid.SelectedIndex = 0
         txt1.Focus()
     End Sub
+
+    ''' <summary>
+    ''' Acts on the vehicle the caller hands over in Barnameh_form.navgan by card number or Id: a
+    ''' card not stored opens NavganAdd for it; a stored vehicle is opened for update under
+    ''' update_edit, and is listed for the pick under the other Tags. True when the window has closed.
+    ''' </summary>
+    Private Function handOver() As Boolean
+        Dim v As String = Barnameh_form.navgan
+        If v = "" Then Return False
+        Dim id As Integer
+        Integer.TryParse(v, id)
+        Dim n = If(db.Navgan.FirstOrDefault(Function(x) x.CartHooshmand = v), db.Navgan.Find(id))
+        If n IsNot Nothing AndAlso Tag <> "update_edit" Then
+            txt1.Text = n.CartHooshmand
+            Return False
+        End If
+        UpdateServer = n IsNot Nothing
+        If UpdateServer Then id_navgan = n.Id.ToString
+        showNavganAdd(If(UpdateServer, "", v))
+        Close()
+        Return True
+    End Function
 
     Private Sub search()
         Dim s = txt1.Text
@@ -55,11 +80,12 @@ Public Class Navgan_form
     End Sub
 
     ''' <summary>
-    ''' Shows NavganAdd modally, in a window of its own when it is a control, then lists the
-    ''' vehicles again.
+    ''' Shows NavganAdd modally, in a window of its own when it is a control, with cartHooshmand in
+    ''' its card number box, then lists the vehicles again.
     ''' </summary>
-    Private Sub showNavganAdd()
+    Private Sub showNavganAdd(Optional cartHooshmand As String = "")
         Dim view As Object = New NavganAdd()
+        DirectCast(view, NavganAdd).txtCartHooshmand.Text = cartHooshmand
         Dim win = TryCast(view, Window)
         If win Is Nothing Then win = New Window With {.Content = view, .Owner = Me, .SizeToContent = SizeToContent.WidthAndHeight, .WindowStartupLocation = WindowStartupLocation.CenterOwner}
         win.ShowDialog()
