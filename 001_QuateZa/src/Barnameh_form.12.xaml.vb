@@ -80,6 +80,15 @@ Partial Public Class Barnameh_form
                 txtKerayePaye.Text = ""
             End If
         End If
+        MohasebeAzKerayePaye()
+    End Sub
+
+    ''' <summary>
+    ''' The organisation fee, the supplementary insurance (only when its box already holds an
+    ''' amount) and the commission from the base fare, each percentage rounded to a whole number.
+    ''' A blank base fare changes none of them.
+    ''' </summary>
+    Private Sub MohasebeAzKerayePaye()
         If (Not txtKerayePaye.Text = "") Then
             Dim drsdhhaghsazman As Decimal = 0
             Try

@@ -182,14 +182,18 @@ Partial Public Class Barnameh_form
         Return Int32.TryParse(str, i) And i >= 0 And i <= 100
     End Function
 
-    Private Sub btnSaveTemporary_Click(sender As Object, e As RoutedEventArgs)
+    ''' <summary>
+    ''' False, after telling the user, when the bill can't be saved: an empty serial, an empty base
+    ''' fare, or for a new bill a number already stored under its serial.
+    ''' </summary>
+    Private Function SabtMojaz() As Boolean
         If txtSerialBarnamehL.Text = "" Or txtSerialBarnamehR.Text = "" Then
             Dim result = PersianMessageBox_Mhclass.Show("سریال بارنامه خالی است", "توجه !", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
-            Exit Sub
+            Return False
         End If
         If txtKerayePaye.Text = "" Then
             Dim result = PersianMessageBox_Mhclass.Show("هزینه کرایه پایه خالی است", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Information)
-            Exit Sub
+            Return False
         End If
         ' The number-plus-serial duplicate check runs only for a new draft (mee empty) whose
         ' number is numeric.
@@ -201,10 +205,15 @@ Partial Public Class Barnameh_form
                 Dim countShomareSerial = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.ShomareBarnameh = txtShomareBarnameh.Text.Trim And p.SerialBarnameh = serialbarma).Count
                 If countShomareSerial > 0 Then
                     Dim result = PersianMessageBox_Mhclass.Show("شماره نوع بارنامه نمی تواند خالی باشد و یا تکراری باشد", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
-                    Exit Sub
+                    Return False
                 End If
             End If
         End If
+        Return True
+    End Function
+
+    Private Sub btnSaveTemporary_Click(sender As Object, e As RoutedEventArgs)
+        If Not SabtMojaz() Then Exit Sub
         Dim persianddate As New MD.PersianDateTime.PersianDateTime(Now)
         Dim tarikhsabt As String = persianddate.ToString("yyyy/MM/dd")
         Dim compare_Date As String = CompareDate(tarikhsabt)

@@ -32,20 +32,12 @@ Partial Public Class Barnameh_form
     Private strAdressSazmanGirande As String = ""
 
     ''' <summary>
-    ''' Works out again what follows the base fare: the organisation fee and the supplementary
-    ''' insurance as the percentages kept in their Tags, the commission (txtDarsadKomisiomKham_LostFocus,
-    ''' which also turns a blank fare into 0) and the insurance from the active TarifBime (JamKala);
-    ''' then the totals.
+    ''' Works out again what follows the base fare: the organisation fee, the supplementary
+    ''' insurance and the commission as loadPishfarz computes them (MohasebeAzKerayePaye), the
+    ''' insurance from the active TarifBime (JamKala); then the totals.
     ''' </summary>
     Private Sub txtKerayePaye_LostFocus(sender As Object, e As RoutedEventArgs) Handles txtKerayePaye.LostFocus
-        txtDarsadKomisiomKham_LostFocus(sender, e)
-        Dim keraye As Double = CDbl(txtKerayePaye.Text)
-        Dim darsad As Decimal = 0
-        Decimal.TryParse(Convert.ToString(txtHaghSazman.Tag), darsad)
-        txtHaghSazman.Text = Math.Round(darsad * keraye / 100)
-        darsad = 0
-        Decimal.TryParse(Convert.ToString(txtBimeTakmili.Tag), darsad)
-        txtBimeTakmili.Text = Math.Round(darsad * keraye / 100)
+        MohasebeAzKerayePaye()
         JamKala()
         jam()
         calc_kol_keraye_ba_komision()
@@ -70,15 +62,20 @@ Partial Public Class Barnameh_form
         Dim darsad As Decimal = 0
         Decimal.TryParse(Convert.ToString(txtMaliatKomisiomKham.Tag), darsad)
         txtMaliatKomisiomKham.Text = Math.Round(meghdar * darsad / 100)
-        calc_kol_keraye_ba_komision()
-        jam()
+        Kerayepaye()
     End Sub
 
     ''' <summary>
-    ''' F2: saves the bill as final and prints its documents in the order the defaults set.
+    ''' F2: refuses what the temporary save refuses (SabtMojaz), saves the bill as final, keeps
+    ''' the saved bill loaded so that the next F2 saves over it, and prints its documents in the
+    ''' order the defaults set.
     ''' </summary>
     Private Sub btnSavePrint_Click(sender As Object, e As RoutedEventArgs)
-        If SaveToDB(True) = 0 Then Exit Sub
+        If Not SabtMojaz() Then Exit Sub
+        Dim id As Long = SaveToDB(True)
+        If id = 0 Then Exit Sub
+        mee = id.ToString
+        copystatus = False
         SendToReturn(Nothing)
     End Sub
 
@@ -91,19 +88,14 @@ Partial Public Class Barnameh_form
     End Sub
 
     ''' <summary>
-    ''' The next number of the serial book in use (BarnameMasrafi with Vaziat): one past the
-    ''' highest number already stored under its serial, or its first number.
+    ''' The next number of the serial book in use (BarnameMasrafi with Vaziat), as
+    ''' BarnamehShomare.Badi gives it; no number once the book is used up.
     ''' </summary>
     Private Sub IdBarnamehAutomatic()
         Try
             Dim daftar = c32145e0f63a361e9f97eee7db71ef37c.BarnameMasrafi.Where(Function(x) x.Vaziat = True).FirstOrDefault
             Dim serial As String = daftar.Serial
-            Dim akhar As Long = CLng(daftar.Shomare1) - 1
-            For Each shomare In (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.SerialBarnameh = serial Select p.ShomareBarnameh).ToList()
-                Dim adad As Long
-                If Long.TryParse(Trim(shomare), adad) AndAlso adad > akhar Then akhar = adad
-            Next
-            txtShomareBarnameh.Text = (akhar + 1).ToString
+            txtShomareBarnameh.Text = BarnamehShomare.Badi(daftar.Shomare1, daftar.Shomare2, (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.SerialBarnameh = serial Select p.ShomareBarnameh).ToList())
         Catch ex As Exception
         End Try
     End Sub
@@ -159,3 +151,22 @@ Partial Public Class Barnameh_form
         code_melli_girande = sendValuesGirande.CodeMelli
     End Sub
 End Class
+
+''' <summary>
+''' The bill numbering of a serial book (BarnameMasrafi), apart from the window.
+''' </summary>
+Public Module BarnamehShomare
+    ''' <summary>
+    ''' One past the highest of the stored numbers shomareha that is not below the book's first
+    ''' number shomare1, or shomare1 itself; "" (no number) once that passes the last number shomare2.
+    ''' </summary>
+    Public Function Badi(shomare1 As String, shomare2 As String, shomareha As IEnumerable(Of String)) As String
+        Dim akhar As Long = CLng(shomare1) - 1
+        For Each shomare In shomareha
+            Dim adad As Long
+            If Long.TryParse(Trim(shomare), adad) AndAlso adad > akhar Then akhar = adad
+        Next
+        If akhar >= CLng(shomare2) Then Return ""
+        Return (akhar + 1).ToString
+    End Function
+End Module
