@@ -44,15 +44,6 @@ Public Class BarnameMasrafi1
         End Try
     End Sub
 
-    Private Sub btnMohasebe_Click(sender As Object, e As RoutedEventArgs)
-        Dim row = TryCast(DataGrid.SelectedItem, BarnameMasrafi)
-        If row Is Nothing OrElse row.Id = 0 Then Exit Sub
-        mohasebe(row.Id, row.Serial)
-        ' A new context, so the grid shows the state mohasebe saved.
-        db = New QuateZaEntities
-        BarnameMasrafi1_Loaded(sender, e)
-    End Sub
-
     Private Sub BarnameMasrafi1_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Escape Then Close()
     End Sub

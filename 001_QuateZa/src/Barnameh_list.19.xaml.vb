@@ -24,15 +24,16 @@ Partial Public Class Barnameh_list
             Me.busyIndicator.IsBusy = True
             ' Both inquiries finish before anything is written, so a failure in either one leaves
             ' both records unchanged.
-            Dim DTTaminSender As Tuple(Of String, String, String) = Await Sazman.EstelamReceiveSend(aSingle.Sendercodemelli, aSingle.SenderCodePosti)
+            Dim DTTaminSender As Tuple(Of String, String, String, String) = Await Sazman.EstelamReceiveSend(aSingle.Sendercodemelli, aSingle.SenderCodePosti)
             Dim SazmanNameSend As String = DTTaminSender.Item1.ToString
             Dim SazmanFamilySend As String = DTTaminSender.Item2.ToString
             Dim SazmanAddressSend As String = DTTaminSender.Item3.ToString
 
-            Dim DTTaminGirande As Tuple(Of String, String, String) = Await Sazman.EstelamReceiveSend(aSingle.CodeMelliGirande, aSingle.CodePostiGirande)
+            Dim DTTaminGirande As Tuple(Of String, String, String, String) = Await Sazman.EstelamReceiveSend(aSingle.CodeMelliGirande, aSingle.CodePostiGirande)
             Dim SazmanNameGirande As String = DTTaminGirande.Item1.ToString
             Dim SazmanFamilyGirande As String = DTTaminGirande.Item2.ToString
             Dim SazmanAddressGirande As String = DTTaminGirande.Item3.ToString
+            If DTTaminSender.Item4 & DTTaminGirande.Item4 <> "" Then Throw New Exception(DTTaminSender.Item4 & DTTaminGirande.Item4)
 
             Dim barnamehRow As Barnameh = db.Barnameh.Where(Function(u) u.ID = aSingle.barnamehID).FirstOrDefault
             barnamehRow.SazmanNameSend = SazmanNameSend

@@ -251,6 +251,7 @@ Partial Public Class Barnameh_list
             Dim nameGirande As String = girande.Item1.ToString
             Dim familyGirande As String = girande.Item2.ToString
             Dim addressGirande As String = girande.Item3.ToString
+            If ferestande.Item4 & girande.Item4 <> "" Then Throw New Exception(ferestande.Item4 & girande.Item4)
 
             Dim bar As Barnameh = db.Barnameh.Where(Function(x) x.ID = a.barnamehID).FirstOrDefault
             bar.SazmanNameSend = nameSend

@@ -2,7 +2,9 @@ Imports System.Windows
 
 ''' <summary>
 ''' Modal input box. The typed text comes back in result; a cancelled dialog returns an empty
-''' result, which every caller reads as "nothing entered".
+''' result, which every caller reads as "nothing entered". Every caller reads a number back, so
+''' the box starts with defaultValue only when that is a number; a word there is a caption
+''' ("بازگشت", "نیک سامانه"). A hint of "PasswordNumber" asks for the code to be typed hidden.
 ''' </summary>
 Public Class DialogInput
 
@@ -10,10 +12,15 @@ Public Class DialogInput
         Me.Title = title
         lblQuestion.Text = question
         lblPrompt.Text = prompt
-        txtInput.Text = defaultValue
+        If IsNumeric(defaultValue) Then txtInput.Text = defaultValue
+        If hint = "PasswordNumber" Then
+            hint = ""
+            txtInput.Visibility = Visibility.Collapsed
+            pwdInput.Visibility = Visibility.Visible
+        End If
         lblHint.Text = hint
         If MyBase.ShowDialog() = True Then
-            result = txtInput.Text
+            result = If(pwdInput.Visibility = Visibility.Visible, pwdInput.Password, txtInput.Text)
             Return System.Windows.Forms.DialogResult.OK
         End If
         result = ""
@@ -23,6 +30,7 @@ Public Class DialogInput
     Private Sub DialogInput_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         txtInput.Focus()
         txtInput.SelectAll()
+        If pwdInput.IsVisible Then pwdInput.Focus()
     End Sub
 
     Private Sub btnDefault_Click(sender As Object, e As RoutedEventArgs)

@@ -4,7 +4,7 @@ Imports MhclassLib
 
 ''' <summary>
 ''' Sends the bills of a date-and-time and number range (Sp_Movadian) to the Moadian tax system
-''' through Keysan, one invoice per bill, and inquires about sent ones. A sent bill's movadianResult
+''' through Keysan, one invoice per bill (MovadianFaktor). A sent bill's movadianResult
 ''' holds "خطا-" and the tax serial number, the form MovadianEbtal reads back; a refused one holds
 ''' "خطا" and the gateway's description.
 ''' </summary>
@@ -45,7 +45,6 @@ Public Class Movadian
         dt.Columns.Add("Komision", GetType(Decimal))
         dt.Columns.Add("MaliatKomision", GetType(Decimal))
         dt.Columns.Add("movadianResult")
-        dt.Columns.Add("Estelam")
         Dim dpcoll = New Arash.PersianDate(Now)
         txtTarikhAz.Text = dpcoll.AddDays(-31).ToString()
         txtTarikhTa.Text = dpcoll.ToString
@@ -68,7 +67,7 @@ Public Class Movadian
         dt.Clear()
         For Each item In t
             dt.Rows.Add(item.barnamehID, item.ShomareBarname, item.tarikhsodoor, item.Saat, item.Komision.GetValueOrDefault,
-                        item.MaliatKomision.GetValueOrDefault, item.movadianResult, "")
+                        item.MaliatKomision.GetValueOrDefault, item.movadianResult)
         Next
         datagrid.ItemsSource = dt.DefaultView
         lbl1.Content = "تعداد: " + dt.Rows.Count.ToString
@@ -90,25 +89,6 @@ Public Class Movadian
         Return authModel
     End Function
 
-    ''' <summary>
-    ''' One invoice for a bill: its commission is the sale and the commission tax the tax. Type 2,
-    ''' pattern 1, as MovadianEbtal revokes them; the date is sent as Gregorian, as there.
-    ''' </summary>
-    Private Function Faktor(item As Sp_Movadian_Result, cooperationCode As String) As Keysan.Invoice
-        Dim tr As String = item.tarikhsodoor
-        Return New Keysan.Invoice With {
-            .UniqueId = item.barnamehID.ToString,
-            .InvoiceNumber = item.ShomareBarname,
-            .InvoiceDate = PrintChap.MiladiToShamsi(Mid(tr, 1, 4), Mid(tr, 6, 2), Mid(tr, 9, 2)) & " 00:00",
-            .InvoicePattern = 1,
-            .InvoiceType = 2,
-            .InvoiceSubject = 1,
-            .CooperationCode = cooperationCode,
-            .Description = item.BanameTozih,
-            .InvoiceItems = New List(Of Keysan.InvoiceItem) From {
-                New Keysan.InvoiceItem With {.Amount = 1, .UnitPrice = item.Komision.GetValueOrDefault, .TaxPrice = item.MaliatKomision.GetValueOrDefault}}}
-    End Function
-
     Private Async Sub BtnSend1_Click(sender As Object, e As RoutedEventArgs)
         If dt.Rows.Count = 0 Then
             PersianMessageBox_Mhclass.Show("داده ای  برای ارسال وجود ندارد.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
@@ -123,8 +103,7 @@ Public Class Movadian
                 Exit Sub
             End If
             Dim cooperationCode As String = CodingWindows.Decrypt(tarikh.ConfigApp.FirstOrDefault.keysanCooperationCode, True)
-            Dim nove As String = If(chJson.IsChecked, "XLS", "")
-            Dim nove_form As String = If(chJson.IsChecked, "JSON", "")
+            Dim myCompanyIn = tarikh.CompanyInf.FirstOrDefault
             For i = 0 To t.Count - 1
                 Dim item = t(i)
                 Dim row = dt.Rows(i)
@@ -134,7 +113,7 @@ Public Class Movadian
                 End If
                 Dim result As String
                 Try
-                    Dim res = Await Keysan.SendInvoice(authModel.Token, New List(Of Keysan.Invoice) From {Faktor(item, cooperationCode)}, nove, nove_form)
+                    Dim res = Await Keysan.SendInvoice(authModel.Token, New List(Of Keysan.Invoice) From {Faktor(item, cooperationCode, myCompanyIn)}, "", "")
                     If res Is Nothing OrElse res.Count = 0 Then
                         result = "خطا در  دریافت داده از مودیان."
                     ElseIf Not String.IsNullOrEmpty(res(0).TaxSerialNumber) Then
@@ -162,28 +141,5 @@ Public Class Movadian
         mm = mm + "تعداد ارسال شده: " & ok.ToString & vbCrLf
         mm = mm + "تعدادفاکتور باخطا: " & cr.ToString & vbCrLf
         PersianMessageBox_Mhclass.Show(mm, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.None)
-    End Sub
-
-    ''' <summary>
-    ''' Asks the gateway about every sent row; the piece after the first "-" of movadianResult is the
-    ''' tax serial number.
-    ''' </summary>
-    Private Async Sub BtnEstelam_Click(sender As Object, e As RoutedEventArgs)
-        Mouse.OverrideCursor = Cursors.Wait
-        Try
-            Dim authModel = Await Login()
-            If authModel Is Nothing Then
-                Exit Sub
-            End If
-            For Each row As DataRow In dt.Rows
-                Dim r As String = Convert.ToString(row("movadianResult"))
-                If r.Contains("-") Then
-                    Dim st = Await Keysan.EstelamInvoice(authModel.Token, r.Substring(r.IndexOf("-") + 1))
-                    row("Estelam") = If(st Is Nothing OrElse st.Count = 0, "خطا در  دریافت داده از مودیان.", st(0).StatusTitle)
-                End If
-            Next
-        Finally
-            Mouse.OverrideCursor = Nothing
-        End Try
     End Sub
 End Class

@@ -612,25 +612,10 @@ Public Class MovadianEbtal
                             If keysan11 IsNot Nothing AndAlso Not String.IsNullOrEmpty(keysan11.Token) Then
                                 Dim oneInvoice1 As New Keysan.InvoiceRevok()
                                 Dim datenowB1 As New PersianDateTime(Now)
-                                ' The serial is padded on the left with 'f' to 8 characters and
-                                ' then cut to 8. "12345" gives "fff12345", "1234567890" gives
-                                ' "12345678", and an empty value gives "ffffffff".
-                                Dim myIDm As String = drr("SerialInvoice").ToString.PadLeft(8, "f"c).Substring(0, 8)
-                                ' Hyphens are removed from Saat and the first 4 characters are
-                                ' kept, so "12-30" gives "1230". Fewer than 4 remaining characters
-                                ' make Substring throw.
-                                Dim Serial As String = drr("Saat").ToString.Replace("-", "").Substring(0, 4).ToString
-                                ' This is the first 4 characters of TarikhSodoor, the part that
-                                ' setcolumn reads as the year.
-                                Dim myTypeSerialInvoiceAz As String = drr("TarikhSodoor").Substring(0, 4).ToString
-                                Dim mySazman As String = drr("Kartayara")
-                                ' The unique id is built as "IR" + 8 + "ft" + 4 + "ft" + 4 + "ft"
-                                ' + Kartayara + 7 characters. Setcolumn always puts 0 in
-                                ' Kartayara, so the id is 32 characters long. For example, a
-                                ' SazmanCode of 1234 ends the id with "0001234".
-                                Dim invoiceUniqueId As String = "IR" & myIDm & "ft" & Serial & "ft" & myTypeSerialInvoiceAz & "ft" & mySazman & myCompanyIn.SazmanCode.ToString.PadLeft(7, "0"c).Substring(0, 7).ToString()
-                                oneInvoice1.uniqueId = invoiceUniqueId
-                                oneInvoice1.InvoiceNumber = "IR" & drr("SerialInvoice").ToString()
+                                ' The ids Movadian sent the invoice under (MovadianFaktor.Shenase).
+                                Dim ids = Shenase(drr("SerialInvoice").ToString, drr("Saat").ToString, drr("TarikhSodoor"), drr("Kartayara"), myCompanyIn)
+                                oneInvoice1.uniqueId = ids(0)
+                                oneInvoice1.InvoiceNumber = ids(1)
                                 Dim datePenDing As String = drr("TarikhSodoor")
                                 Dim hourPending As String = "00:00"
                                 ' The date parts are taken at the same positions as in setcolumn.

@@ -32,16 +32,17 @@ Partial Public Class PooyeshList
                 Exit Sub
             End Try
             busyIndicator.IsBusy = True
-            Dim senderInfo As Tuple(Of String, String, String) = Await Sazman.EstelamReceiveSend(barnameInfo.Sendercodemelli, barnameInfo.SenderCodePosti)
+            Dim senderInfo As Tuple(Of String, String, String, String) = Await Sazman.EstelamReceiveSend(barnameInfo.Sendercodemelli, barnameInfo.SenderCodePosti)
             Dim senderName As String = senderInfo.Item1.ToString()
             Dim senderFamily As String = senderInfo.Item2.ToString()
             Dim senderAddress As String = senderInfo.Item3.ToString()
             ' Both registry lookups finish before any write, so a failed lookup leaves both
             ' records unchanged.
-            Dim girandeInfo As Tuple(Of String, String, String) = Await Sazman.EstelamReceiveSend(barnameInfo.CodeMelliGirande, barnameInfo.CodePostiGirande)
+            Dim girandeInfo As Tuple(Of String, String, String, String) = Await Sazman.EstelamReceiveSend(barnameInfo.CodeMelliGirande, barnameInfo.CodePostiGirande)
             Dim girandeName As String = girandeInfo.Item1.ToString()
             Dim girandeFamily As String = girandeInfo.Item2.ToString()
             Dim girandeAddress As String = girandeInfo.Item3.ToString()
+            If senderInfo.Item4 & girandeInfo.Item4 <> "" Then Throw New Exception(senderInfo.Item4 & girandeInfo.Item4)
             Dim barnamehRow As Barnameh = (From x In db.Barnameh Where x.ID = barnameInfo.barnamehID).FirstOrDefault()
             barnamehRow.SazmanNameSend = senderName
             barnamehRow.SazmanFamilySend = senderFamily

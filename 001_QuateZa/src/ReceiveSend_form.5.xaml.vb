@@ -12,6 +12,12 @@ Partial Public Class ReceiveSend_form
         ' Set after the postal code check, so the indicator covers only the lookup and save.
         busyIndicator.IsBusy = True
         Dim result = Await Sazman.EstelamReceiveSend(newquery.CodeMS, newquery.CodePosti)
+        ' A failed lookup keeps the stored address and shows why.
+        If result.Item4 <> "" Then
+            busyIndicator.IsBusy = False
+            MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & result.Item4, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            Exit Sub
+        End If
         ' Only CR+LF pairs become spaces, keeping the stored address on one line; a lone CR or LF
         ' stays.
         Dim address As String = result.Item3.Replace(Global.Microsoft.VisualBasic.ChrW(13) + Global.Microsoft.VisualBasic.ChrW(10), " ").ToString

@@ -87,11 +87,13 @@ Partial Public Class Sazman
     ''' <summary>
     ''' Name, family and address the organisation holds for a sender or receiver: the national code
     ''' (eleven digits for a company) gives the name, the postal code the address. A lookup that
-    ''' fails leaves its items empty.
+    ''' fails leaves its items empty and adds its error text to the fourth item, "" when both
+    ''' lookups answered.
     ''' </summary>
-    Public Shared Async Function EstelamReceiveSend(codeMelli As String, codePosti As String) As Task(Of Tuple(Of String, String, String))
+    Public Shared Async Function EstelamReceiveSend(codeMelli As String, codePosti As String) As Task(Of Tuple(Of String, String, String, String))
         Dim person = If(Len(codeMelli) = 11, Await Inquiry_LegalPerson2(codeMelli), Await Inquiry_RealPerson2(codeMelli))
         Dim address As String = ""
+        Dim err As String = person.Item3
         Try
             Dim client As New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -102,8 +104,9 @@ Partial Public Class Sazman
             address = Convert.ToString(r.FullAddress)
         Catch ex As Exception
             Log(ex.Message)
+            err &= ex.Message & vbCrLf
         End Try
-        Return New Tuple(Of String, String, String)(person.Item1, person.Item2, address)
+        Return New Tuple(Of String, String, String, String)(person.Item1, person.Item2, address, err)
     End Function
 
     ''' <summary>

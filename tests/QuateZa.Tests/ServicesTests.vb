@@ -47,6 +47,15 @@ Public Class ServicesTests
         Assert.Contains("trace code not found", result.Item2)
     End Function
 
+    ' ReceiveSend_form keeps the stored address and names and shows Item4 when it is not "".
+    <Fact>
+    Public Async Function RefusedSenderLookupGivesTheServiceText() As Task
+        service.FaultText = "postal code not found"
+        Dim result = Await Sazman.EstelamReceiveSend("0012345678", "1234567890")
+        Assert.Equal("", result.Item3)
+        Assert.Contains("postal code not found", result.Item4)
+    End Function
+
     ' The goods owner's service names some fields otherwise than the program's tables.
     <Fact>
     Public Sub BillSentToTheOwnersServiceCarriesTheRenamedFields()
