@@ -193,6 +193,7 @@ Partial Public Class Barnameh_form
                 Else
                     If vaziatElambar = True Then
                         formDrivers.Tag = "AddEnzebati"
+                        driver2 = Convert.ToString(btnAddDriver2.Tag)
                     Else
                         formDrivers.Tag = "AddDriver"
                     End If
