@@ -7,11 +7,28 @@ Imports MhclassLib
 ''' <summary>
 ''' The organisation's file: the bills of a range of issue dates, saved as a CSV file. It also keeps
 ''' the company's province (the first two digits of its city code) in codecityCompany, which the
-''' dorrorelFileSazman.khatashow converter compares with a row's city code.
+''' dorrorelFileSazman.khatashow converter compares with a row's city code; it is read from
+''' CompanyInf on first use ("" when that fails) and again in Loaded.
 ''' </summary>
 Public Class FileSazman
     Dim db As New QuateZaEntities
-    Public Shared codecityCompany As String = ""
+    Shared _codecityCompany As String
+
+    Public Shared Property codecityCompany As String
+        Get
+            If _codecityCompany Is Nothing Then
+                _codecityCompany = ""
+                Try
+                    _codecityCompany = New QuateZaEntities().CompanyInf.FirstOrDefault.CityCode.Substring(0, 2)
+                Catch ex As Exception
+                End Try
+            End If
+            Return _codecityCompany
+        End Get
+        Set(value As String)
+            _codecityCompany = value
+        End Set
+    End Property
 
     Private Sub FileSazman_PreviewKeyDown(sender As Object, e As KeyEventArgs) Handles Me.PreviewKeyDown
         If e.Key = Key.Escape Then

@@ -3,7 +3,8 @@ Imports System.Globalization
 ''' <summary>
 ''' One line of the MandegiriHavale report: a factory transfer line, the weight it allows, the weight
 ''' the bills have loaded against it (Barnameh_Kala with the same transfer number and order row) and
-''' what remains.
+''' what remains. Cancelled transfers (HavaleBatelShode) and the goods of cancelled bills (EbtalSystem
+''' or EbtalSazman of the line's Barnameh in barnameha) are left out.
 ''' </summary>
 Public Class HavaleMandeh
     Public Property ShomareSefaresh As String
@@ -14,14 +15,15 @@ Public Class HavaleMandeh
     Public Property VaznBarnameh As Decimal
     Public Property Mandeh As Decimal
 
-    Public Shared Function Hesab(havaleha As IEnumerable(Of HavaleKarkhane), kalaha As IEnumerable(Of HavaleKarkhane_Kala), barnamehKala As IEnumerable(Of Barnameh_Kala)) As List(Of HavaleMandeh)
+    Public Shared Function Hesab(havaleha As IEnumerable(Of HavaleKarkhane), kalaha As IEnumerable(Of HavaleKarkhane_Kala), barnamehKala As IEnumerable(Of Barnameh_Kala), barnameha As IEnumerable(Of Barnameh)) As List(Of HavaleMandeh)
         Dim list As New List(Of HavaleMandeh)
-        For Each h In havaleha
+        Dim batel = barnameha.Where(Function(x) If(x.EbtalSystem, False) Or If(x.EbtalSazman, False)).Select(Function(x) CType(x.ID, Long?)).ToList
+        For Each h In havaleha.Where(Function(x) Not If(x.HavaleBatelShode, False))
             For Each k In kalaha.Where(Function(x) x.ParentID = h.ID)
                 Dim vazn As Decimal = 0
                 ' HavaleKarkhane_Kala keeps the weight as typed; "25,000" reads as 25000.
                 Decimal.TryParse(k.Vazn, NumberStyles.Number, CultureInfo.InvariantCulture, vazn)
-                Dim bar As Decimal = barnamehKala.Where(Function(b) b.ShomareHavaleKarkhane = h.ShomareHavale And b.RadifSefaresh = k.Radif).Sum(Function(b) If(b.Vazn, 0))
+                Dim bar As Decimal = barnamehKala.Where(Function(b) b.ShomareHavaleKarkhane = h.ShomareHavale And b.RadifSefaresh = k.Radif And Not batel.Contains(b.ParentID)).Sum(Function(b) If(b.Vazn, 0))
                 list.Add(New HavaleMandeh With {.ShomareSefaresh = h.ShomareSefaresh, .ShomareHavale = h.ShomareHavale, .Radif = k.Radif,
                     .Sharh = k.sharh, .Vazn = vazn, .VaznBarnameh = bar, .Mandeh = vazn - bar})
             Next

@@ -1,11 +1,10 @@
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
-Imports MhclassLib
 
 ''' <summary>
-''' The bills' goods lines that carry a factory (Zob) transfer number, in a range of issue dates,
-''' with the Zob transfer print of the selected bill (PrintChap.ZobPrint).
+''' The factory transfers of a range of dates (Sp_BarnameKhodkar): each transfer's goods line with
+''' its released weight and the dates it is released for.
 ''' </summary>
 Public Class HavaleZob
     Dim db As New QuateZaEntities
@@ -42,25 +41,7 @@ Public Class HavaleZob
     End Sub
 
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
-        Dim az As String = txtTarikhAz.Text
-        Dim ta As String = txtTarikhTa.Text
-        Dim havale As String = txtShomareHavale.Text
-        datagrid.ItemsSource = (From k In db.Barnameh_Kala
-                                From b In db.Barnameh
-                                Where k.ParentID = b.ID And k.ShomareHavaleKarkhane <> "" And k.ShomareHavaleKarkhane.Contains(havale) And
-                                    b.TarikhSodoor >= az And b.TarikhSodoor <= ta
-                                Order By b.ID Descending
-                                Select New With {b.ID, b.ShomareBarnameh, b.TarikhSodoor, k.ShomareHavaleKarkhane, k.RadifSefaresh,
-                                    k.KalaFari, k.Vazn, b.NameDriver1, b.FamilyDriver1, b.PelakVasile}).ToList
+        datagrid.ItemsSource = db.Sp_BarnameKhodkar(txtTarikhAz.Text, txtTarikhTa.Text).ToList
         lbl1.Content = "تعداد: " + datagrid.Items.Count.ToString
-    End Sub
-
-    Private Sub BtnPrint_Click(sender As Object, e As RoutedEventArgs)
-        Dim item = datagrid.SelectedItem
-        If item Is Nothing Then
-            PersianMessageBox_Mhclass.Show("هیچ ردیفی جهت چاپ انتخاب نشده است.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
-        End If
-        PrintChap.ZobPrint(CStr(item.ID))
     End Sub
 End Class

@@ -3,7 +3,7 @@ Imports System.Windows.Input
 
 ''' <summary>
 ''' Remainders of the factory transfers: for each transfer line, its weight less what the bills have
-''' loaded against it (HavaleMandeh.Hesab).
+''' loaded against it (HavaleMandeh.Hesab), without cancelled transfers and cancelled bills.
 ''' </summary>
 Public Class MandegiriHavale
     Dim db As New QuateZaEntities
@@ -44,7 +44,9 @@ Public Class MandegiriHavale
         Dim shomareha = havaleha.Select(Function(h) h.ShomareHavale).ToList
         Dim kalaha = db.HavaleKarkhane_Kala.Where(Function(k) ids.Contains(k.ParentID)).ToList
         Dim barnamehKala = db.Barnameh_Kala.Where(Function(b) shomareha.Contains(b.ShomareHavaleKarkhane)).ToList
-        datagrid.ItemsSource = HavaleMandeh.Hesab(havaleha, kalaha, barnamehKala)
+        Dim parentIds = barnamehKala.Select(Function(b) b.ParentID).ToList
+        Dim barnameha = db.Barnameh.Where(Function(b) parentIds.Contains(b.ID)).ToList
+        datagrid.ItemsSource = HavaleMandeh.Hesab(havaleha, kalaha, barnamehKala, barnameha)
         lbl1.Content = "تعداد: " + datagrid.Items.Count.ToString
     End Sub
 End Class

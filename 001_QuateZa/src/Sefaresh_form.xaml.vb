@@ -56,7 +56,7 @@ Public Class Sefaresh_form
 
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
         Try
-            Dim ids = db.Sp_Sefaresh(txtTarikhAz.Text, "00:00", txtTarikhTa.Text, "23:59", txtShSefaresh.Text, txtShHavale.Text).Select(Function(r) r.ID).ToList
+            Dim ids = db.Sp_Sefaresh(txtTarikhAz.Text, "00:00", txtTarikhTa.Text, "23:59", If(txtShSefaresh.Text = "", Nothing, txtShSefaresh.Text), If(txtShHavale.Text = "", Nothing, txtShHavale.Text)).Select(Function(r) r.ID).ToList
             datagrid.ItemsSource = db.Sefaresh.Where(Function(s) ids.Contains(s.ID)).ToList
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
