@@ -1,7 +1,6 @@
 ' Stand-in for MD.PersianDateTime.PersianDateTime (the MD.PersianDateTime library, not served by any
 ' registry): a date and time of the Persian (solar hijri) calendar, reckoned with
-' System.Globalization.PersianCalendar. Its text uses Persian digits, as its callers expect (they turn
-' them into Latin ones where they compare).
+' System.Globalization.PersianCalendar. Its text uses Persian digits.
 
 Namespace MD.PersianDateTime
     Public Enum PersianDateTimeFormat

@@ -4,8 +4,8 @@ Imports System.Windows
 
 Namespace MhclassLib
     Public Class PersianMessageBox_Mhclass
-        ''' <summary>The buttons. Some callers pass the number: 0 is OK and 2 is YesNo (it is asked with
-        ''' "are you sure" and answered with Yes).</summary>
+        ''' <summary>The buttons. Given as a number, 0 is OK and 2 is YesNo (it is asked with "are you
+        ''' sure" and answered with Yes).</summary>
         Public Enum MsgMhButton
             OK
             OKCancel
@@ -22,18 +22,17 @@ Namespace MhclassLib
             Yes_No_Cancel
         End Enum
 
-        ''' <summary>The icons. Some callers pass the number: 0 comes with "saved", 1 and 2 with "not
-        ''' selected" or "not valid", and 3 with the yes/no question "are you sure".</summary>
+        ''' <summary>The icons. Given as a number, 0 (Information) comes with "saved", 1 (Error) and 2
+        ''' (Warning) with "not selected" or "not valid", and 3 (Question) with the yes/no question "are
+        ''' you sure".</summary>
         Public Enum MsgMhIcon
             Information
             [Error]
             Warning
             Question
             None
-            [Nothing]
             Info
             Information_Icon
-            Ettelaat
             Asterisk
             Success
             Done
@@ -46,10 +45,7 @@ Namespace MhclassLib
             Alert
             Exclamation
             Error_Icon
-            Khata
-            [Stop]
             Question_Icon
-            Questoin
             questions
         End Enum
 
@@ -83,13 +79,13 @@ Namespace MhclassLib
 
         Private Shared Function ToImage(i As MsgMhIcon) As MessageBoxImage
             Select Case i
-                Case MsgMhIcon.None, MsgMhIcon.Nothing
+                Case MsgMhIcon.None
                     Return MessageBoxImage.None
                 Case MsgMhIcon.Warning, MsgMhIcon.Warn, MsgMhIcon.Warning_Red, MsgMhIcon.Warning_Yellow, MsgMhIcon.Alert, MsgMhIcon.Exclamation
                     Return MessageBoxImage.Warning
-                Case MsgMhIcon.Error, MsgMhIcon.Error_Icon, MsgMhIcon.Khata, MsgMhIcon.Stop
+                Case MsgMhIcon.Error, MsgMhIcon.Error_Icon
                     Return MessageBoxImage.Error
-                Case MsgMhIcon.Question, MsgMhIcon.Question_Icon, MsgMhIcon.Questoin, MsgMhIcon.questions
+                Case MsgMhIcon.Question, MsgMhIcon.Question_Icon, MsgMhIcon.questions
                     Return MessageBoxImage.Question
                 Case Else
                     Return MessageBoxImage.Information

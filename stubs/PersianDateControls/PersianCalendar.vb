@@ -1,6 +1,6 @@
 ' Stand-in for Arash.PersianDateControls.PersianCalendar of the PersianDateControls library (not served by
-' any registry): the framework's Calendar, whose selected day (today until one is picked) the code
-' reads as an Arash.PersianDate.
+' any registry): the framework's Calendar, whose SelectedDate gives the selected day (today until one
+' is picked) as an Arash.PersianDate.
 
 Namespace Arash.PersianDateControls
     Public Class PersianCalendar

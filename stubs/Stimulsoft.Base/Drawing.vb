@@ -22,7 +22,6 @@ Namespace Stimulsoft.Base.Drawing
 
     <Flags>
     Public Enum StiBorderSides
-        None = 0
         All = 15
     End Enum
 

@@ -68,10 +68,6 @@ Namespace Stimulsoft.Report.Components
         Public Shared Widening Operator CType(value As String) As StiExpression
             Return New StiExpression() With {.Value = value}
         End Operator
-
-        Public Shared Narrowing Operator CType(value As Double) As StiExpression
-            Return New StiExpression() With {.Value = value.ToString()}
-        End Operator
     End Class
 
     Public Class StiSimpleText

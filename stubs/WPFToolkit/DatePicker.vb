@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft.Windows.Controls.DatePicker and DatePickerFormat of the WPF Toolkit of 2008 in
-' its Persian build (WPFToolkit, not served by any registry). It is the framework's DatePicker; to the
-' code its Text is the Persian (solar hijri) date yyyy/MM/dd of SelectedDate, reckoned with
+' its Persian build (WPFToolkit, not served by any registry). It is the framework's DatePicker; its
+' Text is the Persian (solar hijri) date yyyy/MM/dd of SelectedDate, reckoned with
 ' System.Globalization.PersianCalendar, and a Persian date given as Text sets SelectedDate.
 Imports System.Globalization
 

@@ -12,10 +12,6 @@ Namespace Xceed.Wpf.Toolkit
             DependencyProperty.Register("IsBusy", GetType(Boolean), GetType(BusyIndicator), New PropertyMetadata(False))
         Public Shared ReadOnly BusyContentProperty As DependencyProperty =
             DependencyProperty.Register("BusyContent", GetType(Object), GetType(BusyIndicator), New PropertyMetadata(Nothing))
-        Public Shared ReadOnly BusyContentTemplateProperty As DependencyProperty =
-            DependencyProperty.Register("BusyContentTemplate", GetType(DataTemplate), GetType(BusyIndicator), New PropertyMetadata(Nothing))
-        Public Shared ReadOnly DisplayAfterProperty As DependencyProperty =
-            DependencyProperty.Register("DisplayAfter", GetType(TimeSpan), GetType(BusyIndicator), New PropertyMetadata(TimeSpan.Zero))
 
         Private Shared ReadOnly BusyTemplate As ControlTemplate = CType(XamlReader.Parse(
             "<ControlTemplate xmlns='http://schemas.microsoft.com/winfx/2006/xaml/presentation' " &
@@ -24,7 +20,7 @@ Namespace Xceed.Wpf.Toolkit
             "<Grid><ContentPresenter/>" &
             "<Border Name='Overlay' Background='#80000000' Visibility='Collapsed'>" &
             "<Border Background='White' BorderBrush='Gray' BorderThickness='1' Padding='12' HorizontalAlignment='Center' VerticalAlignment='Center'>" &
-            "<ContentPresenter Content='{TemplateBinding BusyContent}' ContentTemplate='{TemplateBinding BusyContentTemplate}'/>" &
+            "<ContentPresenter Content='{TemplateBinding BusyContent}'/>" &
             "</Border></Border></Grid>" &
             "<ControlTemplate.Triggers><Trigger Property='IsBusy' Value='True'>" &
             "<Setter TargetName='Overlay' Property='Visibility' Value='Visible'/></Trigger></ControlTemplate.Triggers>" &
@@ -49,25 +45,6 @@ Namespace Xceed.Wpf.Toolkit
             End Get
             Set(value As Object)
                 SetValue(BusyContentProperty, value)
-            End Set
-        End Property
-
-        Public Property BusyContentTemplate As DataTemplate
-            Get
-                Return CType(GetValue(BusyContentTemplateProperty), DataTemplate)
-            End Get
-            Set(value As DataTemplate)
-                SetValue(BusyContentTemplateProperty, value)
-            End Set
-        End Property
-
-        ''' <summary>Kept as set; the stand-in shows the busy panel at once.</summary>
-        Public Property DisplayAfter As TimeSpan
-            Get
-                Return CType(GetValue(DisplayAfterProperty), TimeSpan)
-            End Get
-            Set(value As TimeSpan)
-                SetValue(DisplayAfterProperty, value)
             End Set
         End Property
     End Class

@@ -1,5 +1,5 @@
 ' Stand-in for Xceed.Wpf.Toolkit.TimePicker (Xceed's Extended WPF Toolkit, not served by any registry):
-' the callers only set and read the time as Text, so it is the framework's TextBox.
+' the framework's TextBox, holding the time as its Text.
 Imports System.Windows.Controls
 
 Namespace Xceed.Wpf.Toolkit
