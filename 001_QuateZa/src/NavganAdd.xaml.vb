@@ -28,12 +28,11 @@ Partial Public Class NavganAdd
     End Sub
 
     ''' <summary>
-    ''' Asks the organisation for the vehicle with the smart card number in the box and fills the
-    ''' form. Opened to update a vehicle (Navgan_form.UpdateServer), the form first shows that vehicle
-    ''' as stored. With no number it does nothing.
+    ''' Opened to update a vehicle (Navgan_form.UpdateServer), the form first shows that vehicle as
+    ''' stored, so that neither the organisation's update nor a save blanks what it leaves out.
     ''' </summary>
-    Private Async Function ReceiveSazman() As Task
-        If Navgan_form.UpdateServer And txtCartHooshmand.Text = "" Then
+    Private Sub NavganAdd_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        If Navgan_form.UpdateServer Then
             Dim n = db.Navgan.Find(CInt(Navgan_form.id_navgan))
             txtCartHooshmand.Text = n.CartHooshmand
             txtShomarePelak.Text = n.ShomarePelak
@@ -50,6 +49,13 @@ Partial Public Class NavganAdd
             R1.IsChecked = n.Status = True
             R2.IsChecked = n.Status = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Asks the organisation for the vehicle with the smart card number in the box and fills the
+    ''' form. With no number it does nothing.
+    ''' </summary>
+    Private Async Function ReceiveSazman() As Task
         If txtCartHooshmand.Text = "" Then Return
         busyIndicator.IsBusy = True
         Dim tup = Await Sazman.NavganInf(txtCartHooshmand.Text.Trim)
