@@ -13,11 +13,7 @@ Partial Public Class ReceiveSend_form
         busyIndicator.IsBusy = True
         Dim result = Await Sazman.EstelamReceiveSend(newquery.CodeMS, newquery.CodePosti)
         ' A failed lookup keeps the stored address and shows why.
-        If result.Item4 <> "" Then
-            busyIndicator.IsBusy = False
-            MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & result.Item4, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
-        End If
+        If EstelamNashod(result.Item4) Then Exit Sub
         ' Only CR+LF pairs become spaces, keeping the stored address on one line; a lone CR or LF
         ' stays.
         Dim address As String = result.Item3.Replace(Global.Microsoft.VisualBasic.ChrW(13) + Global.Microsoft.VisualBasic.ChrW(10), " ").ToString
@@ -46,4 +42,15 @@ Partial Public Class ReceiveSend_form
             MhclassLib.PersianMessageBox_Mhclass.Show("کد ملی " & code & " معتبر نمی باشد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
         End If
     End Sub
+
+    ''' <summary>
+    ''' True, after stopping the busy indicator and showing the error, when an EstelamReceiveSend
+    ''' lookup failed (its error text err is not empty).
+    ''' </summary>
+    Private Function EstelamNashod(err As String) As Boolean
+        If err = "" Then Return False
+        busyIndicator.IsBusy = False
+        MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & err, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Return True
+    End Function
 End Class

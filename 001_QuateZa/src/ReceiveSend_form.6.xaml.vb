@@ -9,10 +9,7 @@ Partial Public Class ReceiveSend_form
         Dim tups = tup
         busyIndicator.IsBusy = False
         ' A failed lookup keeps what the boxes hold and shows why; so do the two saves below.
-        If tups.Item4 <> "" Then
-            MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & tups.Item4, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
-        End If
+        If EstelamNashod(tups.Item4) Then Exit Sub
         txtnameSazmani.Text = tups.Item1.ToString
         txtfamilysazmani.Text = tups.Item2.ToString
         ' Dashes get spaces around them, so "A-B" becomes "A - B".
@@ -26,11 +23,7 @@ Partial Public Class ReceiveSend_form
         busyIndicator.IsBusy = True
         Dim tup = Await Sazman.EstelamReceiveSend(cartsend.CodeMS, cartsend.CodePosti)
         Dim tups = tup
-        If tups.Item4 <> "" Then
-            busyIndicator.IsBusy = False
-            MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & tups.Item4, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
-        End If
+        If EstelamNashod(tups.Item4) Then Exit Sub
         Dim namesaz As String = tups.Item1.ToString
         Dim FamilySaz As String = tups.Item2.ToString
 
@@ -61,11 +54,7 @@ Partial Public Class ReceiveSend_form
         busyIndicator.IsBusy = True
         Dim tup = Await Sazman.EstelamReceiveSend(cartsend.CodeMS, cartsend.CodePosti)
         Dim tups = tup
-        If tups.Item4 <> "" Then
-            busyIndicator.IsBusy = False
-            MhclassLib.PersianMessageBox_Mhclass.Show("خطاهای زیر رخ داده است" & vbNewLine & vbNewLine & tups.Item4, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
-            Exit Sub
-        End If
+        If EstelamNashod(tups.Item4) Then Exit Sub
         ' The dashes are padded the same way as in the lookup form.
         Dim Adress_sazmani As String = tups.Item3.Replace("-", " - ").ToString
 
