@@ -157,7 +157,11 @@ Partial Public Class Bargir_form
         If e.Key = Key.Return Then
             'or some other key
 
-            sendValue()
+            Try
+                sendValue()
+            Catch ex As Exception
+
+            End Try
         End If
     End Sub
 
@@ -205,8 +209,6 @@ Partial Public Class Bargir_form
 
     Private Sub btnUpdate2_Click(sender As Object, e As RoutedEventArgs)
 
-        ' Shown before the lookup, so if the lookup fails the panel keeps whatever it showed last.
-        grid2.Visibility = Visibility.Visible
         Try
 
 
@@ -222,6 +224,8 @@ Partial Public Class Bargir_form
             lblNameBargir.Content = selectedBargir.name
             txtArzesh.Text = If(selectedBargir.KhPayane.HasValue, CStr(selectedBargir.KhPayane.Value), "")
             txtArzesh.Tag = selectedBargir.Code
+            ' Shown only after the lookup succeeds, so a failed lookup leaves the panel closed.
+            grid2.Visibility = Visibility.Visible
         Catch ex As Exception
 
         End Try
