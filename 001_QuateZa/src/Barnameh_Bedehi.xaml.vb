@@ -19,8 +19,9 @@ Public Class Barnameh_Bedehi
             End If
 
         Catch ex As Exception
-            ' Any failure while loading, including the procedure call, closes the window without a
-            ' message.
+            ' Any failure while loading, including the procedure call, shows the error and then
+            ' closes the window.
+            MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "خطا", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
             Me.Close()
         End Try
     End Sub
