@@ -51,7 +51,7 @@ Partial Public Class Barnameh_Havale
             .NameGirandeh = txtNameGirande.Text,
             .FamileGirandeh = txtFamilyGirande.Text,
             .CodeMaghsad = txtCityGirande.Tag,
-            .CodePostiMaghsad = txtCodeAnbarGirande.Text,
+            .CodePostiMaghsad = txtCodePostiGirande.Text,
             .AdreseMaghsad = txtAddressGirande.Text,
             .CodeMabdaa = txtCitySend.Tag,
             .AnbCodeReceive = txtCodeAnbarGirande.Text,
@@ -137,7 +137,7 @@ Partial Public Class Barnameh_Havale
                 Barnameh_Havale.idhavale = elh.ID
 
             Catch ex As DbEntityValidationException
-                ' Only validation failures are caught here. Each failing property is reported in
+                ' For validation failures, each failing property is reported in
                 ' its own message box.
                 For Each x In ex.EntityValidationErrors
 
@@ -146,6 +146,8 @@ Partial Public Class Barnameh_Havale
 
                     Next
                 Next
+            Catch ex As Exception
+                PersianMessageBox_Mhclass.Show(ex.Message)
             End Try
 
             btnClose.Focus()
@@ -242,9 +244,9 @@ Partial Public Class Barnameh_Havale
             ' is updated.
             txtvaziatjari.Text = Natijeh.Item1.ToString
 
-            ' After a slip has been saved in this session, its row is found by key. Otherwise the
-            ' row is looked up by the trimmed tracking code.
-            If idhavale <> 0 Then
+            ' When the entered code belongs to the slip saved in this session, its row is found by
+            ' key. Otherwise the row is looked up by the trimmed tracking code.
+            If idhavale <> 0 AndAlso db.El_Havale.Any(Function(X) X.ID = Barnameh_Havale.idhavale AndAlso X.FieldCodeRahgiriHavale = Trim(txtcoderahgiri.Text)) Then
 
                 Dim havale = (From x In db.El_Havale
                               Select x).Where(Function(X) X.ID = Barnameh_Havale.idhavale).FirstOrDefault
