@@ -87,6 +87,7 @@ Public Class Barnameh_KalaAdd
         image.BeginInit()
         image.CacheOption = BitmapCacheOption.OnLoad
         image.StreamSource = ms
+        image.EndInit()
         Return image
     End Function
     Private Sub Barnameh_KalaAdd_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
@@ -343,6 +344,7 @@ Public Class Barnameh_KalaAdd
 
             Try
                 If IsNothing(Barnameh.BarIMG) Then
+                    bi = Nothing
 
                     btnDelBarIMG.Visibility = Windows.Visibility.Hidden
                     btnShowBarIMG.Visibility = Windows.Visibility.Hidden
@@ -578,7 +580,7 @@ Public Class Barnameh_KalaAdd
         sendValues.namesefaresh = txtnamesefaresh.Text
         sendValues.shakhssefaresh = txtshakhssefaresh.Text
         sendValues.ShomareFoolad = txtShomareFoolad.Text
-        sendValues.ContainerCount = Convert.ToInt32(txtContainerCount.Text)
+        Integer.TryParse(txtContainerCount.Text, sendValues.ContainerCount)
         sendValues.GrossWeight = txtGrossWeight.Text
         sendValues.ContainerType = txtContainerType.Text
         sendValues.ContainerID = txtContainerID.Text
@@ -588,7 +590,7 @@ Public Class Barnameh_KalaAdd
         sendValues.ShomareHavalePooyesh = txtShomareHavalePooyesh.Text
 
         sendValues.ContainerNumber = ""
-        sendValues.ContainerCount = Convert.ToInt32(txtContainerCount.Text)
+        Integer.TryParse(txtContainerCount.Text, sendValues.ContainerCount)
         sendValues.GrossWeight = txtGrossWeight.Text
         sendValues.ContainerType = txtContainerType.Text
         sendValues.ContainerID = txtContainerID.Text
@@ -640,7 +642,9 @@ Public Class Barnameh_KalaAdd
 
 
         Catch ex As Exception
-
+            FillDataState = False
+            Dim xerr = PersianMessageBox_Mhclass.Show(ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
+            Exit Sub
         End Try
 
         Me.Close()
@@ -730,9 +734,9 @@ Public Class Barnameh_KalaAdd
     Protected Sub mohasebe()
         Dim subparentId As Integer
         Dim vazn As TarifBime
-        vazn = db.TarifBime.Where(Function(w) w.Vaziat = True).FirstOrDefault
-        subparentId = vazn.Id
         Try
+            vazn = db.TarifBime.Where(Function(w) w.Vaziat = True).FirstOrDefault
+            subparentId = vazn.Id
             Dim SubTarifBime = (From c In db.SubTarifBime Where c.ArzeshKala = Me.txtArzesh.Text)
             Dim SubTarifBimeMaxValue = SubTarifBime.Where(Function(w) w.ID_Parent = subparentId).OrderByDescending(Function(w) w.ArzeshKala).FirstOrDefault
             If IsNothing(SubTarifBimeMaxValue) Then
@@ -844,7 +848,7 @@ Public Class Barnameh_KalaAdd
 
             txtTedadBaste.Text = mc.tedadkala
 
-            txtTozihat.Text = "شماره مجوز:" & ma.ShMogeyat & " " & "شماره سفارش:" & mc.ShSefaresh & " " & "شماره اقلام:" & mc.ShItem & " " & CInt(mc.zekhamat).ToString & " سانتی متر عرض در " & CInt(mc.tool).ToString & " سانتی متر ارتفاع در " & CInt(mc.arz).ToString
+            txtTozihat.Text = "شماره مجوز:" & ma.ShMogeyat & " " & "شماره سفارش:" & mc.ShSefaresh & " " & "شماره اقلام:" & mc.ShItem & " " & CInt(mc.zekhamat).ToString & " سانتی متر ارتفاع در " & CInt(mc.arz).ToString & " سانتی متر عرض در " & CInt(mc.tool).ToString
 
 
             txtRadifBari.Text = ma.ShMogeyat
@@ -898,8 +902,11 @@ Public Class Barnameh_KalaAdd
             If result = True Then
                 btnBarIMG.Tag = "1"
                 barImage.BeginInit()
-                barImage.StreamSource = System.IO.File.OpenRead(s.FileName)
-                barImage.EndInit()
+                barImage.CacheOption = BitmapCacheOption.OnLoad
+                Using fsImg = System.IO.File.OpenRead(s.FileName)
+                    barImage.StreamSource = fsImg
+                    barImage.EndInit()
+                End Using
                 bi = barImage
                 Dim smhc = PersianMessageBox_Mhclass.Show("تصویر با موفقیت بارگزاری شد.", "", MsgMhButton.OK, MsgMhIcon.Information)
 
