@@ -44,13 +44,14 @@ Partial Public Class Barnameh_form
 
                 If GridGirande.Items(ZarbeCount)(0) = code Then
                     ' Each column has its own Try, so one failing column, such as a DBNull that
-                    ' cannot become a String, leaves that field and its test_ value at whatever an
-                    ' earlier match or call set.
+                    ' cannot become a String, leaves that field and its test_ value empty.
                     Try
                         test_Name = GridGirande.Items(ZarbeCount)(1)
                         sendValuesGirande.Name = test_Name
 
                     Catch ex As Exception
+                        test_Name = ""
+                        sendValuesGirande.Name = test_Name
 
                     End Try
 
@@ -58,6 +59,8 @@ Partial Public Class Barnameh_form
                         test_Family = GridGirande.Items(ZarbeCount)(2)
                         sendValuesGirande.Family = test_Family
                     Catch ex As Exception
+                        test_Family = ""
+                        sendValuesGirande.Family = test_Family
 
                     End Try
 
@@ -65,6 +68,8 @@ Partial Public Class Barnameh_form
                         test_City = GridGirande.Items(ZarbeCount)(3)
                         sendValuesGirande.City = test_City
                     Catch ex As Exception
+                        test_City = ""
+                        sendValuesGirande.City = test_City
 
                     End Try
 
@@ -73,6 +78,8 @@ Partial Public Class Barnameh_form
                         test_CodeCity = GridGirande.Items(ZarbeCount)(4)
                         sendValuesGirande.CodeCity = test_CodeCity
                     Catch ex As Exception
+                        test_CodeCity = ""
+                        sendValuesGirande.CodeCity = test_CodeCity
 
                     End Try
 
@@ -82,6 +89,8 @@ Partial Public Class Barnameh_form
                         test_Address = GridGirande.Items(ZarbeCount)(6)
                         sendValuesGirande.Address = test_Address
                     Catch ex As Exception
+                        test_Address = ""
+                        sendValuesGirande.Address = test_Address
 
                     End Try
 
@@ -89,6 +98,8 @@ Partial Public Class Barnameh_form
                         test_CodePosti = GridGirande.Items(ZarbeCount)(7)
                         sendValuesGirande.CodePosti = test_CodePosti
                     Catch ex As Exception
+                        test_CodePosti = ""
+                        sendValuesGirande.CodePosti = test_CodePosti
 
                     End Try
 
@@ -96,6 +107,8 @@ Partial Public Class Barnameh_form
                         test_CodeMelli = GridGirande.Items(ZarbeCount)(8)
                         sendValuesGirande.CodeMelli = test_CodeMelli
                     Catch ex As Exception
+                        test_CodeMelli = ""
+                        sendValuesGirande.CodeMelli = test_CodeMelli
 
                     End Try
 
@@ -103,6 +116,8 @@ Partial Public Class Barnameh_form
                         test_Tel = GridGirande.Items(ZarbeCount)(9)
                         sendValuesGirande.Tel = test_Tel
                     Catch ex As Exception
+                        test_Tel = ""
+                        sendValuesGirande.Tel = test_Tel
 
                     End Try
 
@@ -110,6 +125,8 @@ Partial Public Class Barnameh_form
                         test_Mobile = GridGirande.Items(ZarbeCount)(10)
                         sendValuesGirande.Mobile = test_Mobile
                     Catch ex As Exception
+                        test_Mobile = ""
+                        sendValuesGirande.Mobile = test_Mobile
 
                     End Try
 
@@ -117,6 +134,8 @@ Partial Public Class Barnameh_form
                         test_CodeAnbar = GridGirande.Items(ZarbeCount)(11)
                         sendValuesGirande.CodeAnbar = test_CodeAnbar
                     Catch ex As Exception
+                        test_CodeAnbar = ""
+                        sendValuesGirande.CodeAnbar = test_CodeAnbar
 
                     End Try
 
@@ -124,6 +143,8 @@ Partial Public Class Barnameh_form
                         test_SazmanName = GridGirande.Items(ZarbeCount)(12)
                         sendValuesGirande.SazmanName = test_SazmanName
                     Catch ex As Exception
+                        test_SazmanName = ""
+                        sendValuesGirande.SazmanName = test_SazmanName
 
                     End Try
 
@@ -131,6 +152,8 @@ Partial Public Class Barnameh_form
                         test_SazmanFamily = GridGirande.Items(ZarbeCount)(13)
                         sendValuesGirande.SazmanFamily = test_SazmanFamily
                     Catch ex As Exception
+                        test_SazmanFamily = ""
+                        sendValuesGirande.SazmanFamily = test_SazmanFamily
 
                     End Try
 
@@ -138,6 +161,8 @@ Partial Public Class Barnameh_form
                         test_SazmanAddress = GridGirande.Items(ZarbeCount)(14)
                         sendValuesGirande.SazmanAddress = test_SazmanAddress
                     Catch ex As Exception
+                        test_SazmanAddress = ""
+                        sendValuesGirande.SazmanAddress = test_SazmanAddress
 
                     End Try
 
@@ -145,10 +170,12 @@ Partial Public Class Barnameh_form
                         test_Email = GridGirande.Items(ZarbeCount)(15)
                         sendValuesGirande.email = test_Email
                     Catch ex As Exception
+                        test_Email = ""
+                        sendValuesGirande.email = test_Email
 
                     End Try
 
-                    ' A column that failed above still shows its earlier test_ value here.
+                    ' A column that failed above shows as empty here.
                     Zarbe = " کد راننده : " & test_Name & " " & " نام راننده : " & test_Family & " " & " شهر : " & test_City & " " & " آدرس : " & test_Address & " " & " کد ملی : " & test_CodeMelli & " " & " کد پستی : " & test_CodePosti & " " & " تلفن : " & test_Tel & " " & " موبایل : " & test_Mobile
 
                     ' Tag is set before the call below, so it holds this match's column 4 value
