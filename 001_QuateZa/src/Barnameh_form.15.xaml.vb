@@ -32,9 +32,9 @@ Partial Public Class Barnameh_form
                 ' parsing.
                 Dim number As Double = Double.Parse(box.Text.Replace(",", ""))
                 box.Text = number.ToString("N2")
-                ' Replacing Text moves the caret, so it is put back at the end to keep typing
-                ' natural.
-                box.Select(box.Text.Length, 0)
+                ' Replacing Text moves the caret, so it is put back before the decimals to keep
+                ' typing natural.
+                box.Select(box.Text.Length - 2 - CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.Length, 0)
             Catch ex As Exception
 
             End Try
@@ -228,7 +228,7 @@ Partial Public Class Barnameh_form
         ' Only the first active TarifBime row is read. When its Mohasebe_DarsadKeraye is True, the
         ' back-calculation is refused.
         Dim Mohasebe_DarsadKeraye_True = (From i In c32145e0f63a361e9f97eee7db71ef37c.TarifBime Where i.Vaziat = True).FirstOrDefault
-        If Mohasebe_DarsadKeraye_True.Mohasebe_DarsadKeraye = True Then
+        If Mohasebe_DarsadKeraye_True IsNot Nothing AndAlso Mohasebe_DarsadKeraye_True.Mohasebe_DarsadKeraye = True Then
             Dim msg = PersianMessageBox_Mhclass.Show("در حال حاضر امکان محاسبه حق کسیون وجود ندارد" & vbCrLf & _
                            "لطفاً با پشتیبانی نرم افزار تماس بگیرید", "", MsgMhButton.Ok, MsgMhIcon.Warning)
 
@@ -243,7 +243,11 @@ Partial Public Class Barnameh_form
             Dim HazineCodeRahgiri As Double = 0, HazineKhadamatPaye As Double = 0, KomisionExit As Double = 0
             ' An empty Res, for example when the dialog is cancelled, changes nothing.
             If Res <> "" Then
-                BalanceGrossAmount = CDbl(Res)
+                Try
+                    BalanceGrossAmount = CDbl(Res)
+                Catch
+                    Exit Sub
+                End Try
                 Try
                     ' Each cost is subtracted only if its checkbox is ticked. Unparsable text
                     ' leaves that cost at 0 because the Catch is empty.
