@@ -66,6 +66,7 @@ Partial Public Class Barnameh_form
 
         ' Each of the four documents gets exactly one turn in sorted order. A turn whose print
         ' flag is off prints nothing.
+        If defaults Is Nothing Then Exit Sub
         For i = 0 To 3
 
             Select Case sort(i).Item2
