@@ -82,7 +82,7 @@ Partial Public Class Barnameh_form
             End Select
 
         Catch ex As Exception
-
+            PersianMessageBox_Mhclass.Show(ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
         End Try
 
     End Sub
