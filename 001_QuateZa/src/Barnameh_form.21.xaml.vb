@@ -217,6 +217,7 @@ Partial Public Class Barnameh_form
 
         ' An empty id_driver means the editor produced no driver, so the form is left as it is.
         If IsNothing(Driver_form.id_driver) = True Or Driver_form.id_driver = "" Then
+            txtinput_driver2_codemelli_update = False
             Exit Sub
         End If
 
