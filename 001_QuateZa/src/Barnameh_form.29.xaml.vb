@@ -90,8 +90,8 @@ Partial Public Class Barnameh_form
                                     busyIndicator.IsBusy = False
                                     Exit Sub
                                 Else
-                                    ' Without a trCode nothing is assigned here, and the flow
-                                    ' still reaches the copy to the form below.
+                                    ' Without a trCode nothing is assigned here, and the lookup
+                                    ' stops.
                                     If Not IsNothing(ans.trCode) Then
                                         txtelambar_sh.Text = msgg
                                         elambar.licenseNr = msgg
@@ -151,6 +151,11 @@ Partial Public Class Barnameh_form
 
                                         Catch ex As Exception
                                         End Try
+                                    Else
+                                        PersianMessageBox_Mhclass.Show("خطا در دریافت کد معرفی", "", MsgMhButton.OK, MsgMhIcon.Error)
+                                        Sazman.Abort()
+                                        busyIndicator.IsBusy = False
+                                        Exit Sub
                                     End If
 
                                 End If
@@ -222,6 +227,11 @@ Partial Public Class Barnameh_form
                                         elambar.orderInfo_receiverAddress_CityName = ""
                                     Catch ex As Exception
                                     End Try
+                                Else
+                                    PersianMessageBox_Mhclass.Show("خطا در دریافت کد معرفی", "", MsgMhButton.OK, MsgMhIcon.Error)
+                                    Sazman.Abort()
+                                    busyIndicator.IsBusy = False
+                                    Exit Sub
                                 End If
                             End If
                         End If
@@ -377,11 +387,13 @@ Partial Public Class Barnameh_form
                                     PersianMessageBox_Mhclass.Show("", "", MsgMhButton.OK, MsgMhIcon.Warning)
                                     Sazman.Abort()
                                     busyIndicator.IsBusy = False
+                                    Exit Sub
                                 End If
                             Else
                                 PersianMessageBox_Mhclass.Show("", "", MsgMhButton.OK, MsgMhIcon.Warning)
                                 Sazman.Abort()
                                 busyIndicator.IsBusy = False
+                                Exit Sub
                             End If
                         End If
                     End If
@@ -403,12 +415,13 @@ Partial Public Class Barnameh_form
                         ' The request path is appended to parts(1). parts(3) is passed before
                         ' parts(2).
                         Dim answ1 = elambar.permit_carriage_inquiry(parts(1) + "/FleetMgr/PermitDrivers/CheckDriver", msgg, parts(3), parts(2)).Result
-                        ' On failure the message is shown and no fields are copied, but execution
-                        ' still reaches the copy to the form below.
+                        ' On failure the message is shown, no fields are copied, and the lookup
+                        ' stops.
                         If answ1.isSuccess = False Then
                             PersianMessageBox_Mhclass.Show("خطا در بافت اطلاعات از سامانه راهور :" & answ1.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
                             Sazman.Abort()
                             busyIndicator.IsBusy = False
+                            Exit Sub
                         Else
 
                             If Not IsNothing(answ1.CarriagePermitId) Then
@@ -472,6 +485,11 @@ Partial Public Class Barnameh_form
 
 
                                 End If
+                            Else
+                                PersianMessageBox_Mhclass.Show("خطا در دریافت کد معرفی", "", MsgMhButton.OK, MsgMhIcon.Error)
+                                Sazman.Abort()
+                                busyIndicator.IsBusy = False
+                                Exit Sub
                             End If
                             Sazman.Abort()
                             busyIndicator.IsBusy = False
@@ -506,6 +524,7 @@ Partial Public Class Barnameh_form
                             PersianMessageBox_Mhclass.Show("خطا در بافت اطلاعات از سامانه راهور :" & answ1.Response, "", MsgMhButton.OK, MsgMhIcon.Error)
                             Sazman.Abort()
                             busyIndicator.IsBusy = False
+                            Exit Sub
                         Else
                             If Not IsNothing(answ1) Then
                                 txtelambar_sh.Text = msgg
