@@ -40,13 +40,18 @@ Partial Public Class Barnameh_form
                 If resultale.Item1 <> "" Then
 
                     Try
-                        ' If no local row matches the trimmed code, the exception is swallowed.
-                        ' The success message still shows and the code stays in the box.
-                        db.El_Havale.Where(Function(x) x.FieldCodeRahgiriHavale = txtCodeRahgiriHavale.Text.Trim).Select(Function(x) x).FirstOrDefault.EbtalSazman = True
-                        db.SaveChanges()
-                        txtCodeRahgiriHavale.Text = ""
+                        ' If no local row matches the trimmed code, nothing is flagged and the code stays
+                        ' in the box. If the save fails, the service text is shown with an error.
+                        Dim havale = db.El_Havale.Where(Function(x) x.FieldCodeRahgiriHavale = txtCodeRahgiriHavale.Text.Trim).Select(Function(x) x).FirstOrDefault
+                        If havale IsNot Nothing Then
+                            havale.EbtalSazman = True
+                            db.SaveChanges()
+                            txtCodeRahgiriHavale.Text = ""
+                        End If
                     Catch ex As Exception
-
+                        PersianMessageBox_Mhclass.Show(resultale.Item1.ToString & vbCrLf & vbCrLf &
+                           "مشکلی در مرحله ثبت به وجود آمده است" & vbCrLf & ex.Message, "", MsgButton:=MsgMhButton.OK, MsgIcon:=MsgMhIcon.Error)
+                        Exit Sub
                     End Try
                     PersianMessageBox_Mhclass.Show(resultale.Item1.ToString, "", MsgButton:=MsgMhButton.OK, MsgIcon:=MsgMhIcon.Info)
                 End If
