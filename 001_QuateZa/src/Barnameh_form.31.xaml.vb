@@ -15,6 +15,7 @@ Public Class Barnameh_form
     Public dt2 As DataTable
     Public dt3 As DataTable
     Public shomareh_ticket As String
+    Private _syncingDates As Boolean
     Private Sub Barnameh_form_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         Dim dsObjects As New ConsumerServicesController
         ' Range(0, 11) yields the eleven values 0 through 10, not 0 through 11.
@@ -31,7 +32,14 @@ Public Class Barnameh_form
 
         Else
             ' Assumes AddedItems holds at least one entry; an empty list throws here.
-            datePickerTarikhTeshkil.SelectedDate = e.AddedItems(0)
+            If Not _syncingDates Then
+                _syncingDates = True
+                Try
+                    datePickerTarikhTeshkil.SelectedDate = e.AddedItems(0)
+                Finally
+                    _syncingDates = False
+                End Try
+            End If
             datePickerTarikhTeshkil.IsEnabled = False
         End If
     End Sub
@@ -39,7 +47,13 @@ Public Class Barnameh_form
     Private Sub datePickerTarikhTeshkil_OnSelectedDateChanged(ByVal sender As Object, ByVal e As SelectionChangedEventArgs) Handles datePickerTarikhTeshkil.OnSelectedDateChanged
         ' The announcement date trails this one by two days, so a value on the 10th puts the
         ' other picker on the 8th.
-        datePickerTarikhEelan.SelectedDate = datePickerTarikhTeshkil.SelectedDate.AddDays(-2)
+        If _syncingDates Then Exit Sub
+        _syncingDates = True
+        Try
+            datePickerTarikhEelan.SelectedDate = datePickerTarikhTeshkil.SelectedDate.AddDays(-2)
+        Finally
+            _syncingDates = False
+        End Try
     End Sub
 
     ''' <summary>
