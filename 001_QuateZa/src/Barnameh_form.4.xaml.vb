@@ -30,6 +30,8 @@ Partial Public Class Barnameh_form
 
                 Dim ctt = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
             Catch ex As Exception
+                ' A new waybill has no Tag and no stored row whose flag needs clearing.
+                If Tag IsNot Nothing Then MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "هشدار", MsgMhButton.OK, MsgMhIcon.Error)
             End Try
         Else
             e.Cancel = True
