@@ -229,7 +229,7 @@ Partial Public Class Barnameh_form
                     ' Only the text before the first "*" is shown. For "A*B" the label uses "A". A
                     ' Nothing value makes Split throw, which selects the fallback label.
                     Dim ww = cmp.nobatdehi_elambar.Split("*")
-                    lblelambar.Content = "صاحب آگهی:  " & ww(0) & "4848"
+                    lblelambar.Content = "صاحب آگهی:  " & ww(0)
                 Catch ex As Exception
                     lblelambar.Content = "صاحب آگهی: ندارد"
                 End Try
