@@ -98,9 +98,9 @@ Partial Public Class Barnameh_form
         txtMeghdarKomisiomKham.IsReadOnly = True
         txtMaliatKomisiomKham.IsReadOnly = True
         Ch_BarAtashZa.IsEnabled = False
-        Ch_isreturned.IsChecked = False
+        Ch_isreturned.IsEnabled = False
         Ch_BarTerafiki.IsEnabled = False
-        ch_kerayeInMaghsad.IsEnabled = True
+        ch_kerayeInMaghsad.IsEnabled = False
         Ch_AsarMablaghMazadTerafiki.IsEnabled = False
         txtMablaghMazadTerafiki.IsReadOnly = True
         Ch_KerayePasAzResid.IsEnabled = False
