@@ -17,10 +17,11 @@ Public Class Barnameh_hesabdari
 
         Try
 
-            ' Tag must hold the waybill ID. A non-numeric Tag or a failed query ends in the catch
-            ' below, which shows the message and closes the window.
+            ' Tag must hold the waybill ID. A non-numeric Tag, a failed query or no matching row
+            ' ends in the catch below, which shows the message and closes the window.
             Dim id As Integer = CInt(Me.Tag)
             Dim b1 = db.Barnameh.Where(Function(x) x.ID = id).Select(Function(s) s).FirstOrDefault()
+            If b1 Is Nothing Then Throw New System.InvalidOperationException()
 
             Try
                 ' Takes the receiver row with the highest ID. The save handler runs the same
@@ -259,6 +260,7 @@ Public Class Barnameh_hesabdari
 
             Dim id = CInt(Me.Tag)
             Dim b1 = db.Barnameh.Where(Function(x) x.ID = id).Select(Function(s) s).FirstOrDefault()
+            If b1 Is Nothing Then Throw New System.InvalidOperationException()
 
             ' A failed conversion, such as an empty box, skips only this field and keeps the
             ' stored value.
