@@ -44,8 +44,8 @@ Partial Public Class Barnameh_list
             Dim item = datagrid.SelectedItem
             Dim idsabt As Integer
             ' The id is the displayed text of the selected row in the column of the first selected
-            ' cell. With no selection, a non-TextBlock cell or non-numeric text, the catch ends
-            ' the click without opening the window.
+            ' cell. With no selection, a non-TextBlock cell or non-numeric text, the catch shows
+            ' the error instead of opening the window.
             Dim celldtv = TryCast(datagrid.SelectedCells.Item(0).Column.GetCellContent(item), TextBlock)
             idsabt = Convert.ToInt32(celldtv.Text)
 
@@ -55,7 +55,7 @@ Partial Public Class Barnameh_list
             vaziatsafar_win.ShowDialog()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 End Class
