@@ -73,6 +73,7 @@ Partial Public Class Barnameh_list
             Sazman.Abort()
             busyIndicator.IsBusy = False
         Catch ex As Exception
+            busyIndicator.IsBusy = False
             Select Case MhclassLib.PersianMessageBox_Mhclass.Show("بارنامه ی انتخابی به ویرایش  انبار داده نشد", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
             End Select
         End Try
