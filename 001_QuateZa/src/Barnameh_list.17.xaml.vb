@@ -25,6 +25,7 @@ Partial Public Class Barnameh_list
             MsgBox(ex.Message.ToString)
             Exit Sub
         End Try
+        If IsNothing(ff) Then Exit Sub
 
 
         Dim sefr = db.Sefaresh.AsEnumerable.Where(Function(c) c.ShomareSefaresh = ff.RadifSefareshKarkhaneKala).FirstOrDefault
@@ -301,7 +302,7 @@ Partial Public Class Barnameh_list
                                     ' message. Any other reply is shown as is.
                                     PersianMessageBox_Mhclass.Show(IIf(Result.ToString.Contains(StringTable.Lookup(139221)), StringTable.Lookup(175852), Result.ToString), StringTable.Lookup(175265), PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
                                 Catch ex As Exception
-
+                                    PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Stop)
                                 End Try
                                 ' This runs after every send attempt, including skipped or failed
                                 ' ones.
