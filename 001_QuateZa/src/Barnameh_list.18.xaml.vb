@@ -28,7 +28,7 @@ Partial Public Class Barnameh_list
     ''' <summary>
     ''' Opens the edit dialog for the selected goods line, writes back a fixed subset of its fields,
     ''' refreshes the list and, for qualifying orders, submits the waybill online. Any exception
-    ''' outside the inner handlers ends the method through the outer Catch without a message.
+    ''' outside the inner handlers ends the method through the outer Catch, which shows its message.
     ''' </summary>
     Private Async Sub ViewKalaChilds_Click(sender As Object, e As Windows.RoutedEventArgs)
         ' In "EstelamImport" mode editing is refused before anything is read or opened.
@@ -40,7 +40,7 @@ Partial Public Class Barnameh_list
             Try
 
                 ' With no row selected, selectedKala is Nothing and the next line throws, so the
-                ' click silently does nothing.
+                ' click only shows the error message.
                 Dim selectedKala = DirectCast(datagrid.SelectedItem, Sp_BarnameListKol_Result)
                 Dim kala = mydbcontext.Sp_BarnameListKol_Single(selectedKala.barnamehID, selectedKala.KalaID, selectedKala.GirandeID).FirstOrDefault
                 Dim kalaId As String = kala.KalaID
@@ -319,15 +319,16 @@ Partial Public Class Barnameh_list
                                                 Dim config = mydbcontext.ConfigApp.FirstOrDefault
                                                 ' Submission is skipped while the configured address
                                                 ' equals "ServiceAddress". A missing ConfigApp row
-                                                ' throws and is swallowed without a message.
+                                                ' throws and its message is shown.
                                                 If config.PooyeshMalekServiceAddress <> "ServiceAddress" Then
                                                     ' Awaiting keeps the window responsive while the
-                                                    ' busy indicator shows; service errors are swallowed
-                                                    ' and the user sees no reply.
+                                                    ' busy indicator shows; service errors are shown
+                                                    ' to the user.
                                                     resultOnline = Await onlineService.InsertBarnameh(kala.barnamehID)
                                                     PersianMessageBox_Mhclass.Show(resultOnline.ToString(), "Title", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
                                                 End If
                                             Catch exOnline As Exception
+                                                PersianMessageBox_Mhclass.Show(exOnline.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                                             End Try
                                             Sazman.Abort()
                                             ' The busy indicator is cleared whether or not the
@@ -342,13 +343,14 @@ Partial Public Class Barnameh_list
                         End If
                     Catch exSabt As Exception
                         ' Errors from the order lookup and completeness check are shown to the
-                        ' user, unlike failures of the save or the service call.
+                        ' user.
                         PersianMessageBox_Mhclass.Show(exSabt.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     End Try
                 Catch exMsg As Exception
                 End Try
 
             Catch ex As Exception
+                PersianMessageBox_Mhclass.Show(ex.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             End Try
 
         End If
