@@ -14,11 +14,11 @@ Partial Public Class Barnameh_list
 
             Dim aSingle As Sp_BarnameListKol_Single_Result
             Try
-                ' If the lookup throws, the handler returns without a message, before the busy
+                ' If the lookup throws, the error goes to the outer handler, before the busy
                 ' indicator is shown.
                 aSingle = db.Sp_BarnameListKol_Single(a.barnamehID, a.KalaID, a.GirandeID).FirstOrDefault
             Catch ex As Exception
-                Exit Sub
+                Throw
             End Try
 
             Me.busyIndicator.IsBusy = True
