@@ -115,6 +115,7 @@ Partial Public Class Barnameh_list
             End If
             busyIndicator.IsBusy = False
         Catch ex As Exception
+            busyIndicator.IsBusy = False
             PersianMessageBox_Mhclass.Show(A.ToString(d_fld:=75777), "", PersianMessageBox_Mhclass.MsgMhButton.Ok, PersianMessageBox_Mhclass.MsgMhIcon.Khata)
         End Try
 
