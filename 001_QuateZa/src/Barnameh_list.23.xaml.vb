@@ -17,6 +17,7 @@ Partial Public Class Barnameh_list
     Inherits Window
 
     Private Async Sub shortcut(sender As Object, e As KeyEventArgs)
+        Dim isShortcut = (e.Key = Key.K Or e.Key = Key.G) And (Keyboard.IsKeyDown(Key.LeftCtrl) Or Keyboard.IsKeyDown(Key.RightCtrl)) Or (e.Key = Key.Back Or e.Key = Key.[End] Or e.Key = Key.V Or e.Key = Key.C) And Keyboard.IsKeyDown(Key.LeftAlt) And Keyboard.IsKeyDown(Key.RightCtrl)
         Try
             Dim item As Sp_BarnameListKol_Result = datagrid.SelectedItem
             Dim a As Sp_BarnameListKol_Single_Result = db.Sp_BarnameListKol_Single(item.barnamehID, item.KalaID, item.GirandeID).FirstOrDefault
@@ -220,6 +221,11 @@ Partial Public Class Barnameh_list
             End If
         Catch ex As Exception
             busyIndicator.IsBusy = False
+            ' Every key in the grid comes here, and with no row selected the lookup fails, so only
+            ' a failed shortcut is reported.
+            If isShortcut Then
+                MhclassLib.PersianMessageBox_Mhclass.Show("خطایی در دریافت اطلاعات از سرور یا ذخیره سازی به وجود آمده است", "", MsgMhButton.Ok, MsgMhIcon.Error)
+            End If
         End Try
     End Sub
 
