@@ -111,8 +111,8 @@ Partial Public Class Barnameh_list
             bimeInfo.ReciveAddress = girande.Address
 
             Try
-                ' Exceptions from the insurer call are swallowed. The tracking code is stored only
-                ' when both Item1 and Item3 are non-empty.
+                ' An exception from the insurer call is shown as an error. The tracking code is stored
+                ' only when both Item1 and Item3 are non-empty.
                 Dim bimeResult As Tuple(Of String, String, String) = Await Bime.Save(bimeInfo)
                 If bimeResult.Item2 <> "" Then
                     PersianMessageBox_Mhclass.Show("خطاهای زیر برای بیمه رخ داده است" & vbCrLf & vbCrLf & bimeResult.Item2, "", MsgMhButton.OK, MsgMhIcon.Error)
@@ -129,6 +129,7 @@ Partial Public Class Barnameh_list
                     End If
                 End If
             Catch ex As Exception
+                PersianMessageBox_Mhclass.Show("خطاهای زیر برای بیمه رخ داده است" & vbCrLf & vbCrLf & ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
             End Try
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show("خطا در ارسال پارامتر های بارنامه به بیمه در سیستم", "", MsgMhButton.OK, MsgMhIcon.Error)
