@@ -366,6 +366,9 @@ Partial Public Class Barnameh_list
         txtarzeshkala.Text = ""
         txtkolmablaghbime.Text = ""
         txtmaliatbime.Text = ""
+        txtBargiri.Text = ""
+        txtBaskool.Text = ""
+        txtTakhlie.Text = ""
 
         txtcodekarbar.Text = ""
         txtnamekarbar.Text = ""
