@@ -69,6 +69,7 @@ Partial Public Class Barnameh_list
                 ' The countdown starts at 20 and ticks once a second. The panel hides on the tick
                 ' after it reaches 0, about 21 seconds in.
                 lblCounter.Content = 20
+                If timer IsNot Nothing Then timer.Stop()
                 timer = New DispatcherTimer
                 AddHandler timer.Tick, AddressOf TimerMessage
                 timer.Interval = New TimeSpan(0, 0, 1)
@@ -156,9 +157,13 @@ Partial Public Class Barnameh_list
 
                         End Try
                         m.Sign = ""
-                        v = elambar.cancel1000bar(m)
-                        ' A failed server cancel only shows its message. The local delete still
-                        ' goes ahead.
+                        Try
+                            v = elambar.cancel1000bar(m)
+                        Catch ex As Exception
+                            v = New elambar.issue_return With {.IsSuccess = False, .Message = ex.Message}
+                        End Try
+                        ' A failed or unreachable server cancel only shows its message. The local
+                        ' delete still goes ahead.
                         If v.IsSuccess = False Then
                             Dim dv As MessageBoxResult = PersianMessageBox_Mhclass.Show(v.Message, "", MsgMhButton.Ok, MsgMhIcon.None)
                             Idbarnameonline = 0
