@@ -267,7 +267,7 @@ Partial Public Class Barnameh_list
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
