@@ -143,7 +143,7 @@ Partial Public Class Barnameh_list
             t = Nothing
             Me.BtnFilter_Click(sender, e)
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString)
         End Try
 
     End Sub
@@ -181,7 +181,7 @@ Partial Public Class Barnameh_list
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString)
         End Try
 
     End Sub
@@ -217,7 +217,7 @@ Partial Public Class Barnameh_list
         ' The expected code is (yyyyMMdd as an integer + current minute) × the decrypted stored
         ' code. For example, if the date part plus minute is 1000 and the stored code is 3, the
         ' user must enter 3000.
-        Dim shbghtmafhom As Double = (ax + bx) * codeShbImex
+        Dim shbghtmafhom As Double = CLng(ax + bx) * codeShbImex
 
         ' The prompt shows the two addends that were read above. The minute is taken once before
         ' the dialog opens, so the answer must match that minute even if the clock moves on while
@@ -226,7 +226,11 @@ Partial Public Class Barnameh_list
         If msg = "" Then
             Exit Sub
         End If
-        Dim b As Integer = msg
+        Dim b As Long
+        If Not Long.TryParse(msg, b) Then
+            PersianMessageBox_Mhclass.Show("کدامنیتی نادرست است", ButtonEnum:=PersianMessageBox_Mhclass.MsgMhButton.OK, IconEnum:=PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            Exit Sub
+        End If
 
         ' This is an exact equality test, so any other number is rejected with the "wrong code"
         ' message.
@@ -280,7 +284,7 @@ Partial Public Class Barnameh_list
                 Me.BtnFilter_Click(sender, e)
 
             Catch ex As Exception
-
+                MsgBox(ex.Message.ToString)
             End Try
 
 
