@@ -26,6 +26,7 @@ Partial Public Class Barnameh_list
 
         ' Nothing when either picker has no date, and the .Value reads below assume both are set.
         Dim tarikhmDate As TimeSpan? = Me.txtTarikhTa.SelectedDate - Me.txtTarikhAz.SelectedDate
+        If Not tarikhmDate.HasValue Then Exit Sub
 
         ' This query runs before the range check, and its count feeds the confirmation text. It
         ' keeps only finalized waybills whose number is not the "موقت" marker.
@@ -53,6 +54,7 @@ Partial Public Class Barnameh_list
     Private Sub btnRemoveZero_Click(sender As Object, e As RoutedEventArgs)
 
         Dim tarikhmDate As TimeSpan? = Me.txtTarikhTa.SelectedDate - Me.txtTarikhAz.SelectedDate
+        If Not tarikhmDate.HasValue Then Exit Sub
 
         ' Clearing entries allows 60 days, wider than the 31 allowed for bulk insurance.
         If tarikhmDate.Value.Days > 60 Then
@@ -68,6 +70,7 @@ Partial Public Class Barnameh_list
     Private Sub PrintDigital_Click(sender As Object, e As RoutedEventArgs)
         ' The ID is taken from the first selected cell's TextBlock, so the ID column must stay
         ' first and a row must be selected.
+        If datagrid.SelectedItem Is Nothing Then Exit Sub
         Dim id As Integer = Convert.ToInt32((TryCast(TryCast(datagrid.SelectedCells(0).Column.GetCellContent(datagrid.SelectedItem), TextBlock), TextBlock)).Text)
         Dim cag = db.ConfigApp.FirstOrDefault
         Dim car = db.Barnameh.FirstOrDefault(Function(x) x.ID = id)
@@ -85,6 +88,7 @@ Partial Public Class Barnameh_list
     End Sub
 
     Private Sub printdigitalthermal_Click(sender As Object, e As RoutedEventArgs)
+        If datagrid.SelectedItem Is Nothing Then Exit Sub
         Dim id As Integer = Convert.ToInt32((TryCast(TryCast(datagrid.SelectedCells(0).Column.GetCellContent(datagrid.SelectedItem), TextBlock), TextBlock)).Text)
         Dim cag = db.ConfigApp.FirstOrDefault
         Dim car = db.Barnameh.FirstOrDefault(Function(x) x.ID = id)
@@ -132,6 +136,10 @@ Partial Public Class Barnameh_list
             Dim id As Integer = Convert.ToInt32((TryCast(TryCast(datagrid.SelectedCells(0).Column.GetCellContent(oItem), TextBlock), TextBlock)).Text)
             PrintChap.tarazfoolad(id)
         Catch ex As Exception
+            If datagrid.SelectedItem IsNot Nothing Then
+                PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
+                Exit Sub
+            End If
             PersianMessageBox_Mhclass.Show("هیچ برنامه ای انتخاب نشده است.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
         End Try
 
