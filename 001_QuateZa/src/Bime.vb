@@ -65,9 +65,9 @@ Public Class Bime
 
         Dim activeTarif As TarifBime = Nothing
         Try
-            ' The first tariff with Vaziat True is taken as the active insurer; a query failure
-            ' returns early with only Errors set.
-            activeTarif = (From x In db.TarifBime Where x.Vaziat = True).FirstOrDefault
+            ' The first tariff with Vaziat True is taken as the active insurer; none, or a query
+            ' failure, returns early with only Errors set.
+            activeTarif = (From x In db.TarifBime Where x.Vaziat = True).First
         Catch ex As Exception
             Errors = "بیمه ای به صورت فعال برای سیستم تعریف نشده است ، لطفا از قسمت بیمه مسئولیت یک بیمه را به طور فعال انتخاب کنید"
             tuplRresult = New Tuple(Of String, String, String)(msg, Errors, simplemsg)
@@ -102,6 +102,7 @@ Public Class Bime
                 simplemsg = Result2.ToLower.Replace("ok:", " ").Trim
             End If
         Catch ex As Exception
+            channelFactory.Abort()
             Errors = Errors & ex.Message & vbCrLf
         End Try
 
