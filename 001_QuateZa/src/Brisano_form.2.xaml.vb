@@ -61,7 +61,7 @@ Partial Public Class Brisano_form
             Dim SaveFileDialog1 As New SaveFileDialog()
 
 
-            SaveFileDialog1.DefaultExt = ".hml" ' Required file extension 
+            SaveFileDialog1.DefaultExt = ".hmi" ' Required file extension 
             SaveFileDialog1.Filter = "فایل حمل نقل (.hmi)|*.hmi" ' Optional file extensions
             ' The relative folder is resolved against the current working directory.
             If System.IO.Directory.Exists("Hmlnaghl") = False Then
@@ -78,9 +78,9 @@ Partial Public Class Brisano_form
                 Try
                     Dim objWriter As StreamWriter
                     Dim fs As FileStream = Nothing
-                    ' AppendText adds to an existing file instead of replacing it, so saving twice
-                    ' to one file lists the names of both saves, and loading ticks all of them.
-                    objWriter = File.AppendText(SaveFileDialog1.FileName)
+                    ' CreateText replaces an existing file, so the file lists only the names of
+                    ' the latest save.
+                    objWriter = File.CreateText(SaveFileDialog1.FileName)
                     ' The file holds one control name per ticked option, one per line. The loop
                     ' bounds must match the control names in the window, or FindName returns
                     ' Nothing and the save fails at IsChecked.
@@ -158,7 +158,7 @@ Partial Public Class Brisano_form
             Dim dige As New OpenFileDialog()
 
 
-            dige.DefaultExt = ".hml" ' Required file extension 
+            dige.DefaultExt = ".hmi" ' Required file extension 
             dige.Filter = "فایل حمل نقل (.hmi)|*.hmi" ' Optional file extensions
             If System.IO.Directory.Exists("Hmlnaghl") = False Then
                 Dim di As DirectoryInfo = Directory.CreateDirectory("Hmlnaghl")
@@ -200,7 +200,7 @@ Partial Public Class Brisano_form
     End Sub
 
     Private Sub btnGrid_Click(sender As Object, e As RoutedEventArgs)
-        If (txtTarikhAz.Text > txtTarikhTa.Text) Then
+        If (txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate) Then
             Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تاریخ شروع بزرگتر از تاریخ پایان", "", MsgMhButton.IconOk, MsgMhIcon.Error)
         Else
             datagrid.ItemsSource = Nothing
