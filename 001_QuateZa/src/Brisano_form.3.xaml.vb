@@ -61,10 +61,18 @@ Partial Public Class Brisano_form
                     Mouse.OverrideCursor = Cursors.Wait
 
                     ' The export runs on a pool thread and ArchiveFile runs back on the UI thread.
-                    ' ContinueWith runs even when the export fails, and errors inside the task
-                    ' never reach the Catch below.
+                    ' ContinueWith runs even when the export fails, so it checks the task first.
+                    ' Errors inside the task never reach the Catch below.
                     Task.Factory.StartNew(Sub() xExporter.ExportToXlsx(dd_data5, strExpor)) _
-                    .ContinueWith(New Action(Of Task)(Sub() ArchiveFile(strExpor)), TaskScheduler.FromCurrentSynchronizationContext())
+                    .ContinueWith(New Action(Of Task)(Sub(t As Task)
+                                                          If t.IsFaulted Then
+                                                              Mouse.OverrideCursor = Nothing
+                                                              IMGlOADING1.Visibility = Visibility.Collapsed
+                                                              PersianMessageBox_Mhclass.Show(t.Exception.GetBaseException().Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+                                                          Else
+                                                              ArchiveFile(strExpor)
+                                                          End If
+                                                      End Sub), TaskScheduler.FromCurrentSynchronizationContext())
 
                 Catch ex As Exception
                     PersianMessageBox_Mhclass.Show("خطا در اتصال به بانک اطلاعاتی ، لطفا با انفورماتیک تماس بگیرید  " & ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
@@ -250,6 +258,7 @@ Partial Public Class Brisano_form
                 cacheFile = System.IO.Path.Combine(cacheFolder, report.GetReportAssemblyCacheName())
                 If File.Exists(cacheFile) Then
                     report = StiReport.GetReportFromAssembly(cacheFile, True)
+                    report.RegData("DictionaryEngine", dd_data5)
                 Else
                     If Not Directory.Exists(cacheFolder) Then
                         Directory.CreateDirectory(cacheFolder)
@@ -334,7 +343,7 @@ Partial Public Class Brisano_form
         Dim english As String() = {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
 
         For j As Integer = 0 To persian.Length - 1
-            input = input.Replace(english(j).ToString(), persian(j))
+            input = input.Replace(ChrW(&H6F0 + j).ToString(), english(j))
         Next
 
         Return input
