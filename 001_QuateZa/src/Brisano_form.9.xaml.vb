@@ -69,10 +69,15 @@ Partial Public Class Brisano_form
                     SaveResult = "OK"
                 Catch ex As Exception
                     SaveResult = "npOK"
+                    xlBook.Close(False)
+                    xlApp.Quit()
                 End Try
             Else
                 xlApp.Visible = True
             End If
+            Marshal.ReleaseComObject(xlSheet)
+            Marshal.ReleaseComObject(xlBook)
+            Marshal.ReleaseComObject(xlApp)
 
             ' This touches form controls, so it must run on the form's dispatcher thread.
             Request.Form.IMGlOADING1.Visibility = Visibility.Hidden
