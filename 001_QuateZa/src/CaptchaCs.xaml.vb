@@ -35,7 +35,7 @@ Public Class ConfirmEbtal
 
         Dim asDiglog As Boolean? = MyBase.ShowDialog()
         TextResult = m_ReturnText
-        Return CType(CInt(DialogResult.Value), System.Windows.Forms.DialogResult)
+        Return If(DialogResult.GetValueOrDefault(), System.Windows.Forms.DialogResult.Cancel, System.Windows.Forms.DialogResult.None)
     End Function
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
@@ -74,6 +74,7 @@ Public Class ConfirmEbtal
             Dim asd12 = MhclassLib.PersianMessageBox_Mhclass.Show("خطا: " & text.Item2.ToString, "", MsgMhButton.OK, MsgMhIcon.Error)
         Else
 
+            Dim errSave As String = ""
             Try
                 ' The assignment is flagged cancelled only when the reply contains this
                 ' confirmation phrase.
@@ -83,14 +84,22 @@ Public Class ConfirmEbtal
                                                 Where q.ShomareBarnameh = Me.shBarnameh And q.SerialBarnameh = Me.serialBarnameh
                                                 Select q).FirstOrDefault
 
-                    badterin.EbtalSazman = True
-                    Csms.db.SaveChanges()
+                    If badterin Is Nothing Then
+                        errSave = "فاقد اطلاعات سند"
+                    Else
+                        badterin.EbtalSazman = True
+                        Csms.db.SaveChanges()
+                    End If
                 End If
             Catch ex As Exception
-
+                errSave = ex.Message
             End Try
-            ' The reply is shown whether or not the flag was saved.
-            Dim asd = MhclassLib.PersianMessageBox_Mhclass.Show(text.Item1.ToString, "", MsgMhButton.OK, MsgMhIcon.Information)
+            ' A failed lookup or save shows the error instead of the reply.
+            If errSave <> "" Then
+                Dim asd2 = MhclassLib.PersianMessageBox_Mhclass.Show("خطا: " & errSave, "", MsgMhButton.OK, MsgMhIcon.Error)
+            Else
+                Dim asd = MhclassLib.PersianMessageBox_Mhclass.Show(text.Item1.ToString, "", MsgMhButton.OK, MsgMhIcon.Information)
+            End If
 
         End If
 
