@@ -55,7 +55,10 @@ Public Class ConfirmChangeBuyer
         End If
         Dim result = MyBase.ShowDialog()
         TextResult = m_ReturnText
-        Return CType(CInt(Me.DialogResult.Value), Forms.DialogResult)
+        If m_ReturnText <> "" Then
+            Return Forms.DialogResult.OK
+        End If
+        Return Forms.DialogResult.Cancel
     End Function
     Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs)
         Me.DialogResult = True
