@@ -93,7 +93,7 @@ Public Class ConfirmSMS
                 ' unchanged.
                 confirm = confirm_ok
                 TextResult = m_ReturnText
-                Return CType(CInt(Me.DialogResult.Value), System.Windows.Forms.DialogResult)
+                Return If(Me.DialogResult.Value, System.Windows.Forms.DialogResult.Cancel, CType(CInt(Me.DialogResult.Value), System.Windows.Forms.DialogResult))
             End If
 
         ElseIf type = "تاییدلابی" Then
@@ -128,8 +128,8 @@ Public Class ConfirmSMS
     End Function
 
     Private Sub btnCancel_Click(sender As Object, e As RoutedEventArgs) Handles btnCancel.Click
-        ' Cancel also sets DialogResult to True, so the caller cannot tell cancel from send by
-        ' DialogResult alone.
+        ' Cancel also sets DialogResult to True, which ShowDialog reports to the caller as
+        ' Cancel.
         Me.DialogResult = True
         m_ReturnText = ""
         ' Read only by later ShowDialog calls on this same instance.
