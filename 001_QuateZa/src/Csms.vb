@@ -85,11 +85,13 @@ Public Class Csms
             stream.Write(data, 0, data.Length)
         End Using
 
-        Dim res As Net.HttpWebResponse = CType(req.GetResponse(), Net.HttpWebResponse)
-        Dim sr As New IO.StreamReader(res.GetResponseStream)
-        Dim _responseText As String = sr.ReadToEnd()
-        Dim temp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of balance)(_responseText)
-        Return temp
+        Using res As Net.HttpWebResponse = CType(req.GetResponse(), Net.HttpWebResponse)
+            Using sr As New IO.StreamReader(res.GetResponseStream)
+                Dim _responseText As String = sr.ReadToEnd()
+                Dim temp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of balance)(_responseText)
+                Return temp
+            End Using
+        End Using
     End Function
 
     Public Shared Function add_balance(ByVal id As String, ByVal mablagh As Decimal) As Boolean
@@ -111,22 +113,22 @@ Public Class Csms
         Dim str As String = "action=get_balance&id=" + hash(token)
         str += "&action=" + action
 
-        If person_f <> "" Then str += "&person_f=" + person_f
-        If person_g <> "" Then str += "&person_g=" + person_g
-        If person_d1 <> "" Then str += "&person_d1=" + person_d1
-        If person_d2 <> "" Then str += "&person_d2=" + person_d2
+        If person_f <> "" Then str += "&person_f=" + Uri.EscapeDataString(person_f)
+        If person_g <> "" Then str += "&person_g=" + Uri.EscapeDataString(person_g)
+        If person_d1 <> "" Then str += "&person_d1=" + Uri.EscapeDataString(person_d1)
+        If person_d2 <> "" Then str += "&person_d2=" + Uri.EscapeDataString(person_d2)
 
-        str += "&p_s=" + p_s
-        str += "&p_g=" + p_g
-        str += "&p_d1=" + p_d1
-        str += "&p_d2=" + p_d2
+        str += "&p_s=" + Uri.EscapeDataString(If(p_s, ""))
+        str += "&p_g=" + Uri.EscapeDataString(If(p_g, ""))
+        str += "&p_d1=" + Uri.EscapeDataString(If(p_d1, ""))
+        str += "&p_d2=" + Uri.EscapeDataString(If(p_d2, ""))
 
-        str += "&p2=" + p2
-        str += "&p3=" + p3
-        str += "&p4=" + p4
-        str += "&p5=" + p5
-        str += "&p6=" + p6
-        str += "&p7=" + p7
+        str += "&p2=" + Uri.EscapeDataString(If(p2, ""))
+        str += "&p3=" + Uri.EscapeDataString(If(p3, ""))
+        str += "&p4=" + Uri.EscapeDataString(If(p4, ""))
+        str += "&p5=" + Uri.EscapeDataString(If(p5, ""))
+        str += "&p6=" + Uri.EscapeDataString(If(p6, ""))
+        str += "&p7=" + Uri.EscapeDataString(If(p7, ""))
 
         Dim data = System.Text.Encoding.ASCII.GetBytes(str)
         Dim URL As New Uri("http://sms-service.example/app/sms.php?" + str)
@@ -140,11 +142,13 @@ Public Class Csms
             stream.Write(data, 0, data.Length)
         End Using
 
-        Dim res As Net.HttpWebResponse = CType(req.GetResponse(), Net.HttpWebResponse)
-        Dim sr As New IO.StreamReader(res.GetResponseStream)
-        Dim _responseText As String = sr.ReadToEnd()
-        Dim temp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of sms_class_result)(_responseText)
-        Return temp
+        Using res As Net.HttpWebResponse = CType(req.GetResponse(), Net.HttpWebResponse)
+            Using sr As New IO.StreamReader(res.GetResponseStream)
+                Dim _responseText As String = sr.ReadToEnd()
+                Dim temp = Newtonsoft.Json.JsonConvert.DeserializeObject(Of sms_class_result)(_responseText)
+                Return temp
+            End Using
+        End Using
 
     End Function
 
