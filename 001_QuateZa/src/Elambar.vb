@@ -10,10 +10,7 @@ Partial Public Class elambar
 #Region "getToken"
 
     Public Shared Function BarPinNew_wasteWaybill(adress As String, apikey As String, waybillNumber As String, waybillSerial As String, trackingNumber As String) As String
-        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 Or
-                                                              System.Net.SecurityProtocolType.Tls11 Or
-                                                                   System.Net.SecurityProtocolType.Tls Or
-                                                                        System.Net.SecurityProtocolType.Ssl3
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
         Try
 
@@ -72,10 +69,7 @@ Partial Public Class elambar
     End Function
 
     Public Shared Function draft(dreaft_result As dreaft_result) As dreaft_return
-        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 Or
-                                                        System.Net.SecurityProtocolType.Tls11 Or
-                                                                   System.Net.SecurityProtocolType.Tls Or
-                                                                         System.Net.SecurityProtocolType.Ssl3
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
         Dim db As New QuateZaEntities()
         Dim companyInfo = (From q In db.CompanyInf).FirstOrDefault()
@@ -129,7 +123,11 @@ Partial Public Class elambar
         Catch ex As WebException
             Dim error_Details As String
             If ex.Response IsNot Nothing Then
-                error_Details = New StreamReader(ex.Response.GetResponseStream).ReadToEnd().ToString
+                Using errorResponse As WebResponse = ex.Response
+                    Using errorReader As New StreamReader(errorResponse.GetResponseStream)
+                        error_Details = errorReader.ReadToEnd().ToString
+                    End Using
+                End Using
             Else
                 error_Details = ex.Message
             End If
@@ -141,9 +139,13 @@ Partial Public Class elambar
             Return ReturnJsonObj
         End Try
 
-        Dim dataStream2 As Stream = response.GetResponseStream()
-        Dim reader As New StreamReader(dataStream2)
-        Dim Res = reader.ReadToEnd()
+        Dim Res As String
+        Using response
+            Dim dataStream2 As Stream = response.GetResponseStream()
+            Using reader As New StreamReader(dataStream2)
+                Res = reader.ReadToEnd()
+            End Using
+        End Using
 
         Dim AddeEmployee As Object = JsonConvert.DeserializeObject(Res)
 
@@ -175,10 +177,7 @@ Partial Public Class elambar
     End Function
 
     Public Shared Function issue(issue_result As issue_result) As issue_return
-        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 Or
-                                                             System.Net.SecurityProtocolType.Tls11 Or
-                                                                  System.Net.SecurityProtocolType.Tls Or
-                                                                       System.Net.SecurityProtocolType.Ssl3
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
         Dim db As New QuateZaEntities()
         Dim companyInfo = (From q In db.CompanyInf).FirstOrDefault()
@@ -233,7 +232,11 @@ Partial Public Class elambar
         Catch ex As WebException
             Dim error_Details As String
             If ex.Response IsNot Nothing Then
-                error_Details = New StreamReader(ex.Response.GetResponseStream).ReadToEnd().ToString
+                Using errorResponse As WebResponse = ex.Response
+                    Using errorReader As New StreamReader(errorResponse.GetResponseStream)
+                        error_Details = errorReader.ReadToEnd().ToString
+                    End Using
+                End Using
             Else
                 error_Details = ex.Message
             End If
@@ -246,9 +249,13 @@ Partial Public Class elambar
             Return ReturnJsonObj
         End Try
 
-        Dim dataStream2 As Stream = response.GetResponseStream()
-        Dim reader As New StreamReader(dataStream2)
-        Dim Res = reader.ReadToEnd()
+        Dim Res As String
+        Using response
+            Dim dataStream2 As Stream = response.GetResponseStream()
+            Using reader As New StreamReader(dataStream2)
+                Res = reader.ReadToEnd()
+            End Using
+        End Using
 
         Dim AddeEmployee As Object = JsonConvert.DeserializeObject(Res)
 
