@@ -177,6 +177,7 @@ Public Class EstelamCodeOnline
                         End If
 
                     Catch ex As Exception
+                        busyIndicator.IsBusy = False
                         ' If the county lookup throws, a note is added to the text and the postal
                         ' result stays. A reported error instead hides the whole result.
                         lbltext.Text = lbltext.Text & vbNewLine & "خطا طی دریافت از بارنگای پیشین!"
