@@ -159,9 +159,10 @@ Partial Public Class FileFooladKarkhane_View
             If fm = MessageBoxResult.Yes Then
                 ' The file is removed and saved before its goods lines, and each SaveChanges
                 ' commits on its own.
-                Db.GarveraMogeyat.Remove(Db.GarveraMogeyat.Where(Function(c) c.ID = CDbl(idUdelete)).Select(Function(c) c).FirstOrDefault)
+                Dim idDelValue As Double = CDbl(idUdelete)
+                Db.GarveraMogeyat.Remove(Db.GarveraMogeyat.Where(Function(c) c.ID = idDelValue).Select(Function(c) c).FirstOrDefault)
                 Db.SaveChanges()
-                Db.GarveraMogheyat_Kala.RemoveRange(Db.GarveraMogheyat_Kala.Where(Function(c) c.ParentId = CDbl(idUdelete)))
+                Db.GarveraMogheyat_Kala.RemoveRange(Db.GarveraMogheyat_Kala.Where(Function(c) c.ParentId = idDelValue))
                 Dim dt = Db.SaveChanges()
                 Dim dr = PersianMessageBox_Mhclass.Show("عملیات حذف با موفقیت انجام شد.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
                 ' After a delete the grid lists every file, not just the current date range.
@@ -171,7 +172,11 @@ Partial Public Class FileFooladKarkhane_View
                 datagrid.SelectedIndex = 0
             End If
         Catch ex As Exception
-            Dim fm = PersianMessageBox_Mhclass.Show("هیچ ردیفی جهت حذف انتخاب نشده است.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            If datagrid.SelectedItem Is Nothing Then
+                Dim fm = PersianMessageBox_Mhclass.Show("هیچ ردیفی جهت حذف انتخاب نشده است.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            Else
+                Dim sm = PersianMessageBox_Mhclass.Show(ex.Message.ToString(), "خطا", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+            End If
         End Try
     End Sub
     Private Sub btnDarjKala_Click(sender As Object, e As RoutedEventArgs)
