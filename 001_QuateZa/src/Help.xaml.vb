@@ -93,6 +93,7 @@ Public Class Help
 
     Private Sub DataGrid_Copy_MouseDoubleClick_1(sender As Object, e As MouseButtonEventArgs) Handles DataGrid_Copy.MouseDoubleClick
         Dim selectedRowIndex As Object = DataGrid_Copy.SelectedItem
+        If Me.DataGrid_Copy.SelectedCells.Count = 0 Then Exit Sub
         ' The path is built from the first selected cell, so the first column must hold the file
         ' name.
         Dim value As String = TryCast(Me.DataGrid_Copy.SelectedCells(0).Column.GetCellContent(selectedRowIndex), TextBlock).Text
