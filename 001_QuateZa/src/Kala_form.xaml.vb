@@ -187,9 +187,9 @@ Class Kala_form
 
     Private Sub txtKarbar1_Copy_TextChanged(sender As Object, e As TextChangedEventArgs) Handles txtKarbar1_Copy.TextChanged
         If (txtKarbar1_Copy.Text = "") Then
-            DataGrid_Copy.ItemsSource = db_.SubKala.Where(Function(p) p.Code.Contains(code)).ToList()
+            DataGrid_Copy.ItemsSource = db_.SubKala.Where(Function(p) p.Code = code).ToList()
         Else
-            DataGrid_Copy.ItemsSource = db_.SubKala.Where(Function(Nl) Nl.Code.Contains(code) And Nl.name.Contains(txtKarbar1_Copy.Text)).ToList()
+            DataGrid_Copy.ItemsSource = db_.SubKala.Where(Function(Nl) Nl.Code = code And Nl.name.Contains(txtKarbar1_Copy.Text)).ToList()
 
         End If
     End Sub
