@@ -47,11 +47,16 @@ Public Class Karkerd
         ' The continuation runs on the UI thread because pross reads the text boxes and sets the
         ' grid's ItemsSource.
         Task.Factory.StartNew(Sub() System.Threading.Thread.Sleep(100)).ContinueWith(Sub()
-                                                                                         pross()
-                                                                                         ' Visibility 1 is Hidden, which hides the loading
-                                                                                         ' image again. The 0 above is Visible.
-                                                                                         IMGlOADING.Visibility = 1
-                                                                                         Mouse.OverrideCursor = Nothing
+                                                                                         Try
+                                                                                             pross()
+                                                                                         Catch ex As Exception
+                                                                                             PersianMessageBox_Mhclass.show(ex.Message.ToString)
+                                                                                         Finally
+                                                                                             ' Visibility 1 is Hidden, which hides the loading
+                                                                                             ' image again. The 0 above is Visible.
+                                                                                             IMGlOADING.Visibility = 1
+                                                                                             Mouse.OverrideCursor = Nothing
+                                                                                         End Try
                                                                                      End Sub, TaskScheduler.FromCurrentSynchronizationContext())
     End Sub
 
