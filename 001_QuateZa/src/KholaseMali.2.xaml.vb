@@ -85,12 +85,11 @@ Partial Public Class KholaseMali
                 ' mablaghgheirho "1000", mablaghho "500" and takmilmablagh "200", a completed
                 ' record adds 1700.
                 If pd.takmil = True Then
-                    ' Double.Parse reads the current culture's format. One amount that is empty,
-                    ' Nothing or not numeric throws, and the whole total becomes "0", not just
-                    ' that record's share.
-                    p += Double.Parse(pd.mablaghgheirho) + Double.Parse(pd.mablaghho) + Double.Parse(pd.takmilmablagh)
+                    ' ParseAmount reads the current culture's format. One amount that is empty,
+                    ' Nothing or not numeric counts as 0, and the rest of the total still adds up.
+                    p += ParseAmount(pd.mablaghgheirho) + ParseAmount(pd.mablaghho) + ParseAmount(pd.takmilmablagh)
                 Else
-                    p += Double.Parse(pd.kolmablaghgheirho) + Double.Parse(pd.mablaghgheirho)
+                    p += ParseAmount(pd.kolmablaghgheirho) + ParseAmount(pd.mablaghgheirho)
                 End If
             Next
             ' N0 rounds to a whole number with group separators, so 1234567.6 shows as "1,234,568"
@@ -142,9 +141,9 @@ Partial Public Class KholaseMali
             Dim p As Double = 0
             For Each pd In dsf.ToList
                 If pd.takmil = True Then
-                    p += Double.Parse(pd.mablaghgheirho) + Double.Parse(pd.mablaghho) + Double.Parse(pd.takmilmablagh)
+                    p += ParseAmount(pd.mablaghgheirho) + ParseAmount(pd.mablaghho) + ParseAmount(pd.takmilmablagh)
                 Else
-                    p += Double.Parse(pd.kolmablaghgheirho) + Double.Parse(pd.mablaghgheirho)
+                    p += ParseAmount(pd.kolmablaghgheirho) + ParseAmount(pd.mablaghgheirho)
                 End If
             Next
             c83f44981ffcb07fadc953d51d408ed21 = p.ToString("N0")
@@ -171,5 +170,10 @@ Partial Public Class KholaseMali
 
     End Sub
 
+    Private Function ParseAmount(s As String) As Double
+        Dim v As Double
+        If Double.TryParse(s, v) Then Return v
+        Return 0
+    End Function
 
 End Class
