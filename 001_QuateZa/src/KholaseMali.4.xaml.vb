@@ -91,6 +91,9 @@ Partial Public Class KholaseMali
             ' AsEnumerable filters in memory, so the counts and sums below run over the loaded
             ' items rather than the database.
             QTalabKar = QTalabKar.AsEnumerable.Where(Function(p) p.Type = "Person").AsQueryable
+        Else
+            QTalabKar = QTalabKar.AsEnumerable.Where(Function(p) p.Type = "Corp").AsQueryable
+        End If
             BedCount = QTalabKar.AsEnumerable.Where(Function(p) p.BedRec = True).Count.ToString()
             BstCount = QTalabKar.AsEnumerable.Where(Function(p) p.BstRec = True).Count.ToString()
             TotalCount = QTalabKar.Count.ToString()
@@ -167,13 +170,12 @@ Partial Public Class KholaseMali
 
                 Dim sum As Double = 0.0
                 ' A BedRec row adds BedItemCur + BedTasCur + BedBs, e.g. "100" + "20" + "5" = 125.
-                ' Other rows add BedItem + BedItemCur. One unparsable value sends the whole total
-                ' to "0" through the catch.
+                ' Other rows add BedItem + BedItemCur. An empty or unparsable value counts as 0.
                 For Each st In fti.ToList
                     If st.BedRec = True Then
-                        sum += Double.Parse(st.BedItemCur) + Double.Parse(st.BedTasCur) + Double.Parse(st.BedBs)
+                        sum += ParseAmount(st.BedItemCur) + ParseAmount(st.BedTasCur) + ParseAmount(st.BedBs)
                     Else
-                        sum += Double.Parse(st.BedItem) + Double.Parse(st.BedItemCur)
+                        sum += ParseAmount(st.BedItem) + ParseAmount(st.BedItemCur)
                     End If
 
                 Next
@@ -216,7 +218,7 @@ Partial Public Class KholaseMali
             End Try
 
             Try
-                SumAmlakRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) p.BstRec = True).Sum(Function(p) p.BedAmlakRem).ToString())
+                SumAmlakRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) p.BstRec = True).Sum(Function(p) p.BstAmlakRem).ToString())
             Catch ex As Exception
                 ' Unlike the other totals, this failure is also shown to the user before falling
                 ' back to "0".
@@ -225,7 +227,7 @@ Partial Public Class KholaseMali
             End Try
 
             Try
-                SumBedRecAmlakRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) p.BedRec = True).Sum(Function(p) p.BstAmlakRem).ToString())
+                SumBedRecAmlakRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) p.BedRec = True).Sum(Function(p) p.BedAmlakRem).ToString())
             Catch ex As Exception
                 SumBedRecAmlakRem = "0"
             End Try
@@ -239,9 +241,9 @@ Partial Public Class KholaseMali
 
                 For Each st In Moavagh.ToList
                     If st.BedRec = True Then
-                        mSum += Double.Parse(st.BedItemCur) + Double.Parse(st.BedTasCur) + Double.Parse(st.BedBs)
+                        mSum += ParseAmount(st.BedItemCur) + ParseAmount(st.BedTasCur) + ParseAmount(st.BedBs)
                     Else
-                        mSum += Double.Parse(st.BedItem) + Double.Parse(st.BedItemCur)
+                        mSum += ParseAmount(st.BedItem) + ParseAmount(st.BedItemCur)
                     End If
                 Next
                 SumMoavagh = mSum.ToString()
@@ -264,9 +266,6 @@ Partial Public Class KholaseMali
             Catch ex As Exception
                 TotalBedAmlakRem = "0"
             End Try
-        Else
-            QTalabKar = QTalabKar.AsEnumerable.Where(Function(p) p.Type = "Corp").AsQueryable
-        End If
 
         For Each item In QTalabKar
             Dim dr As DataRow
@@ -376,5 +375,11 @@ Partial Public Class KholaseMali
         ' Show report to user
         report.Show(True)
     End Sub
+
+    Private Function ParseAmount(ByVal value As String) As Double
+        Dim d As Double
+        If Double.TryParse(value, d) Then Return d
+        Return 0.0
+    End Function
 
 End Class
