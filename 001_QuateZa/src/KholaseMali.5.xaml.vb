@@ -69,8 +69,10 @@ Partial Public Class KholaseMali
         ' Only the first CompanyInf row is used.
         Dim Company As CompanyInf = (From c In db.CompanyInf Select c).FirstOrDefault()
 
-        report("CompName") = Company.Name
-        report("CompAddress") = Company.Address & "   تلفن: " & Company.Tel1
+        If Company IsNot Nothing Then
+            report("CompName") = Company.Name
+            report("CompAddress") = Company.Address & "   تلفن: " & Company.Tel1
+        End If
         report("Tarikhaz") = txtTarikhAz.Text
         report("Tarikhta") = txtTarikhTa.Text
 
