@@ -73,9 +73,9 @@ Partial Public Class KholaseMali
     End Sub
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
 
-        ' The dates are compared as text, so this check only follows calendar order as far as the
-        ' formatted date strings sort that way.
-        If txtTarikhAz.Text > txtTarikhTa.Text Then
+        ' The selected dates are compared, so this check follows calendar order whatever the
+        ' display format.
+        If txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate Then
             PersianMessageBox_Mhclass.Show("تاریخ انتخابی صحیح نیست", "", MsgMhButton.Ok, MsgMhIcon.Error)
         Else
             IMGlOADING.Visibility = Visibility.Visible
@@ -99,8 +99,12 @@ Partial Public Class KholaseMali
 
         ' ToList runs the stored procedure at once, on the UI thread. The window waits until all
         ' rows are returned.
-        aa = db.Sp_kholasemali(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, txtsendname.Text, txtsendfamily.Text, txthooshmandriver.Text, txtcodemellidriver.Text, txtpelakvasile.Text, txtserialvasile.Text, txtsahamdar.Text).ToList()
-        datagrid.ItemsSource = aa.ToList()
+        Try
+            aa = db.Sp_kholasemali(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, txtsendname.Text, txtsendfamily.Text, txthooshmandriver.Text, txtcodemellidriver.Text, txtpelakvasile.Text, txtserialvasile.Text, txtsahamdar.Text).ToList()
+            datagrid.ItemsSource = aa.ToList()
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show(ex.Message, "", MsgMhButton.Ok, MsgMhIcon.Error)
+        End Try
     End Sub
 
 End Class
