@@ -33,9 +33,11 @@ Partial Public Class KholaseMaliVazni
             Dim barnameList = t.AsEnumerable().Select(Function(r) r).GroupBy(Function(r) r.ShomareBarname).Select(Function(grp) grp.First()).ToList()
             Dim total As Double = 0
             For Each item In barnameList.ToList()
+                If IsNothing(item.kolkeraye) Then Continue For
                 If item.KolKerayeBaKomision = True Then
                     total += Double.Parse(CStr(item.kolkeraye.Value)) + Double.Parse(CStr(item.MeghdarKomisiomKham.Value)) + Double.Parse(CStr(item.MaliatKomisiomKham.Value))
                 Else
+                    If IsNothing(item.Pishkeraye) Then Continue For
                     total += Double.Parse(CStr(item.Pishkeraye)) + Double.Parse(CStr(item.kolkeraye.Value))
                 End If
             Next
