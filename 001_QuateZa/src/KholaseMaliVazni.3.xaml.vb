@@ -63,6 +63,8 @@ Partial Public Class KholaseMaliVazni
                 state14 = CDec(jam)
             Catch ex As Exception
                 state14 = 0
+                PersianMessageBox_Mhclass.Show("خطا: " & ex.Message,
+                    "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             End Try
             Dim state17 = t.AsEnumerable.Select(Function(i) i).GroupBy(Function(g) g.sahamdarName).Select(Function(k) k.FirstOrDefault).Sum(Function(i) i.janbiTrupieboorokhoroj)
             Dim state18 = t.AsEnumerable.Select(Function(i) i).GroupBy(Function(g) g.sahamdarName).Select(Function(k) k.FirstOrDefault).Sum(Function(i) i.MeghdareKarmozd)
