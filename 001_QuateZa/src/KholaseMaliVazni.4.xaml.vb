@@ -75,6 +75,7 @@ Partial Public Class KholaseMaliVazni
                 ' If any value fails to parse, the whole total becomes 0 and not a partial sum.
                 ' Double.Parse reads each value with the current culture.
                 JamKolKerayehKhalazBaKomision = 0
+                PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
             End Try
             jam_BedehkarHazineyeMishavad = Convert.ToDecimal(t.AsEnumerable.Select(Function(x) x).GroupBy(Function(x) x.ShomareBarname.ToString).Select(Function(g) g.First).Sum(Function(x) x.BedehkarHazineyeMishavad))
             jam_SayerHazayenDaryafty = Convert.ToDecimal(t.AsEnumerable.Select(Function(x) x).GroupBy(Function(x) x.ShomareBarname.ToString).Select(Function(g) g.First).Sum(Function(x) x.SayerHazayenDaryafty))
