@@ -64,14 +64,15 @@ Partial Public Class KholaseMaliVazni
             PishKerayeEmtiazi = sumPishKerayeEmtiazi
         Catch ex As Exception
             PishKerayeEmtiazi = 0
+            PersianMessageBox_Mhclass.Show("خطا: " & ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
 
         Dim AvarezeKerayeTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.MaliatKomisiomKham))
         Dim JaryMostaqimeGoodTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.JaryMostaqimeGoodOnValue))
         Dim MaliatGoodTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.MaliatGoodOnValue))
         Dim AvarezeMostaqimGoodTotal As Object = t.Select(Function(q) q).AsEnumerable.GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.AvarezMostaqimGoodOnValue))
-        ' This sum has no grouping, so every row of a multi-row waybill adds its commission.
-        Dim KolayCommisionKharjTotal As Object = t.Select(Function(q) q).Sum(Function(q) Convert.ToDecimal(q.MeghdarKomisiomKham))
+        ' This sum is grouped by waybill, so a multi-row waybill adds its commission once.
+        Dim KolayCommisionKharjTotal As Object = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.MeghdarKomisiomKham))
         Dim MaliatCommisionKharjTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.MaliatKomisiomKham))
         Dim AvarezakhzshodehTolidiTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.AvarezAkhzShode))
         Dim MaliatAkhzTolidiTotal As Decimal = t.Select(Function(q) q).GroupBy(Function(q) q.ShomareBarname).Select(Function(q) q.FirstOrDefault).Sum(Function(q) Convert.ToDecimal(q.MaliatAkhzShode))
