@@ -51,8 +51,10 @@ PersianMessageBox_Mhclass.MsgMhIcon.Warning)
             ' Only the first CompanyInf row supplies the company name and organisation code.
             Dim CompanyInf = _db.CompanyInf.Select(Function(p) p).FirstOrDefault
 
-            report("NameCompany") = CompanyInf.Name.ToString
-            report("CodeSazman") = CompanyInf.SazmanCode.ToString()
+            If CompanyInf IsNot Nothing Then
+                report("NameCompany") = CompanyInf.Name.ToString
+                report("CodeSazman") = CompanyInf.SazmanCode.ToString()
+            End If
 
 
             report("datefrom") = txtTarikhAz.Text
@@ -90,7 +92,7 @@ PersianMessageBox_Mhclass.MsgMhIcon.Warning)
             dt.Columns.Add(col6)
             ' An empty box disables that condition. Otherwise the match is an exact string
             ' comparison, so a value with extra spaces matches nothing.
-            tt = tt.AsEnumerable().Where(
+            Dim filtered = tt.AsEnumerable().Where(
                              Function(P)
                                  Return (
                                              (txthooshmandriver.Text = "" OrElse P.hooshmanVasile = txthooshmandriver.Text) _
@@ -98,7 +100,7 @@ PersianMessageBox_Mhclass.MsgMhIcon.Warning)
                                       )
                              End Function).AsQueryable()
 
-            For Each item1 In tt
+            For Each item1 In filtered
 
                 Dim row As DataRow
                 row = dt.NewRow
@@ -220,7 +222,7 @@ StiOptions.Localization.Load(AppDomain.CurrentDomain.BaseDirectory & "Report\Sti
         Dim str As String() = New String(9) {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
 
         For i As Integer = 0 To str.Length - 1
-            faNum = faNum.Replace(i.ToString(), str(i))
+            faNum = faNum.Replace(ChrW(&H6F0 + i).ToString(), str(i))
         Next
 
         Return faNum
