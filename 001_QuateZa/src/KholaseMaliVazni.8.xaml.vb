@@ -14,7 +14,7 @@ Partial Public Class KholaseMaliVazni
 #End Region
 
     ''' <summary>
-    ''' Shows the loading image and wait cursor while pross runs off the UI thread, then restores
+    ''' Shows the loading image and wait cursor while pross runs through the Dispatcher, then restores
     ''' both.
     ''' </summary>
     Private Sub Rectangle_MouseDown_1(sender As Object, e As MouseButtonEventArgs)
@@ -30,7 +30,7 @@ Partial Public Class KholaseMaliVazni
 
                               Dim b = New Task(
     Function()
-        pross()
+        Dispatcher.Invoke(Sub() pross())
     End Function)
                               b.Start()
                               ' This blocks the pool thread, not the UI thread, so the indicator
@@ -43,12 +43,11 @@ Partial Public Class KholaseMaliVazni
                           End Sub)
 
         a.ContinueWith(Sub()
-                           pross()
                            IMGlOADING.Visibility = Visibility.Hidden
                            Mouse.OverrideCursor = Nothing
 
 
-                       End Sub)
+                       End Sub, TaskScheduler.FromCurrentSynchronizationContext())
         ' New Task only creates the task; nothing runs until Start.
         a.Start()
 
