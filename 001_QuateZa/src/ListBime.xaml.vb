@@ -23,7 +23,7 @@ Public Class ListBime
     End Sub
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
 
-        If txtTarikhAz.Text > txtTarikhTa.Text Then
+        If txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate Then
             MhclassLib.PersianMessageBox_Mhclass.Show("The start date is higher than the end date. Please select again", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.Cancel, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Information)
             Return
         End If
@@ -38,9 +38,14 @@ Public Class ListBime
                                   Thread.Sleep(100)
                               End Sub) _
                              .ContinueWith(Sub()
-                                               Me.pross()
-                                               IMGlOADING.Visibility = Windows.Visibility.Hidden
-                                               Mouse.OverrideCursor = Nothing
+                                               Try
+                                                   Me.pross()
+                                               Catch ex As Exception
+                                                   MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.Cancel, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Information)
+                                               Finally
+                                                   IMGlOADING.Visibility = Windows.Visibility.Hidden
+                                                   Mouse.OverrideCursor = Nothing
+                                               End Try
 
 
                                            End Sub, TaskScheduler.FromCurrentSynchronizationContext)
