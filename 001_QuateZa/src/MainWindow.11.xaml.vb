@@ -47,7 +47,7 @@ Partial Public Class MainWindow
                                                                         Dim MyMessageBox = MhclassLib.PersianMessageBox_Mhclass.Show(ValidatKhadamat.GetString(213675), ValidatKhadamat.GetString(47959), MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.Ok, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Warning)
                                                                     End If
                                                                     Return Nothing
-                                                                End Function)
+                                                                End Function, TaskScheduler.FromCurrentSynchronizationContext())
         Catch ex As Exception
 
         End Try
