@@ -222,9 +222,10 @@ Partial Public Class MainWindow
                 If Not result_juleyGharadad.Item2 = "" Then
                     lblActiceDateBime.Content = "تاریخ اعتبار:خطا"
                     tarikhgharardadbime = "خطا"
+                Else
+                    lblActiceDateBime.Content = "تاریخ اعتبار:" & result_juleyGharadad.Item3.ToString()
+                    tarikhgharardadbime = result_juleyGharadad.Item3.ToString
                 End If
-                lblActiceDateBime.Content = "تاریخ اعتبار:" & result_juleyGharadad.Item3.ToString()
-                tarikhgharardadbime = result_juleyGharadad.Item3.ToString
 
                 Dim dateConvert As New PersianDateTime(Now)
                 'turn to number
