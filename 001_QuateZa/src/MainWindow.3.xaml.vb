@@ -48,6 +48,8 @@ Partial Public Class MainWindow
             Dim i As Integer = context.SaveChanges()
         Catch ex As Exception
 
+        Finally
+            If conCloudy IsNot Nothing Then conCloudy.Close()
         End Try
     End Sub
     Private Sub timeShow()
@@ -470,6 +472,7 @@ Partial Public Class MainWindow
             conObj.Close()
             Return True
         Catch ex As Exception
+            conObj.Close()
             Return False
         End Try
     End Function
@@ -511,21 +514,24 @@ Partial Public Class MainWindow
                 ' from it: 254 with NoConfirm "4" becomes (254 + 4) * 2 = 516.
                 res.ActiveDate = a
             Catch ex As Exception
+                conObj.Close()
                 Return "0"
             End Try
 
             Dim i As Integer = context.SaveChanges()
-            conObj.Close()
             ' A failure while showing darayiDate is swallowed here, so the method still returns
             ' "1" once SaveChanges has run.
             Try
-                lblActiceDate.Content = "تاریخ اعتبار : " & dr("darayiDate").ToString
+                Dim darayiDate As String = dr("darayiDate").ToString
+                Dispatcher.Invoke(Sub() lblActiceDate.Content = "تاریخ اعتبار : " & darayiDate)
             Catch ex As Exception
 
             End Try
+            conObj.Close()
 
             Return "1"
         Catch ex As Exception
+            conObj.Close()
             Return "2"
         End Try
 
