@@ -38,9 +38,13 @@ Partial Public Class MainWindow
 
         Dim sqlData1 As SqlCommand = New SqlCommand(query, conObj)
         conObj.Open()
-        Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
         Dim dt As DataTable = New DataTable
-        dt.Load(dr2)
+        Try
+            Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
+            dt.Load(dr2)
+        Finally
+            conObj.Close()
+        End Try
 
         If Convert.ToUInt32(dt.Rows.Count) < 1 Then
 
@@ -57,7 +61,7 @@ Partial Public Class MainWindow
                     Try
                         N.Code = row(IrTxt26)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         N.name = row(IrTxt24)
@@ -148,9 +152,13 @@ Partial Public Class MainWindow
 
         Dim sqlData1 As SqlCommand = New SqlCommand(query, conObj)
         conObj.Open()
-        Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
         Dim dt As DataTable = New DataTable
-        dt.Load(dr2)
+        Try
+            Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
+            dt.Load(dr2)
+        Finally
+            conObj.Close()
+        End Try
 
         If Convert.ToUInt32(dt.Rows.Count) < 1 Then
 
@@ -167,7 +175,7 @@ Partial Public Class MainWindow
                     Try
                         N.Code = row(IrTxt26)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         N.Name = row(IrTxt1)
