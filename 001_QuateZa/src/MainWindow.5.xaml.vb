@@ -120,7 +120,8 @@ Partial Public Class MainWindow
                 Next
             End If
         Catch ex As Exception
-
+            conObj.Close()
+            Throw
         End Try
     End Sub
     Sub C_Kala()
@@ -130,9 +131,13 @@ Partial Public Class MainWindow
         ct.Parameters.AddWithValue("@VID", Trim(ShomareVaredateKalaDarCommunicator))
         conObj.Open()
         Dim davar As SqlDataReader
-        davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
         Dim t As New DataTable
-        t.Load(davar)
+        Try
+            davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
+            t.Load(davar)
+        Finally
+            conObj.Close()
+        End Try
         If (Convert.ToUInt32(t.Rows.Count) >= 1) Then
             For Each row As DataRow In t.Rows
 
@@ -241,9 +246,13 @@ Partial Public Class MainWindow
         ct.Parameters.AddWithValue("@VID", Trim(ShomareVaredateNumberCityDarCommunicator))
         conObj.Open()
         Dim davar As SqlDataReader
-        davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
         Dim t As New DataTable
-        t.Load(davar)
+        Try
+            davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
+            t.Load(davar)
+        Finally
+            conObj.Close()
+        End Try
         If (Convert.ToUInt32(t.Rows.Count) >= 1) Then
             For Each row As DataRow In t.Rows
 
