@@ -51,12 +51,18 @@ Partial Public Class MainWindow
 
         Dim ref As String
         ' A ## table exists only while the session that created it is open. If it is gone,
-        ' ExecuteReader throws here and nothing in this method catches it.
+        ' ExecuteReader throws here; the connection is closed and the error goes to the caller.
         ref = "SELECT  TOP 1 * FROM ##Legislation WHERE ForceImplementation = 1"
         Dim comRef9 As SqlCommand = New SqlCommand(ref, conObj)
 
         conObj.Open()
-        Dim MyReaderARztemp As SqlDataReader = comRef9.ExecuteReader(CommandBehavior.CloseConnection)
+        Dim MyReaderARztemp As SqlDataReader
+        Try
+            MyReaderARztemp = comRef9.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            conObj.Close()
+            Throw
+        End Try
         Dim tableaRztemp As DataTable = New DataTable()
 
         tableaRztemp.Load(MyReaderARztemp)
@@ -524,7 +530,7 @@ Partial Public Class MainWindow
             WinRes = tableaRz4
 
         Catch ex As Exception
-
+            If conObj IsNot Nothing Then conObj.Close()
         End Try
         Return WinRes
     End Function
