@@ -108,6 +108,7 @@ Partial Public Class MainWindow
 
         Else
             Dim element = sherkat.nobatdehi_elambar.Split("-".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            If element.Length = 0 Then Exit Sub
             elambar.ShowDialog(element(0))
 
         End If
