@@ -18,14 +18,18 @@ Partial Public Class MainWindow
 
         Dim ComObj As New SqlCommand(QS, conObj)
         conObj.Open()
-        ' CloseConnection closes conObj when the reader closes. Open throws if the shared
-        ' connection is already open, so these methods must not overlap.
-        Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-
+        ' CloseConnection closes conObj when the reader closes, and Finally closes it when the
+        ' query or Load fails. Open throws if the shared connection is already open, so these
+        ' methods must not overlap.
         Dim tbl As New DataTable
-        ' Load buffers every source row in memory, so no reader is held open while the SaveChanges
-        ' calls below run.
-        tbl.Load(re)
+        Try
+            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
+            ' Load buffers every source row in memory, so no reader is held open while the
+            ' SaveChanges calls below run.
+            tbl.Load(re)
+        Finally
+            conObj.Close()
+        End Try
         ' An empty source table changes nothing. Local rows missing from the source are never
         ' removed; they are only added or updated.
         If tbl.Rows.Count() >= 1 Then
@@ -103,10 +107,13 @@ Partial Public Class MainWindow
 
         Dim ComObj As New SqlCommand(QS, conObj)
         conObj.Open()
-        Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-
         Dim tbl As New DataTable
-        tbl.Load(re)
+        Try
+            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
+            tbl.Load(re)
+        Finally
+            conObj.Close()
+        End Try
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
@@ -177,10 +184,13 @@ Partial Public Class MainWindow
 
         Dim ComObj As New SqlCommand(QS, conObj)
         conObj.Open()
-        Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-
         Dim tbl As New DataTable
-        tbl.Load(re)
+        Try
+            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
+            tbl.Load(re)
+        Finally
+            conObj.Close()
+        End Try
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
@@ -220,12 +230,12 @@ Partial Public Class MainWindow
                 Else
 
                     Try
-                        tmp.Id = Row.Item(139001)
+                        tmp.Id = Row.Item(8365)
                     Catch ex As Exception
 
                     End Try
                     Try
-                        tmp.name = Row.Item(46583)
+                        tmp.name = Row.Item(1250)
                     Catch ex As Exception
 
                     End Try
@@ -252,10 +262,13 @@ Partial Public Class MainWindow
 
         Dim ComObj As New SqlCommand(QS, conObj)
         conObj.Open()
-        Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-
         Dim tbl As New DataTable
-        tbl.Load(re)
+        Try
+            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
+            tbl.Load(re)
+        Finally
+            conObj.Close()
+        End Try
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
