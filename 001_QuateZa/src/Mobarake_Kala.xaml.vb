@@ -234,7 +234,12 @@ Public Class Mobarake_Kala
                                                 Where values.ID = id
                                                 Select values).FirstOrDefault
                 Dim product As GarveraKala = hamlEntity.GarveraKala.Remove(mahsooll)
-                hamlEntity.SaveChanges()
+                Try
+                    hamlEntity.SaveChanges()
+                Catch
+                    hamlEntity.Entry(mahsooll).State = EntityState.Unchanged
+                    Throw
+                End Try
                 Dim res1 As MessageBoxResult = PersianMessageBox_Mhclass.Show("حذف انجام شد", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Info)
                 DataGrid.ItemsSource = hamlEntity.GarveraKala.ToList.OrderByDescending(Function(x) x.ID).ToList
             End If
