@@ -250,7 +250,8 @@ Public Class Mobarake_Noghat
             ' does. Otherwise a double-click does nothing.
             If Me.Tag = "Barandaz" Then
                 IdM = TryCast(TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(item), TextBlock), TextBlock).Text.ToString
-                Dim m = db.GarveraNB.Where(Function(a) a.ID = IdM).[Select](Function(a) a).FirstOrDefault
+                Dim pickedID As Integer = CInt(IdM)
+                Dim m = db.GarveraNB.Where(Function(a) a.ID = pickedID).[Select](Function(a) a).FirstOrDefault
                 ' IdM first holds the row ID for the lookup, then is overwritten with the point
                 ' code (PointB). Callers read IdM as the code and NameM as the name (PointBC).
                 IdM = m.PointB
