@@ -49,8 +49,8 @@ Public Class Moshakhasat
         Dim result As System.Windows.Forms.DialogResult = miInputDialogInputPass.ShowDialog(ax1 & "+" & ax2, "حاصل جمع عدد زیر را وارد نمایید", "تایید اعداد", ssss, "حاصل جمع اعداد مقابلرا وارد کنید", resultpass)
         ' An empty answer, which includes cancelling, does nothing and shows no message.
         If resultpass <> "" Then
-            Dim resultpass2 As Integer = resultpass
-            If ax3 = resultpass2 Then
+            Dim resultpass2 As Integer
+            If Integer.TryParse(resultpass, resultpass2) AndAlso ax3 = resultpass2 Then
                 Dim ostanhaPage As New Ostanha With {.Tag = "register"}
                 ' Moving focus off btnostan raises btnostan_LostFocus before the dialog opens, so
                 ' the previous Shared Ostanha values are applied first. The lines after the dialog
@@ -96,8 +96,8 @@ Public Class Moshakhasat
         miInputDialogInputPass.ShowDialog(ax1 & "+" & ax2, "حاصل جمع عدد زیر را وارد نمایید", "تایید اعداد", ssss, "حاصل جمع اعداد مقابلرا وارد کنید", resultpass)
         If resultpass <> "" Then
 
-            Dim resultpass2 As Integer = resultpass
-            If ax3 = resultpass2 Then
+            Dim resultpass2 As Integer
+            If Integer.TryParse(resultpass, resultpass2) AndAlso ax3 = resultpass2 Then
 
                 Dim cityhaPage As New Cityha With {.Tag = "register"}
                 Dim ff As Boolean = txtAdress.Focus
@@ -569,10 +569,10 @@ Public Class Moshakhasat
 
     Private Sub btnNameSahebZob_Click(sender As Object, e As RoutedEventArgs)
         Try
-            ' The field is replaced before the dialog opens. A cancelled dialog leaves FileName
-            ' empty, which FileInfo rejects, so the empty catch ends the handler before the
-            ' Select.
-            _ImgZob = New BitmapImage
+            ' The new image is built in a local and put in the field only after a file is picked.
+            ' A cancelled dialog leaves FileName empty, which FileInfo rejects, so the empty catch
+            ' ends the handler before the Select.
+            Dim newImgZob As New BitmapImage
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -588,11 +588,15 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebZob.Tag = "1"
-                    _ImgZob.BeginInit()
+                    newImgZob.BeginInit()
                     ' The image reads from the open file stream during EndInit. The Shared copy is
                     ' set so the view window shows the new pick before saving.
-                    _ImgZob.StreamSource = File.OpenRead(ofdd.FileName)
-                    _ImgZob.EndInit()
+                    newImgZob.CacheOption = BitmapCacheOption.OnLoad
+                    Using fsZob As FileStream = File.OpenRead(ofdd.FileName)
+                        newImgZob.StreamSource = fsZob
+                        newImgZob.EndInit()
+                    End Using
+                    _ImgZob = newImgZob
                     bi_Zob = _ImgZob
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
 
@@ -609,7 +613,7 @@ Public Class Moshakhasat
     End Sub
     Private Sub btnNameSahebFoolad_Click(sender As Object, e As RoutedEventArgs)
         Try
-            _ImgFoolad = New BitmapImage
+            Dim newImgFoolad As New BitmapImage
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -624,9 +628,13 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebFoolad.Tag = "1"
-                    _ImgFoolad.BeginInit()
-                    _ImgFoolad.StreamSource = File.OpenRead(ofdd.FileName)
-                    _ImgFoolad.EndInit()
+                    newImgFoolad.BeginInit()
+                    newImgFoolad.CacheOption = BitmapCacheOption.OnLoad
+                    Using fsFoolad As FileStream = File.OpenRead(ofdd.FileName)
+                        newImgFoolad.StreamSource = fsFoolad
+                        newImgFoolad.EndInit()
+                    End Using
+                    _ImgFoolad = newImgFoolad
                     bi_Foolad = _ImgFoolad
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
                     btnDelFoolad.Visibility = Visibility.Visible
@@ -641,7 +649,7 @@ Public Class Moshakhasat
     End Sub
     Private Sub btnNameSahebSayer_Click(sender As Object, e As RoutedEventArgs)
         Try
-            _imgSayer = New BitmapImage
+            Dim newImgSayer As New BitmapImage
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -656,9 +664,13 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebSayer.Tag = "1"
-                    _imgSayer.BeginInit()
-                    _imgSayer.StreamSource = File.OpenRead(ofdd.FileName)
-                    _imgSayer.EndInit()
+                    newImgSayer.BeginInit()
+                    newImgSayer.CacheOption = BitmapCacheOption.OnLoad
+                    Using fsSayer As FileStream = File.OpenRead(ofdd.FileName)
+                        newImgSayer.StreamSource = fsSayer
+                        newImgSayer.EndInit()
+                    End Using
+                    _imgSayer = newImgSayer
                     bi_Sayer = _imgSayer
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
                     btnDelSayer.Visibility = Visibility.Visible
