@@ -513,7 +513,11 @@ Public Class MovadianEbtal
         ' image and wait cursor. The continuation then runs on the UI thread, because Pross reads
         ' controls and binds the grid.
         Task.Factory.StartNew(Sub() Thread.Sleep(1000)).ContinueWith(Sub()
-                                                                         Pross()
+                                                                         Try
+                                                                             Pross()
+                                                                         Catch ex As Exception
+                                                                             PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+                                                                         End Try
                                                                          Me.IMGlOADING.Visibility = Visibility.Hidden
                                                                          Mouse.OverrideCursor = Nothing
                                                                      End Sub, TaskScheduler.FromCurrentSynchronizationContext)
@@ -538,6 +542,7 @@ Public Class MovadianEbtal
                                                                              Catch ex As Exception
                                                                                  Me.IMGlOADING.Visibility = Visibility.Hidden
                                                                                  Mouse.OverrideCursor = Nothing
+                                                                                 PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                                                                              End Try
                                                                              Me.IMGlOADING.Visibility = Visibility.Hidden
                                                                              Mouse.OverrideCursor = Nothing
@@ -644,17 +649,17 @@ Public Class MovadianEbtal
                                     End If
                                 Else
 
-                                    ' Only the first result is read. Status 3 adds to t and stores
-                                    ' "خطا-" plus the tax serial. Any other status adds to cr and
-                                    ' stores "خطا" plus the description.
+                                    ' Only the first result is read. One without a uniqueId adds to
+                                    ' cr once. Otherwise status 3 adds to t and stores "خطا-" plus
+                                    ' the tax serial, and any other status adds to cr and stores
+                                    ' "خطا" plus the description.
                                     For Each M In cv.Take(1)
                                         If IsNothing(M.uniqueId) Then
                                             item.movadianResultEbtal = "خطا"
                                             cr += 1
                                             Dim tarikhm As String = "عدم امکان"
                                             gg("movadianResult") += tarikhm
-                                        End If
-                                        If M.status = 3 Then
+                                        ElseIf M.status = 3 Then
                                             t += 1
 
                                             gg("movadianResult") += "خطا-"
@@ -704,7 +709,7 @@ Public Class MovadianEbtal
                             Dim showsMassege = New System.Threading.Thread(AddressOf Sh)
                             showsMassege.Start(3)
                             MsgBox("سریال فاکتور " + drr("SerialInvoice") + " ابطال شد." + vbCrLf + vbCrLf + gg("movadianResult"), MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading)
-                            showsMassege.Start(0)
+                            showsMassege.Interrupt()
                         Catch ex As Exception
                         End Try
                     Next
@@ -733,11 +738,15 @@ Public Class MovadianEbtal
         End If
     End Function
     ''' <summary>
-    ''' Sh waits m seconds. For a nonzero m it then sends an Enter key-down and key-up. With 0 it
-    ''' only returns.
+    ''' Sh waits m seconds. For a nonzero m it then sends an Enter key-down and key-up. With 0, or
+    ''' when interrupted during the wait, it only returns.
     ''' </summary>
     Private Sub Sh(ByVal m As Object)
-        Thread.Sleep(CInt(m) * 1000)
+        Try
+            Thread.Sleep(CInt(m) * 1000)
+        Catch ex As ThreadInterruptedException
+            Return
+        End Try
         If CInt(m) <> 0 Then
             keybd_event(VK_RETURN, 0, KEYEVENTF_KEYDOWN, 0)
             keybd_event(VK_RETURN, 0, KEYEVENTF_KEYUP, 0)
