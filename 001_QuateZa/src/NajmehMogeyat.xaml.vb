@@ -26,7 +26,7 @@ Public Class NazarSanji
         R2.Content = Ent2
         R3.Content = Ent3
         R4.Content = Ent4
-        MyBase.ShowDialog()
+        Return If(MyBase.ShowDialog().GetValueOrDefault(), System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Cancel)
     End Function
 
     ''' <summary>
@@ -81,11 +81,12 @@ Public Class NazarSanji
         ' The code is left-padded with zeros and cut to seven characters: "123" becomes "0000123",
         ' and "123456789" becomes "1234567".
         Dim ress = seebarname.insert_nazarsanji(cn, compinf.SazmanCode.ToString().PadLeft(7, "0"c).Substring(0, 7).ToString, compinf.Name, Natije, TypeNazar)
-        ' The thanks appears only when the insert reports success. The window closes either way.
+        ' The thanks appears only when the insert reports success. The window closes either way,
+        ' and ShowDialog reports OK only after a stored opinion.
         If ress Then
             PersianMessageBox_Mhclass.Show("نظر شما ثبت شد از همکاری شما سپاسگزاریم", "", MsgMhButton.OK, MsgMhIcon.Info)
         End If
-        Me.Close()
+        DialogResult = ress
 
     End Sub
 End Class
