@@ -84,10 +84,10 @@ Public Class NumberingCities_form
 
 			Dim sh = DataGrid.SelectedItem
 			' The first selected cell is the Code column, and its text is used to find the row. If
-			' nothing is selected, the text isn't numeric or no row matches, the exception is
-			' swallowed and the window stays open.
+			' nothing is selected or no row matches, the exception is swallowed and the window
+			' stays open.
 			Dim t = TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(sh), TextBlock).Text
-			Dim ds = db.NumberingCities.Where(Function(a) a.Code = CDbl(t)).FirstOrDefault
+			Dim ds = db.NumberingCities.Where(Function(a) a.Code = t).FirstOrDefault
 			' The name is published and the window closed only when Tag equals False.
 			If Me.Tag = False Then
 
