@@ -49,9 +49,10 @@ Partial Public Class Ostanha
             Dim ID As String
 
             Dim currentRowIndex As Object = DataGrid.SelectedItem
+            If currentRowIndex Is Nothing OrElse DataGrid.SelectedCells.Count < 2 Then Exit Sub
             ID = TryCast(DataGrid.SelectedCells(1).Column.GetCellContent(currentRowIndex), TextBlock).Text
 
-            NameM = db.Ostan.Where(Function(a) a.Code = CInt(ID)).FirstOrDefault.Name
+            NameM = db.Ostan.Where(Function(a) a.Code = ID).FirstOrDefault.Name
             IdM = ID.ToString
 
             StatusClose = False
