@@ -43,6 +43,8 @@ Partial Public Class PooyeshList
                         tarifbime.ShGharardad = tb.ShomareGharardad.ToString
                     Catch ex As Exception
                         Dim result = PersianMessageBox_Mhclass.Show($"خطا در اطلاعات کد قرارداد از سمت شرکت بیمه.", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                        Me.busyIndicator.IsBusy = False
+                        Exit Sub
                     End Try
                     Dim comp = (From c In context.CompanyInf).FirstOrDefault
                     tarifbime.CodeDaftar = comp.SazmanCode.ToString
@@ -95,6 +97,7 @@ Partial Public Class PooyeshList
                         End If
                     Catch ex As Exception
 
+                        Dim result = PersianMessageBox_Mhclass.Show("خطا در ثبت اطلاعات بیمه." & vbCrLf & ex.Message, "", MsgMhButton.OK, MsgMhIcon.Warning)
                     End Try
                 Catch ex As Exception
                     Dim result = PersianMessageBox_Mhclass.Show("خطا در ثبت اطلاعات بیمه.", "", MsgMhButton.OK, MsgMhIcon.Warning)
