@@ -22,7 +22,7 @@ Partial Public Class PooyeshList
 
         Try
             ' With no row selected, selectItems is Nothing, the next line throws, and the outer
-            ' empty Catch ends the handler with no message.
+            ' Catch shows the error text.
             Dim selectItems As Sp_BarnameListKol_Pooyesh_Result = datagrid.SelectedItem
             Dim rec = db.Sp_BarnameListKol_Single(selectItems.barnamehID, selectItems.KalaID, selectItems.GirandeID).FirstOrDefault
             ' The goods line ID is kept so the same row can be found after the dialog closes.
@@ -339,16 +339,16 @@ Partial Public Class PooyeshList
 
                                                     Dim dbConfig = db.ConfigApp.FirstOrDefault
                                                     ' With an empty service address nothing is sent and
-                                                    ' no message is shown. A missing ConfigApp row
-                                                    ' throws into the empty Catch below.
+                                                    ' a message is shown. A missing ConfigApp row
+                                                    ' throws into the Catch below.
                                                     If dbConfig.PooyeshMalekServiceAddress = "" Then
-
+                                                        MhclassLib.PersianMessageBox_Mhclass.Show("آدرس سرویس تنظیم نشده است، اطلاعات ارسال نشد", "اطلاعات سمت سرور", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
 
                                                     Else
                                                         ' The handler is Async Sub, so control returns to
                                                         ' the UI while the send runs and resumes on the UI
-                                                        ' thread. A failed send is swallowed, so the user
-                                                        ' sees no server reply.
+                                                        ' thread. A failed send shows the error text in
+                                                        ' the Catch below.
                                                         Res = Await ssddcoonline.InsertBarnameh(rec.barnamehID)
 
                                                         MhclassLib.PersianMessageBox_Mhclass.Show(Res.ToString, "اطلاعات سمت سرور", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Information)
@@ -358,7 +358,7 @@ Partial Public Class PooyeshList
 
 
                                                 Catch ex As Exception
-
+                                                    MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "اطلاعات سمت سرور", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
                                                 End Try
                                                 ' This runs after every send attempt, including when
                                                 ' the address is empty or the send failed.
@@ -390,7 +390,7 @@ Partial Public Class PooyeshList
 
 
         Catch ex As Exception
-
+            MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
     End Sub
 End Class
