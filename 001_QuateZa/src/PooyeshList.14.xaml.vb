@@ -54,7 +54,7 @@ Partial Public Class PooyeshList
                                             PersianMessageBox_Mhclass.Show(_res, "پیام", MsgMhButton.OK, MsgMhIcon.None)
                                         End If
                                     Catch ex As Exception
-
+                                        PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Warning)
                                     End Try
 
                                     _db = New QuateZaEntities()
