@@ -354,6 +354,9 @@ Partial Public Class PooyeshList
 
         txtkerayepaye.Text = ""
         txtkolkeraye.Text = ""
+        txtBargiri.Text = ""
+        txtBaskool.Text = ""
+        txtTakhlie.Text = ""
 
 
         txtdarsadkomision.Text = ""
