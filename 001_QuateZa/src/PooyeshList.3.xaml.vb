@@ -55,6 +55,7 @@ Partial Public Class PooyeshList
                 lblCounterBarnameh.Content = "آیا از ابطال برنامه " + tarikhsodor.ToString + "/" + shomaresal.ToString + " اطمینان حاصل می باشد"
                 counter.Visibility = Visibility.Visible
                 lblCounter.Content = 20
+                If MyTimer IsNot Nothing Then MyTimer.Stop()
                 MyTimer = New System.Windows.Threading.DispatcherTimer
                 AddHandler MyTimer.Tick, AddressOf TimerMessage
                 MyTimer.Interval = New TimeSpan(0, 0, 1)
@@ -121,6 +122,10 @@ Partial Public Class PooyeshList
 
         Catch ex As Exception
 
+            If datagrid.SelectedItem IsNot Nothing Then
+                PersianMessageBox_Mhclass.Show(ex.GetBaseException().Message, "", MsgMhButton.OK, MsgMhIcon.Information)
+                Return
+            End If
             Dim n As MessageBoxResult = PersianMessageBox_Mhclass.Show("لطفا ابتدا یک ردیف را انتخاب کنید", "", MsgMhButton.OK, MsgMhIcon.Information)
         End Try
 
