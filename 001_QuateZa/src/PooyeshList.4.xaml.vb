@@ -205,7 +205,8 @@ Partial Public Class PooyeshList
                 Catch ex As Exception
                 End Try
             End If
-        Catch
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
         End Try
     End Sub
 
