@@ -93,8 +93,9 @@ Partial Public Class PooyeshList
 
 
     Private Sub btnReciveMalek_Click(sender As Object, e As RoutedEventArgs)
-        ' Both dates must be set: subtracting from an empty date gives Nothing, and .Value then
-        ' throws. Only whole days count, so a span of 31 days passes and 32 days is rejected.
+        ' Both dates must be set, or the click does nothing. Only whole days count, so a span of
+        ' 31 days passes and 32 days is rejected.
+        If Not (txtTarikhTa.SelectedDate.HasValue AndAlso txtTarikhAz.SelectedDate.HasValue) Then Return
         If (txtTarikhTa.SelectedDate - txtTarikhAz.SelectedDate).Value.Days > 31 Then
             Dim msh = PersianMessageBox_Mhclass.Show("فیلتر جستجو بزرگ است. لطفاً فیلترهای جدید اعمال کنید", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
             Return
