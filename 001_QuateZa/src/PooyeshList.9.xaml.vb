@@ -187,6 +187,10 @@ Partial Public Class PooyeshList
 
             End If
         Catch ex As Exception
+            If busyIndicator.IsBusy Then
+                Sazman.Abort()
+                busyIndicator.IsBusy = False
+            End If
             MsgBox(ex.Message.ToString)
         End Try
 
