@@ -314,12 +314,12 @@ Partial Public Class PrintChap
                 CType(CType(report.GetComponentByName("G1Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Left = SettingPrint.G4
                 CType(CType(report.GetComponentByName("G1Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Top = SettingPrint.G5
             End If
-            ' In VB "=" binds tighter than "And", so this reads as: the flag is True and
-            ' (CodePosti = "1111111111") is False. With the flag on, any other postal code
-            ' prints the organization address. "And" evaluates both sides, so GG.CodePosti is
-            ' read even when the flag is off. If GG is Nothing, that read throws outside any
-            ' inner Try and the outer handler ends the print.
-            If AppConfig.ChapSRaddressOnPostCode = True And GG.CodePosti = "1111111111" = False Then
+            ' In VB "=" binds tighter than "AndAlso", so this reads as: the flag is True, GG
+            ' is set and (CodePosti = "1111111111") is False. With the flag on, any other
+            ' postal code prints the organization address. "AndAlso" stops at the first False,
+            ' so GG.CodePosti is read only when the flag is on and GG is set. Without a
+            ' receiver row the other branch runs and its fields print blank.
+            If AppConfig.ChapSRaddressOnPostCode = True AndAlso GG IsNot Nothing AndAlso GG.CodePosti = "1111111111" = False Then
                 Try
                     ' " - " is collapsed to "-" before the braces become hyphens. Example:
                     ' "Block 2 - {B}" becomes "Block 2-{B}", then "Block 2--B-". A Nothing
@@ -1059,11 +1059,12 @@ Partial Public Class PrintChap
 
             End Try
             Try
-                ' A zero or Nothing khpayane disables M51. Otherwise M51 and M51Z follow
+                ' A zero or Nothing khpayane disables M51 and M51Z. Otherwise both follow
                 ' SettingPrint.M51. "Or" evaluates both sides, and a Nothing comparison
                 ' combined with True gives True.
                 If Data.khpayane = 0 Or IsNothing(Data.khpayane) Then
                     CType(CType(report.GetComponentByName("M51"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = False
+                    CType(CType(report.GetComponentByName("M51Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = False
                 Else
                     CType(CType(report.GetComponentByName("M51"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.M51
                     CType(CType(report.GetComponentByName("M51Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.M51
@@ -1212,22 +1213,20 @@ Partial Public Class PrintChap
 
                 ' Every tracking code that is not empty adds one line, made of its label and
                 ' then the code. The order is havale, barnameh, bime, server, and each line
-                ' ends with a line break. Calling .ToString on a Nothing code throws and skips
-                ' the whole block, so one missing code leaves T6 and T6Z as the template has
-                ' them.
-                If Not Data.CodeRahgiriHavale.ToString = "" Then
+                ' ends with a line break. A Nothing code counts as empty and adds no line.
+                If Not Convert.ToString(Data.CodeRahgiriHavale) = "" Then
                     MSG = MSG & "ر-حواله " & Data.CodeRahgiriHavale & vbCrLf
                 End If
 
-                If Not Data.CodeRahgiriBarnameh.ToString = "" Then
+                If Not Convert.ToString(Data.CodeRahgiriBarnameh) = "" Then
                     MSG = MSG & "ر-بارنامه " & Data.CodeRahgiriBarnameh & vbCrLf
                 End If
 
-                If Not Data.CodeRahgiriBime.ToString = "" Then
+                If Not Convert.ToString(Data.CodeRahgiriBime) = "" Then
                     MSG = MSG & "ر-بیمه " & Data.CodeRahgiriBime & vbCrLf
                 End If
 
-                If Not Data.CodeRahgiriServer.ToString = "" Then
+                If Not Convert.ToString(Data.CodeRahgiriServer) = "" Then
                     MSG = MSG & "ر-سرور " & Data.CodeRahgiriServer & vbCrLf
                 End If
                 ' T6 receives the lines exactly as built, trailing line break included, and ""
@@ -1362,10 +1361,11 @@ Partial Public Class PrintChap
             End Try
             Try
                 CType(CType(report.GetComponentByName("E1"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiSimpleText).Text = "کوتاژ: " & Data.KootajNumber.ToString
-                ' An empty or Nothing KootajNumber disables E1. Otherwise E1 and E1Z both
+                ' An empty or Nothing KootajNumber disables E1 and E1Z. Otherwise both
                 ' follow SettingPrint.E1. The text is written before this test in either case.
                 If Data.KootajNumber = "" Or IsNothing(Data.KootajNumber) Then
                     CType(CType(report.GetComponentByName("E1"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = False
+                    CType(CType(report.GetComponentByName("E1Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = False
                 Else
                     CType(CType(report.GetComponentByName("E1"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.E1
                     CType(CType(report.GetComponentByName("E1Z"), Stimulsoft.Report.Components.StiText), Stimulsoft.Report.Components.StiComponent).Enabled = SettingPrint.E1
@@ -1433,8 +1433,8 @@ Partial Public Class PrintChap
             report.Show(True)
         Catch ex As Exception
             ' Every exception not absorbed by a field block ends here. That includes a missing
-            ' template or localization file, a missing CompanyInf, ConfigApp, SettingPrint or
-            ' receiver row, an unprotected component lookup, and compile errors. The exception
+            ' template or localization file, a missing CompanyInf, ConfigApp or SettingPrint
+            ' row, an unprotected component lookup, and compile errors. The exception
             ' message is shown and no preview opens.
             MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Error)
             Exit Sub
