@@ -16,7 +16,7 @@ Partial Public Class Print
     '************************************************************
     Public Shared Sub soorathesabDriver(id As String)
         Try
-            Dim db As New QuateZaEntities
+            Using db As New QuateZaEntities
             Dim rpt As New Stimulsoft.Report.StiReport
 
             ' The compiled-assembly cache name below is taken from this loaded template, so the
@@ -205,6 +205,7 @@ Partial Public Class Print
             Stimulsoft.Report.StiOptions.Viewer.Windows.ShowSendEMailDocumentFileButton = False
             Stimulsoft.Report.StiOptions.Localization.Load(System.AppDomain.CurrentDomain.BaseDirectory + "Report/fa.xml")
             rpt.Show(True)
+            End Using
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
