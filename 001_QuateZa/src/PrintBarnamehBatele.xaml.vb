@@ -38,7 +38,7 @@ Public Class PrintBarnamehBatele
     End Sub
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
 
-        If txtTarikhAz.Text > txtTarikhTa.Text Then
+        If txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate Then
             PersianMessageBox_Mhclass.Show("تاریخ ابتدای بازه را بزرگتر از تاریخ انتها شده است !", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         Else
             Me.IMGlOADING.Visibility = Visibility.Visible
@@ -49,7 +49,13 @@ Public Class PrintBarnamehBatele
             Dim uitask = Task.Factory.StartNew(Sub()
                                                    System.Threading.Thread.Sleep(100)
                                                End Sub).ContinueWith(Sub()
-                                                                         pross()
+                                                                         Try
+                                                                             pross()
+                                                                         Catch ex As Exception
+                                                                             IMGlOADING.Visibility = Visibility.Hidden
+                                                                             Mouse.OverrideCursor = Nothing
+                                                                             PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+                                                                         End Try
                                                                          IMGlOADING.Visibility = Visibility.Hidden
                                                                          Mouse.OverrideCursor = Nothing
                                                                      End Sub, TaskScheduler.FromCurrentSynchronizationContext)
