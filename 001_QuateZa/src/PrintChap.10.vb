@@ -93,6 +93,8 @@ Partial Public Class PrintChap
             report.Show(True)
         Catch ex As Exception
             Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Error)
+        Finally
+            hn.Dispose()
         End Try
     End Sub
     ''' <summary>
