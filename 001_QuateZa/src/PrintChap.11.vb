@@ -376,7 +376,8 @@ Partial Public Class PrintChap
                 Try
                     Shomareseryal = Chap_FirstSef.SerialBarnameh.Substring(3, 2) & "/" & Chap_FirstSef.SerialBarnameh.Substring(0, 2)
                 Catch ex As Exception
-
+                    MhclassLib.PersianMessageBox_Mhclass.Show("سریال بارنامه معتبر نمی باشد", "", MsgMhButton.OK, MsgMhIcon.Error)
+                    Return
                 End Try
 
                 Dim CodeShahr_ As String = Chap_FirstSef.PelakVasile
@@ -428,6 +429,8 @@ Partial Public Class PrintChap
         Catch ex As Exception
             MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Error)
 
+        Finally
+            context.Dispose()
         End Try
 
     End Sub
