@@ -155,14 +155,14 @@ Partial Public Class PrintChap
             End Try
 
         End If
-        If configp.ChapSRaddressOnPostCode And barnamehgirandeh.CodePosti <> "" Then
+        If configp.ChapSRaddressOnPostCode AndAlso barnamehgirandeh IsNot Nothing AndAlso barnamehgirandeh.CodePosti <> "" Then
             Try
-                report("AddressRecive") = barnamehgirandeh.SazmanAddress.Replace(vbCrLf, " ").ToString().Replace(vbNewLine, " ").ToString().Replace(vbCr, " ").ToString & "" & "Tel: " & barnamehgirandeh.Tel.ToString & " Mobile: " & barnamehgirandeh.Mobile.ToString & " Mobile: " & barnamehgirandeh.Tel.ToString
+                report("AddressRecive") = barnamehgirandeh.SazmanAddress.Replace(vbCrLf, " ").ToString().Replace(vbNewLine, " ").ToString().Replace(vbCr, " ").ToString & "" & "Tel: " & barnamehgirandeh.Tel.ToString & " Mobile: " & barnamehgirandeh.Mobile.ToString
             Catch ex As Exception
             End Try
         Else
             Try
-                report("AddressRecive") = barnamehgirandeh.City & "  " & barnamehgirandeh.Address.ToString.Replace(vbNewLine, " ").ToString().Replace(vbCr, " ").ToString & "" & "Tel: " & barnamehgirandeh.Tel.ToString & " Mobile: " & barnamehgirandeh.Mobile.ToString & " Mobile: " & barnamehgirandeh.Tel.ToString
+                report("AddressRecive") = barnamehgirandeh.City & "  " & barnamehgirandeh.Address.ToString.Replace(vbNewLine, " ").ToString().Replace(vbCr, " ").ToString & "" & "Tel: " & barnamehgirandeh.Tel.ToString & " Mobile: " & barnamehgirandeh.Mobile.ToString
             Catch ex As Exception
             End Try
         End If
@@ -419,7 +419,7 @@ Partial Public Class PrintChap
 
         Try
             Dim BimeOmr As Decimal = jvaznkol
-            jvaznkol = Convert.ToInt64(BimeOmr + barnamehchapname.bimetakmili)
+            jvaznkol = Convert.ToInt64(BimeOmr + barnamehchapname.bimetakmili.GetValueOrDefault())
 
         Catch ex As Exception
 
@@ -564,6 +564,7 @@ Partial Public Class PrintChap
             Dim letrankol As String = ""
             Dim j As Integer = 0
             For Each itemBaskll As Barnameh_Kala In GetBaskools
+                If letrankol <> "" Then letrankol += " , "
                 letrankol += IIf(itemBaskll.KalaFari = "", itemBaskll.KalaAsli, itemBaskll.KalaFari) & "" & "-" & IIf(IsNothing(itemBaskll.Vazn2) Or itemBaskll.Vazn2 = 0, CDbl(itemBaskll.Vazn).ToString("#,##0"), itemBaskll.Vazn2) & IIf(itemBaskll.RadifBarbari = "" Or IsNothing(itemBaskll.RadifBarbari), "", "-" & itemBaskll.RadifBarbari) & IIf(itemBaskll.RadifSefareshKarkhane = "" Or IsNothing(itemBaskll.RadifSefareshKarkhane), "", "-" & itemBaskll.RadifSefareshKarkhane) & IIf(itemBaskll.ShomareHavaleKarkhane = "" Or IsNothing(itemBaskll.ShomareHavaleKarkhane), "", "-" & itemBaskll.ShomareHavaleKarkhane) & IIf(itemBaskll.ShomareDastoorPooyesh = "" Or IsNothing(itemBaskll.ShomareDastoorPooyesh), "", "-" & itemBaskll.ShomareDastoorPooyesh) & IIf(itemBaskll.ShomareHavalePooyesh = "" Or IsNothing(itemBaskll.ShomareHavalePooyesh), "", "-" & itemBaskll.ShomareHavalePooyesh) & IIf(itemBaskll.shomarefoolad = "", "", "-" & itemBaskll.shomarefoolad)
                 j += 1
                 If j >= 3 Then Exit For
