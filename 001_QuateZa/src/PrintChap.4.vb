@@ -13,7 +13,7 @@ Partial Public Class PrintChap
         Dim report As New Stimulsoft.Report.StiReport()
         report.Load(file)
         Dim fileFullName As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
-        Dim Db As New QuateZaEntities
+        Using Db As New QuateZaEntities
         Dim result1 = Db.ConfigApp.Select(Function(q) q).FirstOrDefault()
         If result1.printoldbarnameh = True Then
             Exit Sub
@@ -71,7 +71,7 @@ Partial Public Class PrintChap
             End Try
         End If
 
-        If sazmannoeekhadamat.ChapSRaddressOnPostCode = True And barname_gair.CodePosti <> Decode(32214) Then
+        If barname_gair IsNot Nothing AndAlso (sazmannoeekhadamat.ChapSRaddressOnPostCode = True And barname_gair.CodePosti <> Decode(32214)) Then
 
 
             Try
@@ -154,6 +154,7 @@ Partial Public Class PrintChap
         Stimulsoft.Report.StiOptions.Localization.Load(AppDomain.CurrentDomain.BaseDirectory + Decode(64278))
 
         report.Show(True)
+        End Using
 
 
     End Sub
