@@ -60,9 +60,9 @@ Partial Public Class PrintChap
             End If
             Dim item = context.CompanyInf.Select(Function(x) x).FirstOrDefault
             Dim item2 = context.Driver.Where(Function(x) x.CodeMelli = hooshmand2).FirstOrDefault
-            Report("pname") = item.Name
-            Report("ptel") = item.Tel1
-            Report("address") = item.Address
+            Report("pname") = item?.Name
+            Report("ptel") = item?.Tel1
+            Report("address") = item?.Address
             Report("time") = time
             Report("hooshmand") = item2.ShomareHooshmand
 
@@ -87,6 +87,8 @@ Partial Public Class PrintChap
             Report.Show(True)
         Catch ex As Exception
             Dim RESULT = PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.Yes_No_Cancel, MsgMhIcon.Information)
+        Finally
+            context.Dispose()
         End Try
     End Sub
     Shared Sub BatelePrint(ByVal dt As DataTable, ByVal zaman As String)
@@ -127,10 +129,10 @@ Partial Public Class PrintChap
 
 
             Dim item = Context.CompanyInf.Select(Function(x) x).FirstOrDefault
-            Report("pname") = item.Name
-            Report("ptel") = item.Tel1
-            Report("modir") = item.ModirMob
-            Report("address") = item.Address
+            Report("pname") = item?.Name
+            Report("ptel") = item?.Tel1
+            Report("modir") = item?.ModirMob
+            Report("address") = item?.Address
 
 
             Dim todaymiladi As New PersianDateTime(Now)
@@ -158,6 +160,8 @@ Partial Public Class PrintChap
             Report.Show(True)
         Catch ex As Exception
             Dim RESULT = PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.Yes_No_Cancel, MsgMhIcon.Information)
+        Finally
+            Context.Dispose()
         End Try
     End Sub
     Shared Sub EstelaMDriver(item As DriverINFOPrint, zaman As String, aks As Media.Imaging.BitmapSource)
@@ -203,9 +207,9 @@ Partial Public Class PrintChap
 
 
             Dim item1 = context.CompanyInf.Select(Function(x) x).FirstOrDefault
-            Report("pname") = item1.Name
-            Report("ptel") = item1.Tel1
-            Report("address") = item1.Address
+            Report("pname") = item1?.Name
+            Report("ptel") = item1?.Tel1
+            Report("address") = item1?.Address
             Report("time") = resultdate
             Report("driverhoshmand") = item.txtcodehooshmand
             Try
@@ -331,6 +335,8 @@ Partial Public Class PrintChap
 
         Catch ex As Exception
             Dim RESULT = PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.Yes_No_Cancel, MsgMhIcon.Information)
+        Finally
+            context.Dispose()
         End Try
     End Sub
 
@@ -372,8 +378,8 @@ Partial Public Class PrintChap
 
 
             Dim item = Context.CompanyInf.Select(Function(x) x).FirstOrDefault
-            Report("pname") = item.Name
-            Report("address") = item.Address & " تلفن:" & item.Tel1
+            Report("pname") = item?.Name
+            Report("address") = item?.Address & " تلفن:" & item?.Tel1
 
 
             Report("txtTarikhAz") = txtTarikhAz
@@ -401,6 +407,8 @@ Partial Public Class PrintChap
             Report.Show(True)
         Catch ex As Exception
             Dim RESULT = PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.Yes_No_Cancel, MsgMhIcon.Information)
+        Finally
+            Context.Dispose()
         End Try
     End Sub
 End Class
