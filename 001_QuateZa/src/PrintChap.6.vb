@@ -247,6 +247,8 @@ Partial Public Class PrintChap
             report.Show(True)
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", PersianMessageBox_Mhclass.MsgMhButton._OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Finally
+            db.Dispose()
         End Try
 
 
