@@ -125,7 +125,7 @@ Partial Public Class PrintChap
                 Dim sayaharf1 As String = Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(mobaMogeyat.ShMogeyat.Trim.PadRight(11, " ").Substring(0, 11).ToString) & vbCrLf &
                     Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.PelakVasile.Trim.Substring(0, 2).ToString) & vbCrLf &
                     Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.PelakVasile.Trim.Substring(2, 1).ToString) & vbCrLf &
-                    Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.PelakVasile.Trim.Substring(3, 3).ToString) & vbCrLf &
+                    Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.PelakVasile.Trim.PadRight(6, " ").Substring(3, 3).ToString) & vbCrLf &
                     Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.CityPelakVasile.Trim.PadRight(12, " ").Substring(0, 12).ToString) & vbCrLf &
                     Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(brn.SerialVasile.Trim.ToString.Trim) & vbCrLf &
                     Barnameh_form.ConvertPersianNumbersToLatin_FooladNew(Hooshmandi.Trim.PadRight(20, " ").Substring(0, 20).ToString) & vbCrLf &
@@ -206,6 +206,8 @@ Partial Public Class PrintChap
             stireport.Show(True)
         Catch ee As Exception
             Dim a = PersianMessageBox_Mhclass.Show(ee.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.Ok, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Finally
+            ctx.Dispose()
         End Try
     End Sub
 
