@@ -16,7 +16,7 @@ Partial Public Class PrintChap
         Try
 
             Dim Barnameh_Girande As Barnameh_Girande
-            Dim asd As New QuateZaEntities
+            Using asd As New QuateZaEntities
             Dim report = New StiReport()
             report.Load((System.AppDomain.CurrentDomain.BaseDirectory & "Report/Barnameh/driversoorathesab1.mrt"))
 
@@ -39,7 +39,7 @@ Partial Public Class PrintChap
 
             Dim bk = asd.Barnameh_Kala.Where(Function(x) x.ParentID = id).FirstOrDefault()
 
-            Barnameh_Girande = asd.Barnameh_Girande.Where(Function(x) x.ParentID = bk.ID).OrderByDescending(Function(x) x.ID).FirstOrDefault()
+            If bk IsNot Nothing Then Barnameh_Girande = asd.Barnameh_Girande.Where(Function(x) x.ParentID = bk.ID).OrderByDescending(Function(x) x.ID).FirstOrDefault()
 
             report("CompanyName") = companyinfo.Name
             report("TarikhSodoor") = Barnameh.TarikhSodoor
@@ -90,8 +90,10 @@ Partial Public Class PrintChap
             report("ShomarehBarnameh") = Barnameh.ShomareBarnameh & " - " & Barnameh.SerialBarnameh
             report("NameForoshande") = Barnameh.NameSend & " " & Barnameh.FamilySend
             report("KartKhoshkbarForoshande") = Barnameh.CitySend
-            report("NameGahanDarGahanKol") = Barnameh_Girande.Name & " " & Barnameh_Girande.Family
-            report("TelGahanDarGahanKol") = Barnameh_Girande.City & " " & Barnameh_Girande.CityFari
+            If Barnameh_Girande IsNot Nothing Then
+                report("NameGahanDarGahanKol") = Barnameh_Girande.Name & " " & Barnameh_Girande.Family
+                report("TelGahanDarGahanKol") = Barnameh_Girande.City & " " & Barnameh_Girande.CityFari
+            End If
 
 
             report("AvarezKol") = Barnameh.KerayePaye
@@ -140,7 +142,7 @@ Partial Public Class PrintChap
                 RemainingFromCompany = GeneralTax - Barnameh.PishKeraye
                 report("RemainingFromCompany") = CDec(RemainingFromCompany)
             End If
-            report("KalaAsli") = bk.KalaAsli
+            If bk IsNot Nothing Then report("KalaAsli") = bk.KalaAsli
             report("TrackingCodeBarnameh") = Barnameh.CodeRahgiriBarnameh
 
             report("AvarezKolKeraye") = Barnameh.KerayePaye
@@ -183,6 +185,7 @@ Partial Public Class PrintChap
             Stimulsoft.Report.StiOptions.Viewer.Windows.ShowSendEMailDocumentFileButton = False
             Stimulsoft.Report.StiOptions.Localization.Load((System.AppDomain.CurrentDomain.BaseDirectory & "Class/Farsi.xml"))
             report.Show(True)
+            End Using
         Catch ex As Exception
             Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show(ex.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
