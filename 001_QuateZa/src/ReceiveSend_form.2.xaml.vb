@@ -69,7 +69,7 @@ Partial Public Class ReceiveSend_form
 
 #Region "btn"
     Private Async Sub btn_Click(sender As Object, e As RoutedEventArgs)
-        If btn.Content = "ثبت" Then
+        If btn.Content = "جستجو" Then
             Dim db = New QuateZaEntities
             Select Case btn.Content
                 Case "جستجو"
@@ -287,8 +287,8 @@ Partial Public Class ReceiveSend_form
         Dim ColaK3mozrabe As Double = ((dt) + (R)) * ColaK3
         Dim rss = dlg.ShowDialog(dt & "-" & R, "ورود رمز معتبر ", "شرکت نمونه", "", "تعداد رکورد های وابسته : ", result1)
         If result1 <> "" Then
-            Dim eee As Integer = Convert.ToInt32(result1)
-            If ColaK3mozrabe = eee Then
+            Dim eee As Integer
+            If Integer.TryParse(result1, eee) AndAlso ColaK3mozrabe = eee Then
                 Try
 
 
