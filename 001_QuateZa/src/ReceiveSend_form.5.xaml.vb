@@ -11,16 +11,21 @@ Partial Public Class ReceiveSend_form
         Call CodePosti(newquery.CodePosti.ToString, newquery.CodeCity, newquery.City)
         ' Set after the postal code check, so the indicator covers only the lookup and save.
         busyIndicator.IsBusy = True
-        Dim result = Await Sazman.EstelamReceiveSend(newquery.CodeMS, newquery.CodePosti)
-        ' A failed lookup keeps the stored address and shows why.
-        If EstelamNashod(result.Item4) Then Exit Sub
-        ' Only CR+LF pairs become spaces, keeping the stored address on one line; a lone CR or LF
-        ' stays.
-        Dim address As String = result.Item3.Replace(Global.Microsoft.VisualBasic.ChrW(13) + Global.Microsoft.VisualBasic.ChrW(10), " ").ToString
-        Dim _currentReceiver = db.ReceiverSend.FirstOrDefault(Function(p) p.ID = newquery.ID)
-        _currentReceiver.AdressSazmani = address
-        Dim changes = db.SaveChanges()
-        busyIndicator.IsBusy = False
+        Try
+            Dim result = Await Sazman.EstelamReceiveSend(newquery.CodeMS, newquery.CodePosti)
+            ' A failed lookup keeps the stored address and shows why.
+            If EstelamNashod(result.Item4) Then Exit Sub
+            ' Only CR+LF pairs become spaces, keeping the stored address on one line; a lone CR or LF
+            ' stays.
+            Dim address As String = result.Item3.Replace(Global.Microsoft.VisualBasic.ChrW(13) + Global.Microsoft.VisualBasic.ChrW(10), " ").ToString
+            Dim _currentReceiver = db.ReceiverSend.FirstOrDefault(Function(p) p.ID = newquery.ID)
+            _currentReceiver.AdressSazmani = address
+            Dim changes = db.SaveChanges()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        Finally
+            busyIndicator.IsBusy = False
+        End Try
     End Sub
 
     ''' <summary>
