@@ -34,11 +34,16 @@ Partial Public Class Sazman
             trnSvc.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True) 'باز کردن یوزرنیم و پسورد من
             trnSvc.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
-            trnSvc.Open() 'باز کردن ارتباط با سرویس 
-            res = New InquiryResultCnt
-            res = Await trnSvc.Inquiry_RealPersonAsync(NatCode) 'فراخوانی متد 
+            Try
+                trnSvc.Open() 'باز کردن ارتباط با سرویس 
+                res = New InquiryResultCnt
+                res = Await trnSvc.Inquiry_RealPersonAsync(NatCode) 'فراخوانی متد 
 
-            trnSvc.Close() 'بستن ارتباط با سرویس
+                trnSvc.Close() 'بستن ارتباط با سرویس
+            Catch
+                trnSvc.Abort()
+                Throw
+            End Try
 
             ' A successful call with IsSuccessful False still returns normally, so the flag is
             ' False while the error text stays empty.
@@ -120,10 +125,15 @@ Partial Public Class Sazman
             trnSvc.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True) 'باز کردن یوزرنیم و پسورد من
             trnSvc.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
-            trnSvc.Open() 'باز کردن ارتباط با سرویس 
-            res = Await trnSvc.Inquiry_LegalPersonAsync(NationalID) 'فراخوانی متد 
+            Try
+                trnSvc.Open() 'باز کردن ارتباط با سرویس 
+                res = Await trnSvc.Inquiry_LegalPersonAsync(NationalID) 'فراخوانی متد 
 
-            trnSvc.Close() 'بستن ارتباط با سرویس
+                trnSvc.Close() 'بستن ارتباط با سرویس
+            Catch
+                trnSvc.Abort()
+                Throw
+            End Try
 
             If res.IsSuccessful Then
                 Shode = True
