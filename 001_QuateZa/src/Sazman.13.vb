@@ -27,8 +27,9 @@ Partial Public Class Sazman
         Dim res = ""
         Dim resErrors = ""
         Dim QuerySync As Boolean = False
+        Dim client As TRNServiceClient = Nothing
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             ' Both credentials must be assigned before Open is called.
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
@@ -60,6 +61,8 @@ Partial Public Class Sazman
 
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
 
         Return New Tuple(Of String, String)(res, resErrors)
@@ -72,8 +75,9 @@ Partial Public Class Sazman
         Dim resErrors = ""
 
         Dim Result As Boolean = False
+        Dim client As TRNServiceClient = Nothing
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -102,6 +106,8 @@ Partial Public Class Sazman
 
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
 
         ' Every failure leaves ResultStr empty, and an empty result maps to False. False on its
