@@ -10,7 +10,7 @@ Partial Public Class Sazman
     ''' <param name="bedehkarId">وامخواه ملی</param>
     ''' <returns>محتوا پیغام و در صورت بروز خطا متن خطا را برمی گرداند</returns>
     Public Shared Async Function otpSMS(mobilNo As String, bedehkarId As Integer) As Task(Of Tuple(Of String, String))
-        Dim recivedOtp As Object
+        Dim recivedOtp As Object = ""
         Dim innerExMessage As String = ""
         Try
             Dim ts As New SazmanService.TRNServiceClient(binding, adress)
@@ -76,9 +76,9 @@ Partial Public Class Sazman
             ts.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             ts.Open()
             Try
-                ' Result blocks until the service answers. On any failure KeyPriceCode stays
+                ' The call is awaited until the service answers. On any failure KeyPriceCode stays
                 ' empty.
-                KeyPriceCode = ts.Inquiry_OrfOstanPriceAsync(TakingServiceCode, TakingServiceRelNo, BedehkarId, Year, Quantity, Nothing, visitCaseDataGridCorrect).Result.Price.ToString
+                KeyPriceCode = (Await ts.Inquiry_OrfOstanPriceAsync(TakingServiceCode, TakingServiceRelNo, BedehkarId, Year, Quantity, Nothing, visitCaseDataGridCorrect)).Price.ToString
             Catch ex As Exception
                 ' Unlike otpSMS, a call failure here goes into the second tuple item.
                 innerExMessage = "پیغام خطا : " & ex.Message.ToString

@@ -56,6 +56,15 @@ Public Class ServicesTests
         Assert.Contains("postal code not found", result.Item4)
     End Function
 
+    ' A settings row without the service's address: CaptchaCs shows Item2 as the error.
+    <Fact>
+    Public Async Function OneTimeCodeWithoutServiceAddressGivesTheErrorText() As Task
+        Sazman.co.SazmanBarnameOnlineWebserviceAddress = ""
+        Dim result = Await Sazman.otpSMS("09120000000", 2)
+        Assert.Equal("", result.Item1)
+        Assert.NotEqual("", result.Item2)
+    End Function
+
     ' The goods owner's service names some fields otherwise than the program's tables.
     <Fact>
     Public Sub BillSentToTheOwnersServiceCarriesTheRenamedFields()
