@@ -28,9 +28,10 @@ Partial Public Class Sazman
         Dim Result As InquiryInsuranceResultCnt
         Dim resErrors = ""
         Dim QPin = ""
+        Dim client As TRNServiceClient = Nothing
 
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -64,6 +65,10 @@ Partial Public Class Sazman
 
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then
+                client.Abort()
+            End If
         End Try
 
         Return New Tuple(Of String, String, String)(ResultStr, QPin, resErrors)
