@@ -5,7 +5,7 @@ Partial Public Class Sazman
     Public Shared Async Function GetBillOfLadingByPlaque(plaqueNumber As String, plaqueSerial As String) As Task(Of Tuple(Of String, String))
         Dim errorString As String = ""
         Dim res As String = ""
-        Dim cli As SazmanService.TRNServiceClient
+        Dim cli As SazmanService.TRNServiceClient = Nothing
         ' Left untyped, so every member below is read late-bound. A Nothing object along the
         ' path throws at that read and is caught by the field's own Try.
         Dim data
@@ -500,6 +500,18 @@ Partial Public Class Sazman
             errorString += ex.Message & vbCrLf
         Catch ex As Exception
             errorString += ex.Message & vbCrLf
+        Finally
+            If cli IsNot Nothing Then
+                If cli.State = CommunicationState.Faulted Then
+                    cli.Abort()
+                Else
+                    Try
+                        cli.Close()
+                    Catch
+                        cli.Abort()
+                    End Try
+                End If
+            End If
         End Try
 
         ' The same return serves success and every caught failure, so callers must check the
