@@ -21,9 +21,10 @@ Partial Public Class Sazman
         Dt.Columns.Add(dc3)
         Dt.Columns.Add(dc4)
         Dt.Columns.Add(dc5)
+        Dim BarnameonlineClient As SazmanService.TRNServiceClient = Nothing
         Try
             Nt.H("b2/otherPages/Travel.GetBill")
-            Dim BarnameonlineClient As New SazmanService.TRNServiceClient(binding, adress)
+            BarnameonlineClient = New SazmanService.TRNServiceClient(binding, adress)
 
             BarnameonlineClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             BarnameonlineClient.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
@@ -84,6 +85,14 @@ Partial Public Class Sazman
             ErrorList = ErrorList + FaultContractInfo.Message & vbCrLf
         Catch ex As Exception
             ErrorList = ErrorList + ex.Message & vbCrLf
+        Finally
+            If BarnameonlineClient IsNot Nothing Then
+                Try
+                    BarnameonlineClient.Close()
+                Catch
+                    BarnameonlineClient.Abort()
+                End Try
+            End If
         End Try
         ' The table is always returned, with the rows added before any error. An empty ErrorList
         ' means nothing failed.
