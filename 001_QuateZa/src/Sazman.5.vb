@@ -24,9 +24,10 @@ Partial Public Class Sazman
         tblBarname.Columns.Add(colCancelReason)
 
 
+        Dim client As TRNServiceClient = Nothing
         Try
             LogHelper.WriteLog("GetBillOfLadingByFreighterCardNumberInToday")
-            Dim client As New TRNServiceClient(Sazman.binding, Sazman.adress)
+            client = New TRNServiceClient(Sazman.binding, Sazman.adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(Sazman.co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(Sazman.co.BarnameOnlinePass, True)
             ' The credentials must be set before Open, because WCF makes ClientCredentials
@@ -84,6 +85,14 @@ Partial Public Class Sazman
             strError = strError & ex4.Message & vbCrLf
         Catch ex As Exception
             strError = strError & ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing Then
+                Try
+                    client.Close()
+                Catch
+                    client.Abort()
+                End Try
+            End If
         End Try
         ' The table is always returned, possibly empty. An empty error string means the call
         ' succeeded.
