@@ -20,9 +20,10 @@ Partial Public Class Sazman
         ' the report for Item1.
         Dim text = ""
         Dim text_ As String = ""
+        Dim client As QuateZa.SazmanService.TRNServiceClient = Nothing
         Try
 
-            Dim client As New QuateZa.SazmanService.TRNServiceClient(binding, adress)
+            client = New QuateZa.SazmanService.TRNServiceClient(binding, adress)
             ' WCF makes ClientCredentials read-only once the channel is opened, so both
             ' credentials must be assigned before Open. Moving these lines below Open makes them
             ' throw.
@@ -32,16 +33,15 @@ Partial Public Class Sazman
             Dim NewBill As SazmanService.BillOfLadingFullInfo
             Try
 
-                ' Any exception from this call, service faults included, is handled by the catch
-                ' just below with one generic message. The typed fault handlers at the end only
-                ' see failures from creating or opening the client and from lines outside the
-                ' per-field Try blocks.
+                ' Service faults from this call go to the typed fault handlers at the end. Any
+                ' other exception is handled by the catch just below with one generic message.
                 NewBill = Await client.GetBillOfLadingByDriverNationalIDAsync(NationalCode)
 
-            Catch ex As Exception
+            Catch ex As Exception When Not TypeOf ex Is FaultException
                 ' Nothing has been appended to text_ yet, so this path returns an empty report
                 ' with the error text.
                 text += "خطا در دریافت اطلاعات بارنامه " + VBCrLf
+                client.Abort()
                 Return New Tuple(Of String, String)(text_, text)
             End Try
 
@@ -305,7 +305,7 @@ Partial Public Class Sazman
             Try
                 text_ += "نام  راننده اول : " & NewBill.FirstDriver.Name & " " + VBCrLf
             Catch ex As Exception
-                text_ += "نام  راننده اول : " & NewBill.FirstDriver.Name & " " + VBCrLf
+                text_ += "نام  راننده اول : ----------"
             End Try
             Try
                 text_ += "نام خانوادگی راننده اول : " & NewBill.FirstDriver.Family & " " + VBCrLf
@@ -583,7 +583,7 @@ Partial Public Class Sazman
 
                     Case "2"
                         text_ += "وضعیت خودرو : فعال " & " " + VBCrLf
-                    Case "2"
+                    Case "3"
                         text_ += "وضعیت خودرو : غیر فعال " & " " + VBCrLf
 
                     Case "4"
@@ -611,7 +611,7 @@ Partial Public Class Sazman
             End Try
 
             Try
-                text_ += tarikhSplit(NewBill.FreighterFullInfo.VINCode) & " " + VBCrLf
+                text_ += "شماره شناسایی خودرو : " & NewBill.FreighterFullInfo.VINCode & " " + VBCrLf
             Catch ex As Exception
                 text_ += "شماره شناسایی خودرو : ----------"
             End Try
@@ -636,6 +636,7 @@ Partial Public Class Sazman
 
         ' Reached after a successful report and after every handled failure, but not after the
         ' early return when the service call fails.
+        If client IsNot Nothing Then client.Abort()
         Abort()
 
         ' The report may be partial here. Any sections completed before an unguarded failure are

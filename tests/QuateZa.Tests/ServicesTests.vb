@@ -56,6 +56,15 @@ Public Class ServicesTests
         Assert.Contains("postal code not found", result.Item4)
     End Function
 
+    ' EstelamDriver10Day shows Item2 after its not-found text.
+    <Fact>
+    Public Async Function RefusedDriverReportGivesTheServiceText() As Task
+        service.FaultText = "no bill for this driver"
+        Dim result = Await Sazman.DriverInf10Day("0012345678")
+        Assert.Equal("", result.Item1)
+        Assert.Contains("no bill for this driver", result.Item2)
+    End Function
+
     ' A settings row without the service's address: CaptchaCs shows Item2 as the error.
     <Fact>
     Public Async Function OneTimeCodeWithoutServiceAddressGivesTheErrorText() As Task
