@@ -15,11 +15,12 @@ Partial Public Class Sazman
             Dim ResultMain As String = ""
             Dim traceCode As String = ""
 
+            Dim trnServiceClient As TRNServiceClient = Nothing
             Try
                 ' The log entry is written before the client is created, so it appears even when
                 ' the connection later fails.
                 Log("کشتک")
-                Dim trnServiceClient As New TRNServiceClient(binding, adress)
+                trnServiceClient = New TRNServiceClient(binding, adress)
                 ' Credentials must be set before Open. Once the channel factory is open, WCF makes
                 ' ClientCredentials read-only and changing them throws.
                 trnServiceClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -170,7 +171,7 @@ Partial Public Class Sazman
                         list.AddRange(bilResault.GoodInfoList)
                         For i = 0 To list.Count - 1
                             Try
-                                ResultMain = ResultMain & ("</div>")
+                                ResultMain = ResultMain & ("<div class='clearfix'></div>")
 
                                 ' The heading shows a 1-based position, so the first good is
                                 ' numbered 1 while the list index is 0.
@@ -181,7 +182,7 @@ Partial Public Class Sazman
                                 ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> کد نوع بسته بندی : </b><div class='col-md-2  col-xs-3  col-sm-3 '> " + WebUtility.HtmlEncode(list.Item(i).PackingTypeCode.ToString) + "</div>")
                                 ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> عنوان نوع بسته بندی : </b><div class='col-md-2  col-xs-3  col-sm-3 '> " + WebUtility.HtmlEncode(list.Item(i).PackingTitle.ToString) + "</div>")
                                 ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> ارزش کالا : </b><div class='col-md-2  col-xs-3  col-sm-3 '> " + WebUtility.HtmlEncode(Convert.ToString(list.Item(i).Value.ToString)) + "</div>")
-                                ResultMain = ResultMain & ("</div>")
+                                ResultMain = ResultMain & ("<div class='clearfix'></div>")
 
                             Catch
                                 ' The first failing field ends the loop. Goods after it are not
@@ -300,7 +301,7 @@ Partial Public Class Sazman
                     Try
                         ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> نام راننده</b><div class='col-md-2  col-xs-3 col-sm-3 '>" + WebUtility.HtmlEncode(bilResault.FirstDriver.Name) + "</div>")
                     Catch ex As Exception
-                        ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> نام راننده</b><div class='col-md-2  col-xs-3 col-sm-3 '>" + WebUtility.HtmlEncode(bilResault.FirstDriver.Name) + "</div>")
+                        ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> نام راننده</b><div class='col-md-2  col-xs-3  col-sm-3 '></div>")
 
                     End Try
                     Try
@@ -657,6 +658,18 @@ Partial Public Class Sazman
                 ' before any markup is built.
                 result = result + WebUtility.HtmlEncode(exep.Message) + "<br/>"
 
+            Finally
+                If trnServiceClient IsNot Nothing Then
+                    If trnServiceClient.State = CommunicationState.Faulted Then
+                        trnServiceClient.Abort()
+                    Else
+                        Try
+                            trnServiceClient.Close()
+                        Catch
+                            trnServiceClient.Abort()
+                        End Try
+                    End If
+                End If
             End Try
 
             ' The tuple order is fixed: Item1 is the HTML, Item2 the collected error messages,
