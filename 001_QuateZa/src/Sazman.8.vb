@@ -22,10 +22,11 @@ Partial Public Class Sazman
     Private Shared Async Function ModifyIrisLogAsync(attachmentID As Integer, BillOfLadingCode As String) As Task(Of Tuple(Of String, String))
         Dim MassageErr As String = ""
         Dim Result As String = ""
+        Dim TRNServiceObject As SazmanService.TRNServiceClient = Nothing
         Try
 
             MessageHelper.Messagebox(Texts.Get(4452))
-            Dim TRNServiceObject = New SazmanService.TRNServiceClient(binding, adress)
+            TRNServiceObject = New SazmanService.TRNServiceClient(binding, adress)
             ' Credentials must be set before Open. WCF makes ClientCredentials read-only once the
             ' channel factory has opened.
             TRNServiceObject.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -36,21 +37,23 @@ Partial Public Class Sazman
             ' missing member, or a Nothing in the path, fails only at run time. Most lines below
             ' are wrapped in their own Try for that reason.
             Dim result2 As Object
-            ' Any exception from the call, including the typed service faults, ends the lookup
-            ' here with only this message and an empty report. The fault handlers at the bottom
-            ' never see faults raised by this call.
+            ' Any exception from the call other than a service fault ends the lookup here with
+            ' only this message and an empty report. Service faults go to the fault handlers at
+            ' the bottom.
             Try
                 result2 = Await TRNServiceObject.GetBillOfLadingByPlaqueAsync(BillOfLadingCode, attachmentID)
-            Catch ex As Exception
+            Catch ex As Exception When Not TypeOf ex Is FaultException
                 MassageErr += Texts.Get(204605)
                 Return New Tuple(Of String, String)(Result, MassageErr)
             End Try
 
             Result += Texts.Get(199459)
-            ' This line has no Try of its own. A Nothing Driver throws to the outer Catch
-            ' Exception, leaving only the section header in the report and ex.Message in the error
-            ' text.
-            Result = Result & Texts.Get(199488) & result2.Driver.Number.ToString() & Texts.Get(5623)
+            ' A Nothing Driver appends this line's label with an empty value.
+            Try
+                Result = Result & Texts.Get(199488) & result2.Driver.Number.ToString() & Texts.Get(5623)
+            Catch ex As Exception
+                Result = Result & Texts.Get(199488) & Texts.Get(5623)
+            End Try
             ' Pattern used from here on: if a field is Nothing or missing, a fallback line is
             ' appended instead, so one bad field does not stop the rest of the report.
             ' Texts.Get(5623) ends every line.
@@ -256,12 +259,10 @@ Partial Public Class Sazman
                 Result += Texts.Get(199696)
             End Try
             Try
-                ' The Catch repeats the same expression. A second failure propagates to the outer
-                ' Catch Exception, which ends the report at this point and adds the message to the
-                ' error text.
+                ' On failure the Catch appends the label with an empty value.
                 Result = Result & Texts.Get(39225) & result2.Loading.Name & Texts.Get(5623)
             Catch ex As Exception
-                Result = Result & Texts.Get(39225) & result2.Loading.Name & Texts.Get(5623)
+                Result = Result & Texts.Get(39225) & Texts.Get(5623)
             End Try
             Try
                 Result = Result & Texts.Get(39189) & result2.Loading.Region & Texts.Get(5623)
@@ -368,11 +369,11 @@ Partial Public Class Sazman
             Try
                 Result = Result & Texts.Get(199677) & result2.Destination.City & Texts.Get(5623)
                 Try
-                    ' Unlike the loading section, a repeated failure here is caught by the
-                    ' destination section's Catch, not the outermost one.
+                    ' As in the loading section, a failure here appends the label with an empty
+                    ' value.
                     Result = Result & Texts.Get(39225) & result2.Destination.Name & Texts.Get(5623)
                 Catch ex As Exception
-                    Result = Result & Texts.Get(39225) & result2.Destination.Name & Texts.Get(5623)
+                    Result = Result & Texts.Get(39225) & Texts.Get(5623)
                 End Try
                 Try
                     Result = Result & Texts.Get(39189) & result2.Destination.Region & Texts.Get(5623)
@@ -564,6 +565,14 @@ Partial Public Class Sazman
 
         Catch ex As Exception
             MassageErr = MassageErr & ex.Message & Texts.Get(17628)
+        Finally
+            If TRNServiceObject IsNot Nothing Then
+                Try
+                    TRNServiceObject.Close()
+                Catch
+                    TRNServiceObject.Abort()
+                End Try
+            End If
         End Try
 
         ' Callers need to check both items, since a non-empty report does not mean the lookup
