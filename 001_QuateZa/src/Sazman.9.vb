@@ -19,13 +19,14 @@ Partial Public Class Sazman
         Dim error_validation As String = ""
         Dim error_detailed As String = ""
         Dim result As Boolean = False
+        Dim client As TRNServiceClient = Nothing
         Try
             'step=0.3
             Log("Check_Eslahiye_Real beging.")
 
             ' Credentials must be set before Open, because WCF locks client credentials once the
             ' channel is opened.
-            Dim client As New TRNServiceClient(Sazman.binding, Sazman.adress)
+            client = New TRNServiceClient(Sazman.binding, Sazman.adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
@@ -47,9 +48,9 @@ Partial Public Class Sazman
             End If
             ' The card-status label is added whether or not the lookup succeeded.
             error_detailed &= "وضعیت کارت : "
-            If _Return.Name <> "" Or Not IsNothing(_Return.Name) Then error_detailed &= "" & _Return.Name & " "
-            If _Return.LastName <> "" Or Not IsNothing(_Return.LastName) Then error_detailed &= "" & _Return.LastName & " "
-            If _Return.FullAddress <> "" Or Not IsNothing(_Return.FullAddress) Then error_detailed &= _Return.FullAddress & " "
+            If _Return.Name <> "" AndAlso Not IsNothing(_Return.Name) Then error_detailed &= "" & _Return.Name & " "
+            If _Return.LastName <> "" AndAlso Not IsNothing(_Return.LastName) Then error_detailed &= "" & _Return.LastName & " "
+            If _Return.FullAddress <> "" AndAlso Not IsNothing(_Return.FullAddress) Then error_detailed &= _Return.FullAddress & " "
             If _Return.WarningDesc <> "" Then error_detailed &= _Return.WarningDesc & " "
             If _Return.ErrorDesc <> "" Then error_detailed &= _Return.ErrorDesc & " "
         Catch exValidation As FaultException(Of ValidationFault)
@@ -72,6 +73,8 @@ Partial Public Class Sazman
 
         Catch ex As Exception
             error_validation &= ex.Message & " "
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
 
         Return New Tuple(Of String, String, Boolean)(error_detailed, error_validation, result)
