@@ -61,6 +61,7 @@ Partial Public Class Sazman
         End If
         '--------------------------------------------
 #Region "Service Call"
+        Dim v As TRNServiceClient = Nothing
 Innercall:
         ' The typed FaultException catches must stay ahead of the general Exception catch.
         ' Otherwise the general catch would take every fault and the validation details would be
@@ -71,7 +72,7 @@ Innercall:
             Log("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
             Dim strAdress = adress
             Dim b = binding
-            Dim v As New TRNServiceClient(b, strAdress)
+            v = New TRNServiceClient(b, strAdress)
             ' Credentials are decrypted from the stored settings on every call, before the channel
             ' is opened.
             v.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -114,6 +115,8 @@ Innercall:
         Catch exx2 As Exception
             str += exx2.Message.ToString()
 
+        Finally
+            If v IsNot Nothing AndAlso v.State <> CommunicationState.Closed Then v.Abort()
         End Try
 #End Region
         ' If the call failed, r is still empty. Callers must check the message text to tell
@@ -149,9 +152,10 @@ Innercall:
             Return New Tuple(Of InquiryResponse, String)(r, str)
         End If
         '--------------------------------------------
+        Dim v As TRNServiceClient = Nothing
         Try
             Log("" & "-> مراجعه به وب سرویس استعلام آدرس دهی بارنامه توسط سازمان ")
-            Dim v As New TRNServiceClient(binding, adress)
+            v = New TRNServiceClient(binding, adress)
             v.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             v.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             v.Open()
@@ -188,6 +192,8 @@ Innercall:
         Catch exx2 As Exception
             str += exx2.Message.ToString()
 
+        Finally
+            If v IsNot Nothing AndAlso v.State <> CommunicationState.Closed Then v.Abort()
         End Try
         ' On any caught fault, r is the default InquiryResponse created above.
         Return New Tuple(Of InquiryResponse, String)(r, str)
