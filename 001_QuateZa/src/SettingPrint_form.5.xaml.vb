@@ -36,10 +36,11 @@ Partial Public Class SettingPrint_form
         If msg = MessageBoxResult.Yes Then
             ' The Id deleted here must match the Id given to the new row below. Otherwise the old
             ' row survives, or the insert collides with an existing key.
+            Dim tx As DbContextTransaction = Db.Database.BeginTransaction()
             If Kala.IsChecked Then
                 ' Once this runs, errors are skipped for the rest of the procedure and not just
-                ' for the next line. That covers the Add, the second SaveChanges, the success
-                ' message and Close.
+                ' for the next line. That covers the Add and the second SaveChanges, whose error
+                ' is checked below.
                 On Error Resume Next
                 ' When no row with this Id exists, FirstOrDefault yields Nothing and Entity
                 ' Framework's Remove throws. The error is skipped, so a first-time reset goes
@@ -134,7 +135,7 @@ Partial Public Class SettingPrint_form
                         .G10 = 181,
                         .G11 = True,
                         .G12 = 110,
-                        .G13 = 148,
+                        .G13 = 48,
                         .G14 = 110,
                         .G15 = 186,
                         .G16 = True,
@@ -460,9 +461,19 @@ Partial Public Class SettingPrint_form
             ' A new entity with the same Id as the removed one. It works only because the removal
             ' was already saved.
             Db.SettingPrint.Add(UpadateDefoultSetting)
-            ' A failure in this insert is skipped by the error handling above. The success message
-            ' and Close below still run whether or not the row was written.
+            ' If this insert fails, the delete is rolled back with it, the error is shown and the
+            ' window stays open.
+            Err.Clear()
             Db.SaveChanges()
+            If Err.Number = 0 Then tx.Commit()
+            If Err.Number <> 0 Then
+                tx.Rollback()
+                Db.Entry(UpadateDefoultSetting).State = EntityState.Detached
+                tx.Dispose()
+                MhclassLib.PersianMessageBox_Mhclass.Show("خطا در ذخیره سازی رخ داده است !!!", "", MsgMhButton.OK, MsgMhIcon.Error)
+                Exit Sub
+            End If
+            tx.Dispose()
             MhclassLib.PersianMessageBox_Mhclass.Show("پیکربندی با موفقیت انجام شد", "", MsgMhButton.OK, MsgMhIcon.Success)
             ' The window closes only after a confirmed reset. On No it stays open so the user can
             ' change the checkbox and try again.
