@@ -99,7 +99,11 @@ Public Class TarefeKeraye_form
                 DataGrid.ItemsSource = con.TarefeKeraye.ToList.OrderByDescending(Function(x) x.Id).ToList
             End If
         Catch ex As Exception
-            Dim t = PersianMessageBox_Mhclass.Show("لطفا سطری را از جدول انتخاب نمایید", "", PersianMessageBox_Mhclass.MsgMhButton.OK_Only, PersianMessageBox_Mhclass.MsgMhIcon.Error_Icon)
+            If Me.DataGrid.SelectedItem Is Nothing Then
+                Dim t = PersianMessageBox_Mhclass.Show("لطفا سطری را از جدول انتخاب نمایید", "", PersianMessageBox_Mhclass.MsgMhButton.OK_Only, PersianMessageBox_Mhclass.MsgMhIcon.Error_Icon)
+            Else
+                Dim t = PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK_Only, PersianMessageBox_Mhclass.MsgMhIcon.Error_Icon)
+            End If
         End Try
     End Sub
     Private Sub btnbstan_Click(sender As Object, e As RoutedEventArgs) Handles btnbstan.Click
