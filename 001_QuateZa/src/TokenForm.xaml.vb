@@ -121,8 +121,8 @@ Public Class TokenForm
                 Dim Mycompany = Db1.CompanyInf.FirstOrDefault
                 'اول ميبينيم اين شناسه اصلا براي اين كدملي توي بانك ثبت شده ياخير
                 Try
-                    ' Any existing row with this national code in CodeMeliToken stops the insert.
-                    Dim finmyid = "select ID from [Token] where CodeMeliToken= @CodeMeliToken"
+                    ' Any existing row with this national code in CodeMeliToken2 stops the insert.
+                    Dim finmyid = "select ID from [Token] where CodeMeliToken2= @CodeMeliToken"
                     Dim command As SqlClient.SqlCommand = New SqlClient.SqlCommand(finmyid, MainWindow.conObj)
                     command.Parameters.AddWithValue("@CodeMeliToken", Trim(txtcodemelliToken2.Text))
                     MainWindow.conObj.Open()
@@ -154,7 +154,7 @@ Public Class TokenForm
                         Dim result = PersianMessageBox_Mhclass.Show("تعرفه مورد نظر ويرايش شد" & vbCrLf & "اما به مشكل برخوردي مجدد تلاش نماييد", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     End Try
                 Catch ex As Exception
-
+                    Dim result = PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                 End Try
                 MainWindow.conObj.Close()
             End If
