@@ -14,9 +14,9 @@ Partial Public Class elambar
 
     Public Function getOneAllocationForCompany(username As String, token As String, User As String, Password As String, AllocationID As String) As Task(Of return_naver)
         Return Task(Of return_naver).Run(Async Function()
-                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
                                              Try
-                                                 Dim hcl As New HttpClient()
+                                                 Using hcl As New HttpClient()
                                                  Dim dataSigin = New Dictionary(Of String, String)() From {
             {"username", username},
             {"token", token},
@@ -27,7 +27,7 @@ Partial Public Class elambar
                                                  Dim requestMessage As New HttpRequestMessage(HttpMethod.[Post], "http://api.freight.example/getOneAllocationForCompany") With {
                 .Content = New FormUrlEncodedContent(dataSigin)
             }
-                                                 Dim response = hcl.SendAsync(requestMessage).Result
+                                                 Using response = hcl.SendAsync(requestMessage).Result
                                                  Dim ResultString = Await response.Content.ReadAsStringAsync
                                                  Dim obj = JsonConvert.DeserializeObject(ResultString)
                                                  Dim ret = New return_naver()
@@ -42,12 +42,15 @@ Partial Public Class elambar
                                                                  ret.Response = obj("Response")
                                                              End If
                                                          Catch ex As Exception
+                                                             Return Nothing
                                                          End Try
                                                          Return ret
                                                      Catch ex As Exception
                                                          Return Nothing
                                                      End Try
                                                  End If
+                                                 End Using
+                                                 End Using
                                              Catch ex As Exception
                                                  Return Nothing
                                              End Try
@@ -58,7 +61,7 @@ Partial Public Class elambar
     'setBarnamehInfoForAllocation
     Public Function setBarnamehInfoForAllocation(AllocationID As Integer, BarnamehNumber As Integer, BarnamehSeries As Integer, BarnamehDate As String, BarnamehTime As String) As Task(Of return_naver)
         Return Task(Of return_naver).Run(Async Function()
-                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
                                              Try
                                                  Dim obj
                                                  Dim dataSigin As List(Of KeyValuePair(Of String, String))
@@ -72,12 +75,12 @@ Partial Public Class elambar
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("BarnamehSeries", BarnamehSeries.ToString))
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("BarnamehDate", BarnamehDate))
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("BarnamehTime", BarnamehTime))
-                                                 Dim hcl As New HttpClient()
+                                                 Using hcl As New HttpClient()
                                                  Dim requestMessage As New HttpRequestMessage(HttpMethod.[Post], "http://api.freight.example/setBarnamehInfoForAllocation")
                                                  requestMessage.Headers.Add("ContentType", "application/x-www-form-urlencoded") 'application/x-www-form-urlencoded - multipart/form-data
                                                  Dim content = New FormUrlEncodedContent(dataSigin)
                                                  requestMessage.Content = content
-                                                 Dim response = Await hcl.SendAsync(requestMessage)
+                                                 Using response = Await hcl.SendAsync(requestMessage)
                                                  response.EnsureSuccessStatusCode()
                                                  Dim ResultString = Await response.Content.ReadAsStringAsync
                                                  obj = JsonConvert.DeserializeObject(ResultString)
@@ -87,6 +90,8 @@ Partial Public Class elambar
                                                      ret.Response = obj("Response")
                                                      Return ret
                                                  End If
+                                                 End Using
+                                                 End Using
                                              Catch ex As Exception
                                                  Return Nothing
                                              End Try
@@ -97,7 +102,7 @@ Partial Public Class elambar
     'checkDispatchExemptionsForCompany
     Public Function checkDispatchExemptionsForCompany(Service As Integer, Wagon As String, Country As String) As Task(Of return_naver)
         Return Task(Of return_naver).Run(Async Function()
-                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+                                             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
                                              Try
                                                  Dim dataSigin As List(Of KeyValuePair(Of String, String))
                                                  dataSigin = New List(Of KeyValuePair(Of String, String))()
@@ -108,12 +113,12 @@ Partial Public Class elambar
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("Service", Service.ToString))
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("Wagon", Wagon))
                                                  dataSigin.Add(New KeyValuePair(Of String, String)("Country", Country))
-                                                 Dim hcl As New HttpClient()
+                                                 Using hcl As New HttpClient()
                                                  Dim requestMessage As New HttpRequestMessage(HttpMethod.[Post], "http://api.freight.example/checkDispatchExemptionsForCompany")
                                                  requestMessage.Headers.Add("ContentType", "application/x-www-form-urlencoded") 'application/x-www-form-urlencoded - multipart/form-data
                                                  Dim content = New FormUrlEncodedContent(dataSigin)
                                                  requestMessage.Content = content
-                                                 Dim response = Await hcl.SendAsync(requestMessage)
+                                                 Using response = Await hcl.SendAsync(requestMessage)
                                                  response.EnsureSuccessStatusCode()
                                                  Dim ResultString = Await response.Content.ReadAsStringAsync
                                                  Dim obj = JsonConvert.DeserializeObject(ResultString)
@@ -124,6 +129,8 @@ Partial Public Class elambar
 
                                                  End If
                                                  Return ret
+                                                 End Using
+                                                 End Using
                                              Catch ex As Exception
                                                  Return Nothing
                                              End Try
