@@ -38,12 +38,11 @@ Partial Public Class elambar
             parameters.Add(New KeyValuePair(Of String, String)("", "".ToString()))
             parameters.Add(New KeyValuePair(Of String, String)("", company.VehicleSmartNumber.ToString()))
             parameters.Add(New KeyValuePair(Of String, String)("", company.GoodsTypeId.ToString()))
-            Dim client As New HttpClient()
-            Dim request As New HttpRequestMessage(HttpMethod.Post, "")
+            Using client As New HttpClient(), request As New HttpRequestMessage(HttpMethod.Post, "")
             request.Headers.Add("", "")
             Dim content As New FormUrlEncodedContent(parameters)
             request.Content = content
-            Dim response As HttpResponseMessage = Await client.SendAsync(request)
+            Using response As HttpResponseMessage = Await client.SendAsync(request)
             ' A non-success status throws here and is caught below, so the caller never sees that
             ' status code.
             response.EnsureSuccessStatusCode()
@@ -58,6 +57,8 @@ Partial Public Class elambar
                 result.Response = CStr(json(""))
                 Return result
             End If
+            End Using
+            End Using
         Catch ex As Exception
             Dim errorMessage As String = ex.Message.ToString()
             Return Nothing
