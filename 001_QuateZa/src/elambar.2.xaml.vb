@@ -22,6 +22,7 @@ Partial Public Class elambar
         ' FirstOrDefault returns Nothing when CompanyInf has no row, and the split below then
         ' throws, so a company row with this setting must exist.
         Dim comp = db.CompanyInf.Select(Function(c) c).FirstOrDefault()
+        db.Dispose()
         ' RemoveEmptyEntries drops empty pieces, so doubled or trailing separators do not shift
         ' the positions. The setting must yield at least four pieces, in this order: link, service
         ' base address, user name, password. Fewer pieces throw IndexOutOfRangeException.
@@ -58,15 +59,22 @@ Partial Public Class elambar
             ' body is only reachable through ex.Response.
             resp = request.GetResponse()
         Catch ex As WebException
-            Dim stream2 = New StreamReader(ex.Response.GetResponseStream()).ReadToEnd().ToString()
+            If ex.Response Is Nothing Then Throw
+            Dim stream2 As String
+            Using errResp = ex.Response, errReader = New StreamReader(errResp.GetResponseStream())
+                stream2 = errReader.ReadToEnd().ToString()
+            End Using
             If stream2.Contains(StringTable.GetText(8224)) Or stream2.Contains(StringTable.GetText(8335)) Then
             Else
             End If
+            Throw New WebException(stream2, ex)
         End Try
 
         dataStream = resp.GetResponseStream()
         Dim reader = New StreamReader(dataStream)
         Dim resptext = reader.ReadToEnd()
+        reader.Close()
+        resp.Close()
         Dim settings As JsonSerializerSettings
         settings = New JsonSerializerSettings
         ' Nulls in the JSON leave the target properties at their defaults instead of overwriting
@@ -391,7 +399,7 @@ Partial Public Class elambar
                 nr(StringTable.GetText(13661)) = item.Dol.SenderInfo.Id
                 nr(StringTable.GetText(13696)) = item.Dol.SenderInfo.Title
                 nr(StringTable.GetText(13737)) = item.Dol.SenderInfo.Name
-                nr(StringTable.GetText(13776)) = item.Dol.ReceiverInfo.FullName
+                nr(StringTable.GetText(13776)) = item.Dol.SenderInfo.FullName
                 nr(StringTable.GetText(13823)) = item.Dol.SenderInfo.NationID
                 nr(StringTable.GetText(13870)) = item.Dol.SenderInfo.EconomicCode
             Catch ex As Exception
@@ -482,10 +490,9 @@ Partial Public Class elambar
                     nr(StringTable.GetText(8437)) = StringTable.GetText(16198)
                     nr(StringTable.GetText(16152)) = 5
                 End If
-                ' Or evaluates both sides, so item.Bol is always read here. When Bol is null, the
-                ' exception skips this check and every assignment after it in this block, leaving
-                ' the status, cancel, date and description columns DBNull.
-                If item.Status = NobatStatus.Canceled Or item.Bol.IsCanceled Then
+                ' item.Bol is read only when it is present, so a permit without a Bol still gets
+                ' its status, cancel, date and description columns.
+                If item.Status = NobatStatus.Canceled OrElse (item.Bol IsNot Nothing AndAlso item.Bol.IsCanceled) Then
                     nr(StringTable.GetText(8437)) = StringTable.GetText(16221)
                     nr(StringTable.GetText(16152)) = 7
                 End If
