@@ -6,12 +6,12 @@ Partial Public Class elambar
     Inherits System.Windows.Window
 
     Public Shared Async Function SendSignedRequestAsync(BaseUrl As String, UserName As String, Key As String, Value1 As String, Value2 As String, Secret As String) As Task(Of String)
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls Or SecurityProtocolType.Ssl3
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
 
         Log("")
 
         Try
-            Dim myuri As Uri = New Uri(BaseUrl.ToLower())
+            Dim myuri As Uri = New Uri(BaseUrl)
             Dim myWebRequest As WebRequest = WebRequest.Create(myuri)
             myWebRequest.Method = ""
             myWebRequest.ContentType = ""
@@ -21,32 +21,39 @@ Partial Public Class elambar
 
             Dim postBuffer As Byte() = Encoding.UTF8.GetBytes(postData)
             myWebRequest.ContentLength = postBuffer.Length
-            Dim reqst As Stream = myWebRequest.GetRequestStream()
-            reqst.Write(postBuffer, 0, postBuffer.Length)
+            Dim reqst As Stream = Await myWebRequest.GetRequestStreamAsync()
+            Await reqst.WriteAsync(postBuffer, 0, postBuffer.Length)
             reqst.Close()
 
             Dim myWebResponse As WebResponse
             Try
-                myWebResponse = myWebRequest.GetResponse()
+                myWebResponse = Await myWebRequest.GetResponseAsync()
             Catch ex1 As WebException
-                Dim resp As String = New StreamReader(ex1.Response.GetResponseStream()).ReadToEnd().ToString()
-                Return "" & resp
+                Using errResponse As WebResponse = ex1.Response
+                    Using errReader As StreamReader = New StreamReader(errResponse.GetResponseStream())
+                        Dim resp As String = errReader.ReadToEnd().ToString()
+                        Return "" & resp
+                    End Using
+                End Using
             End Try
 
-            reqst = myWebResponse.GetResponseStream()
-            Dim reader As StreamReader = New StreamReader(reqst)
-            Dim responseFromServer As String = reader.ReadToEnd()
-            Return responseFromServer
+            Using myWebResponse
+                reqst = myWebResponse.GetResponseStream()
+                Using reader As StreamReader = New StreamReader(reqst)
+                    Dim responseFromServer As String = Await reader.ReadToEndAsync()
+                    Return responseFromServer
+                End Using
+            End Using
         Catch ex As Exception
             Return ""
         End Try
     End Function
 
     Public Shared Async Function SendSignedRequestExtraAsync(BaseUrl As String, UserName As String, Key As String, Value1 As String, Value2 As String, Secret As String, Value3 As String) As Task(Of String)
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls Or SecurityProtocolType.Ssl3
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11
 
         Try
-            Dim myuri As Uri = New Uri(BaseUrl.ToLower())
+            Dim myuri As Uri = New Uri(BaseUrl)
             Dim myWebRequest As WebRequest = WebRequest.Create(myuri)
             myWebRequest.Method = ""
             myWebRequest.ContentType = ""
@@ -55,22 +62,29 @@ Partial Public Class elambar
             Dim postBuffer As Byte() = Encoding.UTF8.GetBytes("" & UserName.ToString() & "" & Hash_a_String(hashSource) & "" & Value1.ToString() & "" & Value2.ToString() & "" & Value3.ToString() & "")
 
             myWebRequest.ContentLength = postBuffer.Length
-            Dim reqst As Stream = myWebRequest.GetRequestStream()
-            reqst.Write(postBuffer, 0, postBuffer.Length)
+            Dim reqst As Stream = Await myWebRequest.GetRequestStreamAsync()
+            Await reqst.WriteAsync(postBuffer, 0, postBuffer.Length)
             reqst.Close()
 
             Dim myWebResponse As WebResponse
             Try
-                myWebResponse = myWebRequest.GetResponse()
+                myWebResponse = Await myWebRequest.GetResponseAsync()
             Catch ex1 As WebException
-                Dim resp As String = New StreamReader(ex1.Response.GetResponseStream()).ReadToEnd().ToString()
-                Return "" & resp
+                Using errResponse As WebResponse = ex1.Response
+                    Using errReader As StreamReader = New StreamReader(errResponse.GetResponseStream())
+                        Dim resp As String = errReader.ReadToEnd().ToString()
+                        Return "" & resp
+                    End Using
+                End Using
             End Try
 
-            reqst = myWebResponse.GetResponseStream()
-            Dim reader As StreamReader = New StreamReader(reqst)
-            Dim responseFromServer As String = reader.ReadToEnd()
-            Return responseFromServer
+            Using myWebResponse
+                reqst = myWebResponse.GetResponseStream()
+                Using reader As StreamReader = New StreamReader(reqst)
+                    Dim responseFromServer As String = Await reader.ReadToEndAsync()
+                    Return responseFromServer
+                End Using
+            End Using
         Catch ex As Exception
             Return ""
         End Try
