@@ -86,6 +86,8 @@ Partial Public Class elambar
         streamReadercheck = New StreamReader(streamcheck)
         Dim jsonResponse As String
         jsonResponse = streamReadercheck.ReadToEnd()
+        streamReadercheck.Close()
+        responsescheck.Close()
         InquiryNobat_VMf = JsonConvert.DeserializeObject(Of InquiryNobat_VM)(jsonResponse)
 
         Dim dt As New DataTable("dt")
@@ -168,18 +170,22 @@ Partial Public Class elambar
             responsescheck = NR.GetResponse()
         Catch ex As WebException
             ' ex.Response is Nothing when no HTTP answer arrived, such as on a timeout, and then
-            ' this line throws inside the handler.
+            ' the original exception is rethrown.
+            If ex.Response Is Nothing Then Throw
             Dim errorText = New StreamReader(ex.Response.GetResponseStream()).ReadToEnd.ToString
             If errorText.Contains("تغییر نوع خصوصی") Or errorText.Contains("< Type >") Then
 
             End If
+            Throw New WebException(errorText, ex, ex.Status, ex.Response)
         End Try
 
-        ' After an error status, responsescheck is still Nothing, so this line throws and the
-        ' caller gets an exception rather than a trace code.
+        ' An error status is rethrown above with the service's error text, so the caller gets an
+        ' exception rather than a trace code.
         streamcheck = responsescheck.GetResponseStream()
         streamReadercheck = New StreamReader(streamcheck)
         Dim jsonResponse As String = streamReadercheck.ReadToEnd()
+        streamReadercheck.Close()
+        responsescheck.Close()
         Dim SetBol_Resp_VMs As SetBol_Resp_VM
         SetBol_Resp_VMs = JsonConvert.DeserializeObject(Of SetBol_Resp_VM)(jsonResponse)
 
@@ -231,15 +237,19 @@ Partial Public Class elambar
         Try
             responsescheck = NR.GetResponse()
         Catch ex As WebException
+            If ex.Response Is Nothing Then Throw
             Dim errorText = New StreamReader(ex.Response.GetResponseStream()).ReadToEnd.ToString
             If errorText.Contains("تغییر نوع خصوصی") Or errorText.Contains("< Type >") Then
 
             End If
+            Throw New WebException(errorText, ex, ex.Status, ex.Response)
         End Try
         streamcheck = responsescheck.GetResponseStream()
         streamReadercheck = New StreamReader(streamcheck)
         Dim jsonResponse As String
         jsonResponse = streamReadercheck.ReadToEnd()
+        streamReadercheck.Close()
+        responsescheck.Close()
 
         Dim resp = JsonConvert.DeserializeObject(Of Result_VM)(jsonResponse)
 
@@ -253,8 +263,9 @@ Partial Public Class elambar
     ''' </summary>
     Public Shared Function updateEbar1(connectionstring As String, sh As String, shomarebarname As String, vaziat As String, coderahgiri As String) As Boolean
 
+        Dim sqlcon As SqlConnection = Nothing
         Try
-            Dim sqlcon As New SqlConnection(connectionstring)
+            sqlcon = New SqlConnection(connectionstring)
             Dim query = ""
             ' A Nothing string equals "" in VB, so Nothing counts as empty. Both values must be
             ' non-empty before the driver and plate columns are written; otherwise only vaziat
@@ -281,6 +292,7 @@ Partial Public Class elambar
             sqlcon.Close()
             Return True
         Catch ex As Exception
+            If sqlcon IsNot Nothing Then sqlcon.Close()
             Return False
         End Try
 
@@ -312,6 +324,7 @@ Partial Public Class elambar
             ' A non-success status raises a WebException, which makes the outer handler return "".
             Dim response = DirectCast(request.GetResponse(), HttpWebResponse)
             Dim resp As String = New StreamReader(response.GetResponseStream()).ReadToEnd()
+            response.Close()
 
             ' Without a target type this yields a JSON object or array. Reading "success" from an
             ' array, or any other read error, leaves the result as "".
