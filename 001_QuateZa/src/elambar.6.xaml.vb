@@ -80,9 +80,10 @@ Partial Public Class elambar
         status = ""
 
 
-        ' If no row is selected, Row is Nothing. Every read below then fails and is swallowed,
-        ' status stays empty, and the window closes with all fields empty.
+        ' If no row is selected, Row is Nothing. The fields then stay empty and the window stays
+        ' open.
         Dim Row As System.Data.DataRowView = datagrid.SelectedItem
+        If Row Is Nothing Then Exit Sub
         If Me.Tag = "False" Or Me.Tag = "حمل" Then
 
             If (NoveKol = "ارز") Then
