@@ -146,7 +146,7 @@ Public Class Barnameh_Havale
         SanadHavale.hooshmandYadak = txtYadaHooshmand.Text
         ' City codes come from the Tag of the city boxes, not from the typed city name.
         SanadHavale.CodeMaghsad = txtCityGirande.Tag
-        SanadHavale.CodePostiMaghsad = txtCodeAnbarGirande.Text
+        SanadHavale.CodePostiMaghsad = txtCodePostiGirande.Text
 
         SanadHavale.CodeMabdaa = txtCitySend.Tag
         SanadHavale.AnbCodeReceive = txtCodeAnbarGirande.Text
@@ -202,8 +202,8 @@ Public Class Barnameh_Havale
                 user.FamileGirandeh = txtFamilyGirande.Text
                 user.CityGirandeh = txtCityGirande.Text
                 user.CodeAnbarGirandeh = txtCodeAnbarGirande.Text
-                ' Convert.ToInt32 turns a missing Tag into 0 and throws on a non-numeric one. Only
-                ' validation errors are caught here.
+                ' Convert.ToInt32 turns a missing Tag into 0 and throws on a non-numeric one, which
+                ' the error message below reports.
                 user.CodeMaghsad = Convert.ToInt32(txtCityGirande.Tag)
                 user.CodePostiMaghsad = txtCodePostiGirande.Text
                 user.AdreseMaghsad = txtAddressGirande.Text
@@ -232,9 +232,11 @@ Public Class Barnameh_Havale
                         MsgBox(validationError.PropertyName & " " & validationError.ErrorMessage)
                     Next
                 Next
+            Catch ex As Exception
+                PersianMessageBox_Mhclass.Show(ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
             End Try
             btnClose.Focus()
-            ' The window closes after a successful send, even when local validation failed and the
+            ' The window closes after a successful send, even when the local save failed and the
             ' errors were only shown.
             btnClose_Click(sender, e)
 
@@ -287,9 +289,9 @@ Public Class Barnameh_Havale
             busyIndicator.IsBusy = False
         Else
             txtvaziatjari.Text = response.Item1.ToString
-            ' When a permit was saved in this session, its row is found by ID. Otherwise the row
-            ' is found by tracking code.
-            If idhavale <> Nothing Then
+            ' When the entered code belongs to the permit saved in this session, its row is found
+            ' by ID. Otherwise the row is found by tracking code.
+            If idhavale <> Nothing AndAlso _context.El_Havale.Any(Function(p) p.ID = idhavale AndAlso p.FieldCodeRahgiriHavale = Trim(txtcoderahgiri.Text)) Then
                 Dim user As El_Havale = (From k In _context.El_Havale Select k).Where(Function(p) p.ID = idhavale).FirstOrDefault
                 user.FieldVaziatJari = txtvaziatjari.Text
                 _context.SaveChanges()
