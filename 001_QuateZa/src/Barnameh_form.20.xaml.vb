@@ -210,9 +210,12 @@ Partial Public Class Barnameh_form
         ' unless the caller sets it again.
         vaziatElambar = False
         Dim d_focusq = Me.btnRemoveDriver1.Focus
-        ' If the editor returned no driver ID, the method stops here. The fields keep whatever was
-        ' filled above, and the shared update flag is not reset at the end.
-        If (IsNothing(Driver_form.id_driver) Or Driver_form.id_driver = "") Then Exit Sub
+        ' If the editor returned no driver ID, the shared update flag is reset and the method stops
+        ' here. The fields keep whatever was filled above.
+        If (IsNothing(Driver_form.id_driver) Or Driver_form.id_driver = "") Then
+            txtinput_driver1_codemelli_update = False
+            Exit Sub
+        End If
         ' A fresh context is needed because Entity Framework does not overwrite entities it
         ' already tracks. The old context could show values from before the editor saved.
         c32145e0f63a361e9f97eee7db71ef37c = New QuateZaEntities
@@ -296,7 +299,7 @@ Partial Public Class Barnameh_form
         End If
 
 
-        ' Cleared only after a successful reload, so the next lookup starts out as not an update.
+        ' Cleared last so the next lookup starts out as not an update.
         txtinput_driver1_codemelli_update = False
     End Sub
 #End Region
