@@ -304,17 +304,21 @@ Partial Public Class Barnameh_Havale
 
                         Try
                             ' The local row is marked cancelled only after the service confirms
-                            ' the cancellation. If no row matches, the exception is caught and the
-                            ' service's message is still shown.
+                            ' the cancellation. If no row matches, nothing is stored and the
+                            ' service's message is still shown. If the save fails, the message is
+                            ' shown with an error.
                             Dim havale = (From x In db.El_Havale
                                           Where x.FieldCodeRahgiriHavale = txtcoderahgiri.Text.Trim
                                           Select x).FirstOrDefault
 
-                            havale.EbtalSazman = True
-                            db.SaveChanges()
+                            If havale IsNot Nothing Then
+                                havale.EbtalSazman = True
+                                db.SaveChanges()
+                            End If
 
                         Catch ex As Exception
-
+                            PersianMessageBox_Mhclass.Show(Natijeh.Item1.ToString & vbCrLf & vbCrLf & "مشکلی در مرحله ثبت به وجود آمده است" & vbCrLf & ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
+                            Exit Sub
                         End Try
 
                         PersianMessageBox_Mhclass.Show(Natijeh.Item1.ToString, "", MsgMhButton.OK, MsgMhIcon.Information)

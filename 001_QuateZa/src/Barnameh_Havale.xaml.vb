@@ -345,13 +345,17 @@ Public Class Barnameh_Havale
                 End If
                 ' The local row is marked cancelled only when the service returns a non-empty
                 ' message. If no local row matches, nothing is stored and the message is still
-                ' shown.
+                ' shown. If the save fails, the message is shown with an error.
                 If response.Item1 <> "" Then
                     Try
                         Dim user As El_Havale = (From k In _context.El_Havale Where k.FieldCodeRahgiriHavale = txtcoderahgiri.Text.Trim() Select k).FirstOrDefault
-                        user.EbtalSazman = True
-                        _context.SaveChanges()
+                        If user IsNot Nothing Then
+                            user.EbtalSazman = True
+                            _context.SaveChanges()
+                        End If
                     Catch ex As Exception
+                        PersianMessageBox_Mhclass.Show(response.Item1.ToString & vbCrLf & vbCrLf & "مشکلی در مرحله ثبت به وجود آمده است" & vbCrLf & ex.Message, "", MsgMhButton.OK, MsgMhIcon.Error)
+                        Return
                     End Try
 
                     Dim MsgBox11 As MessageBoxResult = PersianMessageBox_Mhclass.Show(response.Item1.ToString, "", 0, MsgMhIcon.None)
