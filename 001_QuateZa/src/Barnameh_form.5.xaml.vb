@@ -16,8 +16,8 @@ Partial Public Class Barnameh_form
     ''' </summary>
     Private Sub Barnameh_form_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         ' Import branch: clears the opend flag of the waybill whose ID is in Tag, then always
-        ' closes. Any failure (non-numeric Tag, no matching row, save error) is swallowed, the
-        ' flag stays as it was, and the window still closes.
+        ' closes. Any failure (non-numeric Tag, no matching row, save error) leaves the flag as
+        ' it was and is shown when the window has a Tag; the window still closes.
         If MainWindow.StateExportImport = Resource1.mode_Import Then
             Dim fd As MessageBoxResult = PersianMessageBox_Mhclass.Show(Resource1.MB_moadelat_Emkan_Pazir, Resource1.ebtal, MsgMhButton.YesNo, MsgMhIcon.questions)
             Try
@@ -30,7 +30,7 @@ Partial Public Class Barnameh_form
                 cur_barnameh.opend = False
                 Dim ww = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
             Catch ex As Exception
-
+                If Tag IsNot Nothing Then PersianMessageBox_Mhclass.Show(ex.Message, "هشدار", MsgMhButton.OK, MsgMhIcon.Error)
             End Try
             Close()
         Else
