@@ -243,7 +243,7 @@ Partial Public Class Barnameh_list
             Try
                 a = db.Sp_BarnameListKol_Single(item.barnamehID, item.KalaID, item.GirandeID).FirstOrDefault
             Catch ex As Exception
-                Exit Sub
+                Throw
             End Try
 
             busyIndicator.IsBusy = True
