@@ -52,6 +52,8 @@ Partial Public Class PooyeshList
                                             _res = Await _CoService.InsertBarnameh(BarnamehDetails.barnamehID)
 
                                             PersianMessageBox_Mhclass.Show(_res, "پیام", MsgMhButton.OK, MsgMhIcon.None)
+                                        Else
+                                            PersianMessageBox_Mhclass.Show("آدرس سرویس تنظیم نشده است، اطلاعات ارسال نشد", "پیام", MsgMhButton.OK, MsgMhIcon.Error)
                                         End If
                                     Catch ex As Exception
                                         PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Warning)
