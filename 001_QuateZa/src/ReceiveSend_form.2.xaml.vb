@@ -284,11 +284,11 @@ Partial Public Class ReceiveSend_form
         Dim ColaK3 As Integer = Convert.ToInt32(CodingWindows.Decrypt(configap.shbimex, True))
         Dim dt As Integer = Convert.ToInt32(DateTime.Now.ToString("yyMM"))
         Dim R As Integer = Convert.ToInt32(DateTime.Now.ToString("ddHHmmss"))
-        Dim ColaK3mozrabe As Double = ((dt) + (R)) * ColaK3
+        Dim ColaK3mozrabe As Double = CLng((dt) + (R)) * ColaK3
         Dim rss = dlg.ShowDialog(dt & "-" & R, "ورود رمز معتبر ", "شرکت نمونه", "", "تعداد رکورد های وابسته : ", result1)
         If result1 <> "" Then
-            Dim eee As Integer
-            If Integer.TryParse(result1, eee) AndAlso ColaK3mozrabe = eee Then
+            Dim eee As Long
+            If Long.TryParse(result1, eee) AndAlso ColaK3mozrabe = eee Then
                 Try
 
 
