@@ -43,7 +43,11 @@ Partial Public Class ReceiveSend_form
         Catch ex As Exception
             reSend.FamilySazmani = ""
         End Try
-        db.SaveChanges()
+        Try
+            db.SaveChanges()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         busyIndicator.IsBusy = False
     End Sub
@@ -61,7 +65,11 @@ Partial Public Class ReceiveSend_form
 
         Dim reSend = db.ReceiverSend.FirstOrDefault(Function(x) x.ID = cartsend.ID)
         reSend.AdressSazmani = Adress_sazmani
-        db.SaveChanges()
+        Try
+            db.SaveChanges()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
         busyIndicator.IsBusy = False
     End Sub
