@@ -23,13 +23,11 @@ Partial Public Class elambar
 
     Shared Async Function Send_newcarriage_request(Base_Url_permit_carriage As String, username As String, code As String,
                                                    misc As String, jsonbody As String, key_encrypt As String) As Task(Of String)
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
-                                               SecurityProtocolType.Tls11 Or
-                                               SecurityProtocolType.Tls12 Or
-                                               SecurityProtocolType.Ssl3
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or
+                                               SecurityProtocolType.Tls12
         Try
             Dim html As String
-            Dim request As WebRequest = WebRequest.Create(New Uri(Base_Url_permit_carriage.ToLower()))
+            Dim request As WebRequest = WebRequest.Create(New Uri(Base_Url_permit_carriage))
             request.Method = "POST"
             request.ContentType = "application/x-www-form-urlencoded"
             Dim api_key_input As String = key_encrypt + code.ToString() + misc.ToString() + jsonbody.ToString()
@@ -38,21 +36,25 @@ Partial Public Class elambar
                                                              "" + misc.ToString() +
                                                              "" + jsonbody.ToString() + "")
             request.ContentLength = byteArray.Length
-            Dim dataStream As Stream = request.GetRequestStream()
-            dataStream.Write(byteArray, 0, byteArray.Length)
+            Dim dataStream As Stream = Await request.GetRequestStreamAsync()
+            Await dataStream.WriteAsync(byteArray, 0, byteArray.Length)
             dataStream.Close()
             Dim response As WebResponse
             Try
-                response = request.GetResponse()
+                response = Await request.GetResponseAsync()
             Catch wex As WebException
-                html = New StreamReader(wex.Response.GetResponseStream()).ReadToEnd().ToString()
+                Using errResponse As WebResponse = wex.Response, errReader As New StreamReader(errResponse.GetResponseStream())
+                    html = errReader.ReadToEnd().ToString()
+                End Using
                 Return "Error:" + html
             End Try
-            dataStream = response.GetResponseStream()
-            Dim reader As New StreamReader(dataStream)
-            Dim Card_responseFromServer As String = reader.ReadToEnd()
+            Using response
+                Using reader As New StreamReader(response.GetResponseStream())
+                    Dim Card_responseFromServer As String = Await reader.ReadToEndAsync()
 
-            Return Card_responseFromServer
+                    Return Card_responseFromServer
+                End Using
+            End Using
 
         Catch ex As Exception
             Return ""
