@@ -278,8 +278,9 @@ Public Class Mobarake_Kala
 
                 IdM = (TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(SelectItem), TextBlock).Text).ToString
 
+                Dim pickedID As Integer = CInt(IdM)
                 Dim mahs As GarveraKala = (From values In hamlEntity.GarveraKala
-                                            Where values.ID = IdM
+                                            Where values.ID = pickedID
                                             Select values).FirstOrDefault
                 IdM = mahs.mahsool
                 NameM = mahs.mahsoolSL
