@@ -302,7 +302,7 @@ Partial Public Class elambar
 
         ' This sets the protocols for the whole process, so it also applies to every later
         ' request, including the queue-service calls above.
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Try
             Dim json As String = JsonConvert.SerializeObject(ddd)
             Dim data = Encoding.UTF8.GetBytes(json)
