@@ -79,9 +79,9 @@ Partial Public Class KholaseMaliVazni
 
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
 
-        ' The dates are compared as strings, so this check depends on both pickers using the same
-        ' long format set in Loaded.
-        If txtTarikhAz.Text > txtTarikhTa.Text Then
+        ' The selected dates are compared, so this check follows calendar order whatever the
+        ' display format.
+        If txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate Then
 
             Dim xtit = MhclassLib.PersianMessageBox_Mhclass.Show("تاریخ شروع از میزان گزارش مالی از تاریخ پایان بزرگتر می باشد.", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
 

@@ -80,7 +80,7 @@ Public Class RadTaeid
 
 
     Private Async Sub Btn_Click(sender As Object, e As RoutedEventArgs)
-        If (txtTarikhAz.Text > txtTarikhTa.Text) Then
+        If (txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate) Then
             Dim msg = PersianMessageBox_Mhclass.Show("تاریخ شروع بزرگتر از تاریخ پایان است.", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             Return
         End If
