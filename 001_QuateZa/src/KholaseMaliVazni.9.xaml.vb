@@ -19,11 +19,13 @@ Partial Public Class KholaseMaliVazni
 
     ''' <summary>
     ''' Runs on the UI thread after the filter's first task: loads the grid, then hides the loading
-    ''' image and gives back the cursor, also when the load fails.
+    ''' image and gives back the cursor, also when the load fails, whose error is shown.
     ''' </summary>
     Private Sub Proods(ByVal ts As Task)
         Try
             pross()
+        Catch ex As Exception
+            PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         Finally
             IMGlOADING.Visibility = Visibility.Collapsed
             Mouse.OverrideCursor = Nothing
