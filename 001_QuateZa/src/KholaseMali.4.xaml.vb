@@ -52,9 +52,11 @@ Partial Public Class KholaseMali
 
         Dim FCompanyInf = db.CompanyInf.Select(Function(p) p).FirstOrDefault
 
-        report.Item("TitleCompanyName") = FCompanyInf.Name
-        ' Address and first phone are joined into one title line.
-        report.Item("TitleCompanyAddress") = FCompanyInf.Address + " - تلفن " + FCompanyInf.Tel1
+        If FCompanyInf IsNot Nothing Then
+            report.Item("TitleCompanyName") = FCompanyInf.Name
+            ' Address and first phone are joined into one title line.
+            report.Item("TitleCompanyAddress") = FCompanyInf.Address + " - تلفن " + FCompanyInf.Tel1
+        End If
         report.Item("TitleDateRange") = txtTarikhAz.Text
         report.Item("TitleDateRangeTo") = txtTarikhTa.Text
 

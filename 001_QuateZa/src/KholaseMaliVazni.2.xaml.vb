@@ -123,8 +123,10 @@ Partial Public Class KholaseMaliVazni
                 ' The first CompanyInf row supplies the header. Any exception in this block ends
                 ' in the message box below, and no report opens.
                 Dim Company = _db.CompanyInf.Select(Function(C) C).FirstOrDefault
-                report("_CompanyName") = Company.Name.ToString()
-                report("_CompanyCode") = Company.SazmanCode.ToString()
+                If Company IsNot Nothing Then
+                    report("_CompanyName") = Company.Name.ToString()
+                    report("_CompanyCode") = Company.SazmanCode.ToString()
+                End If
                 report("_DateFrom") = txtTarikhAz.Text
                 report("_DateTo") = txtTarikhTa.Text
                 report("_TimeFrom") = txtSaatAz.Text

@@ -133,11 +133,12 @@ Partial Public Class KholaseMaliVazni
             If Not Directory.Exists(myPath) Then Directory.CreateDirectory(myPath)
             report.Compile(reportPath)
         End If
-        ' At least one CompanyInf row is required, because the fields below are read from it
-        ' without a check.
+        ' Without a CompanyInf row the company name and code stay unset.
         Dim SazmanInformation = DB.CompanyInf.Select(Function(q) q).FirstOrDefault
-        report("CompanyName") = SazmanInformation.Name.ToString
-        report("CompanyCode") = SazmanInformation.SazmanCode.ToString
+        If SazmanInformation IsNot Nothing Then
+            report("CompanyName") = SazmanInformation.Name.ToString
+            report("CompanyCode") = SazmanInformation.SazmanCode.ToString
+        End If
         report("dateAz") = txtTarikhAz.Text
         report("DateTa") = txtTarikhTa.Text
 
