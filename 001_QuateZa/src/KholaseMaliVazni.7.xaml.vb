@@ -49,11 +49,11 @@ Partial Public Class KholaseMaliVazni
         dataset.Columns.Add(column3)
         dataset.Columns.Add(column13)
         dataset.Columns.Add(column16)
-        ' Narrows tt in place by the two city boxes, so the filter stays on tt after this export.
+        ' Filters tt by the two city boxes for this export only; tt itself keeps every row.
         ' Contains with an empty box matches every row, and the match is case-sensitive.
-        tt = tt.AsEnumerable.Where(Function(p) p.citySender.Contains(txtsh1.Text) AndAlso p.GirandeCityName.Contains(txtsh2.Text)).AsQueryable
+        Dim filtered = tt.AsEnumerable.Where(Function(p) p.citySender.Contains(txtsh1.Text) AndAlso p.GirandeCityName.Contains(txtsh2.Text)).AsQueryable
 
-        For Each l As Sp_MaliVazni_Result In tt
+        For Each l As Sp_MaliVazni_Result In filtered
             Dim dr As DataRow = dataset.NewRow()
             dr(("تاریخ سود آوری")) = l.tarikhsodoor
             dr(("شماره برگه بارنامه")) = l.ShomareBarname
