@@ -52,7 +52,7 @@ Partial Public Class MainWindow
                         Try
                             InsuranceCompanytInsert.Id = CType(row("VID"), String)
                         Catch ex As Exception
-
+                            Continue For
                         End Try
                         Try
                             InsuranceCompanytInsert.Ename = CType(row("SherkatBime"), String)
@@ -151,7 +151,7 @@ Partial Public Class MainWindow
                     Try
                         NewCity.Code = CType(row("Kala"), String)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewCity.name = CType(row("kalaName"), String)
@@ -266,7 +266,7 @@ Partial Public Class MainWindow
                     Try
                         NewNumberCity.Code = CType(row("Kala"), String)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewNumberCity.name = CType(row("kalaName"), String)

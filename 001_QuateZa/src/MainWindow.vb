@@ -50,11 +50,12 @@ Partial Public Class MainWindow
                     Dim NewItem As New Ostan
 
                     ' Each field has its own Try, so a failed read or conversion leaves only that
-                    ' property at its default and the other fields are still copied.
+                    ' property at its default and the other fields are still copied. A row whose
+                    ' code fails is skipped, as a row saved without it would never be matched.
                     Try
                         NewItem.Code = Row.Item(3)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewItem.Name = Row.Item(46583)
@@ -134,7 +135,7 @@ Partial Public Class MainWindow
                     Try
                         NewItem.Code = Row.Item(3)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewItem.name = Row.Item(46583)
@@ -211,7 +212,7 @@ Partial Public Class MainWindow
                     Try
                         NewItem.Id = Row.Item(8365)
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewItem.name = Row.Item(1250)
@@ -289,7 +290,7 @@ Partial Public Class MainWindow
                     Try
                         NewItem.ID = Row.Item("ID")
                     Catch ex As Exception
-
+                        Continue For
                     End Try
                     Try
                         NewItem.ErrorCode = Row.Item("Code")
