@@ -145,7 +145,7 @@ Partial Public Class PrintChap
                 End Try
             End If
 
-            If configapp.ChapSRaddressOnPostCode = True And girande.CodePosti <> "1111111111" Then
+            If configapp.ChapSRaddressOnPostCode = True AndAlso girande IsNot Nothing AndAlso girande.CodePosti <> "1111111111" Then
                 Try
                     report("addressgirande") = girande.SazmanAddress.Replace(" - ", "-").ToString.Replace("{", "-").ToString.Replace("}", "-").ToString & "  " & girande.Tel.ToString & "   " & girande.Mobile.ToString & "   " & girande.Tel.ToString
                 Catch ex As Exception
