@@ -147,13 +147,13 @@ Partial Public Class PrintChap
 
             If configapp.ChapSRaddressOnPostCode = True AndAlso girande IsNot Nothing AndAlso girande.CodePosti <> "1111111111" Then
                 Try
-                    report("addressgirande") = girande.SazmanAddress.Replace(" - ", "-").ToString.Replace("{", "-").ToString.Replace("}", "-").ToString & "  " & girande.Tel.ToString & "   " & girande.Mobile.ToString & "   " & girande.Tel.ToString
+                    report("addressgirande") = girande.SazmanAddress.Replace(" - ", "-").ToString.Replace("{", "-").ToString.Replace("}", "-").ToString & "  " & girande.Tel.ToString & "   " & girande.Mobile.ToString
                 Catch ex As Exception
 
                 End Try
             Else
                 Try
-                    report("addressgirande") = girande.City & " " & girande.Address.ToString.Replace("{", "-").ToString.Replace("}", "-").ToString & "  " & girande.Tel.ToString & "   " & girande.Mobile.ToString & "   " & girande.Tel.ToString
+                    report("addressgirande") = girande.City & " " & girande.Address.ToString.Replace("{", "-").ToString.Replace("}", "-").ToString & "  " & girande.Tel.ToString & "   " & girande.Mobile.ToString
                 Catch ex As Exception
 
                 End Try
