@@ -82,7 +82,11 @@ Partial Public Class PooyeshList
         Task.Factory.StartNew(Sub()
 
                               End Sub).ContinueWith(Sub()
-                                                        Pross()
+                                                        Try
+                                                            Pross()
+                                                        Catch ex As Exception
+                                                            MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+                                                        End Try
                                                         IMGlOADING.Visibility = Visibility.Hidden
                                                         Mouse.OverrideCursor = Nothing
                                                     End Sub, TaskScheduler.FromCurrentSynchronizationContext())
