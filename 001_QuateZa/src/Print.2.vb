@@ -1438,6 +1438,8 @@ Partial Public Class PrintChap
             ' message is shown and no preview opens.
             MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MsgMhButton.OK, MsgMhIcon.Error)
             Exit Sub
+        Finally
+            db.Dispose()
         End Try
     End Sub
 

@@ -427,6 +427,8 @@ Partial Public Class PrintChap
             res.Show(True)
         Catch ex As Exception
             MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message.ToString, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Finally
+            db.Dispose()
         End Try
     End Sub
 

@@ -13,7 +13,7 @@ Partial Public Class PrintChap
     ''' </summary>
     Public Shared Sub havaleBargiri(id As String)
         Try
-            Dim db As New QuateZaEntities
+            Using db As New QuateZaEntities
             Dim report = LoadCompiled("Reports/HavaleBargiri.mrt")
             Dim barnameh = db.Barnameh.Where(Function(x) x.ID = id).FirstOrDefault
             Dim company = db.CompanyInf.FirstOrDefault
@@ -40,6 +40,7 @@ Partial Public Class PrintChap
             report("BasteBandi") = kala?.NameBasteBandi
             report("RadifBarbari") = kala?.RadifBarbari
             ShowReport(report)
+            End Using
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try
@@ -50,7 +51,7 @@ Partial Public Class PrintChap
     ''' </summary>
     Public Shared Sub modirfani(id As String)
         Try
-            Dim db As New QuateZaEntities
+            Using db As New QuateZaEntities
             Dim report = LoadCompiled("Reports/ModirFani.mrt")
             Dim barnameh = db.Barnameh.Where(Function(x) x.ID = id).FirstOrDefault
             Dim company = db.CompanyInf.FirstOrDefault
@@ -68,6 +69,7 @@ Partial Public Class PrintChap
             report("MarkazPelakFull") = barnameh.PelakVasile & " " & barnameh.CityPelakVasile & " " & barnameh.SerialVasile
             report("Kala") = kala?.KalaAsli
             ShowReport(report)
+            End Using
         Catch ex As Exception
             PersianMessageBox_Mhclass.Show(ex.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
         End Try

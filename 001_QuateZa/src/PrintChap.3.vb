@@ -20,8 +20,7 @@ Partial Public Class PrintChap
         report = New StiReport
         report.Load(System.AppDomain.CurrentDomain.BaseDirectory & "Reports/Digitalthermal.mrt")
         Dim pathh As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
-        Dim dbe As QuateZaEntities
-        dbe = New QuateZaEntities
+        Using dbe As New QuateZaEntities
         conf = dbe.ConfigApp.Select(Function(s) s).FirstOrDefault()
 
 
@@ -727,6 +726,7 @@ Partial Public Class PrintChap
         StiOptions.Localization.Load(System.AppDomain.CurrentDomain.BaseDirectory & "Language/FaCulture.xml")
 
         report.Show(True)
+        End Using
 
     End Sub
 

@@ -50,6 +50,8 @@ Partial Public Class PrintChap
         Catch ex As Exception
 
             Dim mm = PersianMessageBox_Mhclass.Show(ex.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Finally
+            db.Dispose()
         End Try
 
     End Sub
@@ -99,6 +101,8 @@ Partial Public Class PrintChap
         Catch ex As Exception
 
             Dim mm = PersianMessageBox_Mhclass.Show(ex.Message.ToString(), "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
+        Finally
+            db.Dispose()
         End Try
     End Sub
 End Class

@@ -12,7 +12,7 @@ Partial Public Class PrintChap
     ''' </summary>
     Public Shared Sub FooladPrint(id As String)
         Try
-            Dim db As New QuateZaEntities
+            Using db As New QuateZaEntities
             Dim report As New Stimulsoft.Report.StiReport
             report.Load(System.AppDomain.CurrentDomain.BaseDirectory & "Reports/LoadingChap.mrt")
             Dim cacheFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
@@ -264,6 +264,7 @@ Partial Public Class PrintChap
             Stimulsoft.Report.StiOptions.Viewer.Windows.ShowSendEMailDocumentFileButton = False
             Stimulsoft.Report.StiOptions.Localization.Load(System.AppDomain.CurrentDomain.BaseDirectory & "Localization/Persian.xml")
             report.Show(True)
+            End Using
 
         Catch ex As Exception
             ' Any other failure, such as a missing template or a database error, only shows its
