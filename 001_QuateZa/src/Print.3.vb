@@ -50,7 +50,8 @@ Partial Public Class Print
             ' that goods row, not under the waybill.
             Dim barnamehkala As Barnameh_Kala = db.Barnameh_Kala.Where(Function(x) x.ParentID = id).FirstOrDefault
 
-            Dim girandeh As Barnameh_Girande = db.Barnameh_Girande.Where(Function(x) x.ParentID = barnamehkala.ID).OrderByDescending(Function(x) x.ID).FirstOrDefault
+            Dim girandeh As Barnameh_Girande
+            If barnamehkala IsNot Nothing Then girandeh = db.Barnameh_Girande.Where(Function(x) x.ParentID = barnamehkala.ID).OrderByDescending(Function(x) x.ID).FirstOrDefault
 
             rpt("txtcompany") = company.Name
             rpt("txttarikh") = BarnameHPart.TarikhSodoor
@@ -109,8 +110,10 @@ Partial Public Class Print
             rpt("txtsend") = BarnameHPart.NameSend & " " & BarnameHPart.FamilySend
             rpt("txtmabda") = BarnameHPart.CitySend
 
-            rpt("txtgirandeh") = girandeh.Name & " " & girandeh.Family
-            rpt("txtmaghsad") = girandeh.City & " " & girandeh.CityFari
+            If girandeh IsNot Nothing Then
+                rpt("txtgirandeh") = girandeh.Name & " " & girandeh.Family
+                rpt("txtmaghsad") = girandeh.City & " " & girandeh.CityFari
+            End If
 
             rpt("txtkerayepaye") = BarnameHPart.KerayePaye
             Dim jamhazineha As Decimal = 0
@@ -157,7 +160,7 @@ Partial Public Class Print
             rpt("txtkolkeraye") = BarnameHPart.PishKeraye + BarnameHPart.KolKeraye
             rpt("txtpishkeraye") = BarnameHPart.PishKeraye
             rpt("txtmandeghabelpardakht") = BarnameHPart.KolKeraye
-            rpt("txtkalaname") = barnamehkala.KalaAsli
+            If barnamehkala IsNot Nothing Then rpt("txtkalaname") = barnamehkala.KalaAsli
             rpt("txtcoderahgiri") = BarnameHPart.CodeRahgiriBarnameh
 
 
