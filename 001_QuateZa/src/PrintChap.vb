@@ -123,10 +123,10 @@ Partial Public Class PrintChap
             If Barnameh.AsarHaghSazmanKolKeraye = True Then
                 GeneralTaxHaghlAmal += Barnameh.HaghSazman
             End If
-            report("TotalCost") = GeneralTaxHaghlAmal + Barnameh.bimetakmili
+            report("TotalCost") = GeneralTaxHaghlAmal + Barnameh.bimetakmili.GetValueOrDefault()
             Dim GeneralTax As Decimal
             Try
-                GeneralTax = Barnameh.KerayePaye + GeneralTaxHaghlAmal + Barnameh.bimetakmili
+                GeneralTax = Barnameh.KerayePaye + GeneralTaxHaghlAmal + Barnameh.bimetakmili.GetValueOrDefault()
                 report("GeneralTax") = GeneralTax
             Catch ex As Exception
                 GeneralTax = 0
