@@ -404,7 +404,7 @@ Partial Public Class PrintChap
 
                 Dim RiDS As String = zobShExi.SazmanCode.ToString & khat & zobShExi.ZobCode & khat & toEnglishNumber(TarikhEmruz).ToString & khat &
                 Chap_FirstSef.ShomareBarnameh & "-" & Shomareseryal & khat & Chap_FirstSef.KootajNumber & khat & Jalase.RadifSefareshKarkhane & khat & Jalase.RadifSefaresh.ToString & khat & Jalase.ShomareHavaleKarkhane & khat &
-                Jalase.Vazn & khat & Brnam_Girnade.CodeCity & khat & Chap_FirstSef.CodeMelliDriver1 & khat & Chap_FirstSef.MobileDriver1 &
+                Jalase.Vazn & khat & If(Brnam_Girnade Is Nothing, "", Brnam_Girnade.CodeCity) & khat & Chap_FirstSef.CodeMelliDriver1 & khat & Chap_FirstSef.MobileDriver1 &
                 khat & Chap_FirstSef.HooshmandDriver1 & khat & Chap_FirstSef.ShGavahinameDriver1 & khat & Chap_FirstSef.CodeCityGavahinameDriver1 & khat & Chap_FirstSef.HooshmandVasile & khat & Chap_FirstSef.CodeBargir & khat &
                 __NewPelak & khat & __HarfSazi & khat & Chap_FirstSef.SerialVasile & khat & Chap_FirstSef.CodeCityPelakVasile & khat & Chap_FirstSef.CodeVasile & khat & Jalase.RadifBarbari & khat & zobShExi.Tel1 & khat & zobShExi.ModirMob & khat & Chap_FirstSef.TarikhSodoor & "-" & khat
 
