@@ -27,6 +27,7 @@ Partial Public Class Barnameh_list
     Private Sub FilterDataLoaded(task As Task)
         IMGlOADING.Visibility = Visibility.Hidden
         Mouse.OverrideCursor = Nothing
+        If task.IsFaulted Then PersianMessageBox_Mhclass.Show(task.Exception.GetBaseException.Message, "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
     End Sub
 
     ''' <summary>

@@ -151,11 +151,13 @@ Partial Public Class elambar
 
     ''' <summary>
     ''' Runs on the UI thread after LoadFilterResults: loads the grid, then hides the loading image
-    ''' and gives back the cursor, also when the load fails.
+    ''' and gives back the cursor, also when the load fails, whose message is then shown.
     ''' </summary>
     Private Sub ShowFilterResults(t As Task)
         Try
             Pross()
+        Catch ex As Exception
+            MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
         Finally
             IMGlOADING.Visibility = Windows.Visibility.Hidden
             Mouse.OverrideCursor = Nothing
