@@ -625,14 +625,13 @@ Partial Public Class Sazman
                     End Try
                     '-----------------------------
                     Try
-                        ' The VIN text is appended with no label cell. Both branches append the
-                        ' two closing tags, which close the last panel-body and the panel-success
-                        ' div opened at the start, so the outer panel is closed even when this
-                        ' field fails.
-                        ResultMain = ResultMain & (WebUtility.HtmlEncode(Sazman.tarikhSplit(bilResault.FreighterFullInfo.VINCode)) + "</div></div>")
+                        ' Both branches append the two closing tags, which close the last
+                        ' panel-body and the panel-success div opened at the start, so the outer
+                        ' panel is closed even when this field fails.
+                        ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> شماره شناسایی خودرو</b><div class='col-md-2  col-xs-3 col-sm-3 '>" + WebUtility.HtmlEncode(bilResault.FreighterFullInfo.VINCode) + "</div></div></div>")
 
                     Catch ex As Exception
-                        ResultMain = ResultMain & (" </div></div>")
+                        ResultMain = ResultMain & ("<b class='col-md-2  col-xs-3  col-sm-3 '> شماره شناسایی خودرو</b><div class='col-md-2  col-xs-3  col-sm-3'></div></div></div>")
                     End Try
 
                 End If
