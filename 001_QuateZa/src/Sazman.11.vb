@@ -36,10 +36,9 @@ Partial Public Class Sazman
                 CheckModels &= StringTable.GetText(204930)
             End If
             CheckModels &= StringTable.GetText(204838)
-            ' This line appends whenever Name is not Nothing, even when it is empty.
-            If r.Name <> "" Or Not IsNothing(r.Name) Then CheckModels &= StringTable.GetText(199509) & r.Name & StringTable.GetText(17628)
-            If r.LastName <> "" Or Not IsNothing(r.LastName) Then CheckModels &= StringTable.GetText(205001) & r.LastName & StringTable.GetText(17628)
-            If r.FullAddress <> "" Or Not IsNothing(r.FullAddress) Then CheckModels &= r.FullAddress & StringTable.GetText(17628)
+            If r.Name <> "" AndAlso Not IsNothing(r.Name) Then CheckModels &= StringTable.GetText(199509) & r.Name & StringTable.GetText(17628)
+            If r.LastName <> "" AndAlso Not IsNothing(r.LastName) Then CheckModels &= StringTable.GetText(205001) & r.LastName & StringTable.GetText(17628)
+            If r.FullAddress <> "" AndAlso Not IsNothing(r.FullAddress) Then CheckModels &= r.FullAddress & StringTable.GetText(17628)
             ' VB string comparison treats Nothing as equal to "", so a Nothing description is
             ' skipped here.
             If r.WarningDesc <> "" Then CheckModels &= r.WarningDesc & StringTable.GetText(17628)
@@ -113,9 +112,9 @@ Partial Public Class Sazman
             If r.ErrorDesc <> "" Then CheckModels &= r.ErrorDesc & StringTable.GetText(17628)
             ' Name and LastName are joined by a separator, and the address comes after one, so
             ' these fields form one trailing block.
-            If r.Name <> "" Or Not IsNothing(r.Name) Then CheckModels &= r.Name
-            If r.LastName <> "" Or Not IsNothing(r.LastName) Then CheckModels &= StringTable.GetText(4550) & r.LastName
-            If r.FullAddress <> "" Or Not IsNothing(r.FullAddress) Then CheckModels &= StringTable.GetText(17628) & r.FullAddress
+            If r.Name <> "" AndAlso Not IsNothing(r.Name) Then CheckModels &= r.Name
+            If r.LastName <> "" AndAlso Not IsNothing(r.LastName) Then CheckModels &= StringTable.GetText(4550) & r.LastName
+            If r.FullAddress <> "" AndAlso Not IsNothing(r.FullAddress) Then CheckModels &= StringTable.GetText(17628) & r.FullAddress
 
         Catch ex As FaultException(Of SazmanService.ValidationFault)
             Dim FaultEx = ex

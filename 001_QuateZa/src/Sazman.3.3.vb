@@ -57,9 +57,9 @@ Partial Public Class Sazman
 
             End If
             exm = exm & "توضیحات :" + vbNewLine
-            If tempres.Name <> "" Or Not IsNothing(tempres.Name) Then exm = exm & "نام : " & tempres.Name & vbNewLine
-            If tempres.LastName <> "" Or Not IsNothing(tempres.LastName) Then exm = exm & "نام خانوادگی : " & tempres.LastName & vbNewLine
-            If tempres.FullAddress <> "" Or Not IsNothing(tempres.FullAddress) Then exm = exm & tempres.FullAddress & vbNewLine
+            If tempres.Name <> "" AndAlso Not IsNothing(tempres.Name) Then exm = exm & "نام : " & tempres.Name & vbNewLine
+            If tempres.LastName <> "" AndAlso Not IsNothing(tempres.LastName) Then exm = exm & "نام خانوادگی : " & tempres.LastName & vbNewLine
+            If tempres.FullAddress <> "" AndAlso Not IsNothing(tempres.FullAddress) Then exm = exm & tempres.FullAddress & vbNewLine
             If tempres.WarningDesc <> "" Then exm = exm & tempres.WarningDesc & vbNewLine
             If tempres.ErrorDesc <> "" Then exm = exm & tempres.ErrorDesc & vbNewLine
 
@@ -118,11 +118,11 @@ Partial Public Class Sazman
 
             End If
             exm = exm & "توضیحات :" + vbNewLine
-            If tempres.Name <> "" Or Not IsNothing(tempres.Name) Then exm = exm & "نام شرکت : " & tempres.Name & vbNewLine
+            If tempres.Name <> "" AndAlso Not IsNothing(tempres.Name) Then exm = exm & "نام شرکت : " & tempres.Name & vbNewLine
             ' For companies, the service's LastName field carries the company type, so it is
             ' labelled that way here.
-            If tempres.LastName <> "" Or Not IsNothing(tempres.LastName) Then exm = exm & "نوع شرکت : " & tempres.LastName & vbNewLine
-            If tempres.FullAddress <> "" Or Not IsNothing(tempres.FullAddress) Then exm = exm & tempres.FullAddress & vbNewLine
+            If tempres.LastName <> "" AndAlso Not IsNothing(tempres.LastName) Then exm = exm & "نوع شرکت : " & tempres.LastName & vbNewLine
+            If tempres.FullAddress <> "" AndAlso Not IsNothing(tempres.FullAddress) Then exm = exm & tempres.FullAddress & vbNewLine
             If tempres.WarningDesc <> "" Then exm = exm & tempres.WarningDesc & vbNewLine
             If tempres.ErrorDesc <> "" Then exm = exm & tempres.ErrorDesc & vbNewLine
         Catch ex As FaultException(Of SazmanService.ValidationFault)
@@ -184,9 +184,9 @@ Partial Public Class Sazman
             If tempres.ErrorDesc <> "" Then exm = exm & tempres.ErrorDesc & vbNewLine
             ' Name and LastName share one line, separated by a space. The address follows on its
             ' own line with no trailing newline.
-            If tempres.Name <> "" Or Not IsNothing(tempres.Name) Then exm = exm & tempres.Name
-            If tempres.LastName <> "" Or Not IsNothing(tempres.LastName) Then exm = exm & " " & tempres.LastName
-            If tempres.FullAddress <> "" Or Not IsNothing(tempres.FullAddress) Then exm = exm & vbNewLine & tempres.FullAddress
+            If tempres.Name <> "" AndAlso Not IsNothing(tempres.Name) Then exm = exm & tempres.Name
+            If tempres.LastName <> "" AndAlso Not IsNothing(tempres.LastName) Then exm = exm & " " & tempres.LastName
+            If tempres.FullAddress <> "" AndAlso Not IsNothing(tempres.FullAddress) Then exm = exm & vbNewLine & tempres.FullAddress
 
         Catch ex As FaultException(Of SazmanService.ValidationFault)
             Dim faults As SazmanService.ValidaitonFaultItem() = ex.Detail.ValidaitonFaultItems
