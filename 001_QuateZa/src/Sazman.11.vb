@@ -17,10 +17,11 @@ Partial Public Class Sazman
 
         ' The Catch blocks run from the specific fault types to FaultException and then Exception,
         ' so each fault type reaches its own handler and not a broader one.
+        Dim cl As SazmanService.TRNServiceClient = Nothing
         Try
             Log(StringTable.GetText(4452))
 
-            Dim cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
+            cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
             cl.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             cl.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             cl.Open()
@@ -72,6 +73,8 @@ Partial Public Class Sazman
             Dim FaultEx = ex
 
             errors += FaultEx.Message & StringTable.GetText(17628)
+        Finally
+            If cl IsNot Nothing AndAlso cl.State <> CommunicationState.Closed Then cl.Abort()
         End Try
         Return Tuple.Create(Of String, String, Boolean)(CheckModels, errors, check)
 
@@ -86,10 +89,11 @@ Partial Public Class Sazman
         Dim CheckModels As String = ""
         Dim errors As String = ""
 
+        Dim cl As SazmanService.TRNServiceClient = Nothing
         Try
             Log(StringTable.GetText(4452))
 
-            Dim cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
+            cl = New SazmanService.TRNServiceClient(Sazman.binding, Sazman.adress)
             cl.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             cl.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             cl.Open()
@@ -142,6 +146,8 @@ Partial Public Class Sazman
             Dim FaultEx = ex
 
             errors += FaultEx.Message & StringTable.GetText(17628)
+        Finally
+            If cl IsNot Nothing AndAlso cl.State <> CommunicationState.Closed Then cl.Abort()
         End Try
         Return Tuple.Create(Of String, String, Boolean)(CheckModels, errors, check)
 

@@ -12,9 +12,10 @@ Partial Public Class Sazman
     Public Shared Async Function StartNowAsync() As Task(Of Tuple(Of String, String))
         Dim msg = ""
         Dim Result = ""
+        Dim soap As TRNServiceClient = Nothing
         Try
             Console.WriteLine($"----------------start of StartNowAsync-----------------")
-            Dim soap As New TRNServiceClient(binding, adress)
+            soap = New TRNServiceClient(binding, adress)
             soap.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             soap.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             soap.Open()
@@ -44,6 +45,8 @@ Partial Public Class Sazman
         Catch ex As Exception
             Dim e = ex
             msg &= e.Message + " "
+        Finally
+            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
         End Try
         Return New Tuple(Of String, String)(Result, msg)
     End Function

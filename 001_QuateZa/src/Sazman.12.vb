@@ -13,9 +13,10 @@ Partial Public Class Sazman
         ' The catch clauses are tested in order. FaultException(Of T) derives from FaultException,
         ' so the typed faults must stay above the plain FaultException, and Exception must stay
         ' last, or the specific handlers never run.
+        Dim soap As TRNServiceClient = Nothing
         Try
             Console.WriteLine($"----------------start of SavePayAsync-----------------")
-            Dim soap As New TRNServiceClient(binding, adress)
+            soap = New TRNServiceClient(binding, adress)
             ' Credentials must be set before Open. Once the client is opened, WCF makes its
             ' credentials read-only.
             soap.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -49,6 +50,8 @@ Partial Public Class Sazman
         Catch ex As Exception
             Dim e = ex
             msg &= e.Message + " "
+        Finally
+            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
         End Try
 
         ' Callers should check for an empty first item rather than a non-empty message, because a
@@ -62,9 +65,10 @@ Partial Public Class Sazman
     Public Shared Async Function deletefish(ByVal receiptId As Long) As Task(Of Tuple(Of Boolean, String))
         Dim msg = ""
         Dim Result = False
+        Dim soap As TRNServiceClient = Nothing
         Try
             Console.WriteLine($"----------------start of DeletePayAsync-----------------")
-            Dim soap As New TRNServiceClient(binding, adress)
+            soap = New TRNServiceClient(binding, adress)
             soap.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             soap.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             soap.Open()
@@ -93,6 +97,8 @@ Partial Public Class Sazman
         Catch ex As Exception
             Dim e = ex
             msg &= e.Message + " "
+        Finally
+            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
         End Try
         Return New Tuple(Of Boolean, String)(Result, msg)
     End Function

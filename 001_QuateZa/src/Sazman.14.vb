@@ -12,9 +12,10 @@ Partial Public Class Sazman
         Dim st As String = ""
         Dim shmarandeposshperio As String = ""
         Dim doneTasefi As Boolean = False
+        Dim trnServiceClient As SazmanService.TRNServiceClient = Nothing
         Try
             Log(StringTable.GetString(4452))
-            Dim trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
+            trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
             ' The company's credentials are stored encrypted and decrypted here on every call.
             trnServiceClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             trnServiceClient.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
@@ -98,6 +99,8 @@ Partial Public Class Sazman
             msg01 += faultex.Message & StringTable.GetString(17628)
         Catch ex As Exception
             msg01 += ex.Message & StringTable.GetString(17628)
+        Finally
+            If trnServiceClient IsNot Nothing AndAlso trnServiceClient.State <> CommunicationState.Closed Then trnServiceClient.Abort()
         End Try
 
         Return New Tuple(Of String, String, String)(st, msg01, shmarandeposshperio)
@@ -110,9 +113,10 @@ Partial Public Class Sazman
         Dim msg01 As String = ""
         Dim shmarandeposshbody As String = ""
         Dim doneTasefi As Boolean = False
+        Dim trnServiceClient As SazmanService.TRNServiceClient = Nothing
         Try
             Log(StringTable.GetString(4452))
-            Dim trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
+            trnServiceClient = New SazmanService.TRNServiceClient(CType(binding, Binding), adress)
             trnServiceClient.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             trnServiceClient.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             trnServiceClient.Open()
@@ -154,6 +158,8 @@ Partial Public Class Sazman
             Else
                 msg01 += ex.Message & StringTable.GetString(17628)
             End If
+        Finally
+            If trnServiceClient IsNot Nothing AndAlso trnServiceClient.State <> CommunicationState.Closed Then trnServiceClient.Abort()
         End Try
         Return New Tuple(Of String, String)(shmarandeposshbody, msg01)
     End Function

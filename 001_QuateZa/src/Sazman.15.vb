@@ -54,9 +54,10 @@ Partial Public Class Sazman
         dt.Columns.Add(col16)
         dt.Columns.Add(col17)
 
+        Dim kc As QuateZa.SazmanService.TRNServiceClient = Nothing
         Try
             Log("K_Barnamehrizi_Sazman")
-            Dim kc As New QuateZa.SazmanService.TRNServiceClient(binding, adress)
+            kc = New QuateZa.SazmanService.TRNServiceClient(binding, adress)
             ' Credentials must be set before Open; WCF makes ClientCredentials read-only once
             ' the channel is open.
             kc.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -228,6 +229,8 @@ Partial Public Class Sazman
             Else
                 Msg &= gg.Message & vbCrLf
             End If
+        Finally
+            If kc IsNot Nothing AndAlso kc.State <> ServiceModel.CommunicationState.Closed Then kc.Abort()
         End Try
 
         Return New Tuple(Of DataTable, String, String)(dt, sh_Count, Msg)

@@ -12,8 +12,9 @@ Partial Public Class Sazman
     Public Shared Async Function otpSMS(mobilNo As String, bedehkarId As Integer) As Task(Of Tuple(Of String, String))
         Dim recivedOtp As Object = ""
         Dim innerExMessage As String = ""
+        Dim ts As SazmanService.TRNServiceClient = Nothing
         Try
-            Dim ts As New SazmanService.TRNServiceClient(binding, adress)
+            ts = New SazmanService.TRNServiceClient(binding, adress)
 
             ' Credentials are decrypted on every call and must be set before Open, because WCF
             ' makes client credentials read-only once the channel is open.
@@ -51,6 +52,8 @@ Partial Public Class Sazman
             innerExMessage = innerExMessage & (faultEx.Message & vbCrLf)
         Catch exc As Exception
             innerExMessage = innerExMessage & (exc.Message & vbCrLf)
+        Finally
+            If ts IsNot Nothing AndAlso ts.State <> CommunicationState.Closed Then ts.Abort()
         End Try
 
         ' Returns the status text first and the accumulated error lines second.
@@ -69,8 +72,9 @@ Partial Public Class Sazman
     Private Shared Async Function Inquiry_OrfOstanPriceAsync(TakingServiceCode As Integer, TakingServiceRelNo As Integer, BedehkarId As Long, Year As Integer, Quantity As Double, visitCaseDataGridCorrect As Boolean) As Task(Of Tuple(Of String, String))
         Dim innerExMessage As String = ""
         Dim KeyPriceCode As String = ""
+        Dim ts As SazmanService.TRNServiceClient = Nothing
         Try
-            Dim ts As New SazmanService.TRNServiceClient(binding, adress)
+            ts = New SazmanService.TRNServiceClient(binding, adress)
 
             ts.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             ts.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
@@ -102,6 +106,8 @@ Partial Public Class Sazman
             innerExMessage = innerExMessage & (faultEx.Message & vbCrLf)
         Catch exc As Exception
             innerExMessage = innerExMessage & (exc.Message & vbCrLf)
+        Finally
+            If ts IsNot Nothing AndAlso ts.State <> CommunicationState.Closed Then ts.Abort()
         End Try
 
         ' Returns the price as text, or an empty string on failure, followed by the error

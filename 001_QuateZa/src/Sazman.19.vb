@@ -60,8 +60,8 @@ Partial Public Class Sazman
     Public Shared Name As String = "SahebOnline"
 
     ''' <summary>
-    ''' Drops the connection of the service client made last: a call still waiting ends with its
-    ''' error text, and a client left open by a failed call is let go.
+    ''' Drops the connection of the service client made last, so a call still waiting ends with its
+    ''' error text.
     ''' </summary>
     Public Shared Sub Abort()
         Dim client = TRNServiceClient.Last
@@ -94,8 +94,9 @@ Partial Public Class Sazman
         Dim person = If(Len(codeMelli) = 11, Await Inquiry_LegalPerson2(codeMelli), Await Inquiry_RealPerson2(codeMelli))
         Dim address As String = ""
         Dim err As String = person.Item3
+        Dim client As TRNServiceClient = Nothing
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -105,6 +106,8 @@ Partial Public Class Sazman
         Catch ex As Exception
             Log(ex.Message)
             err &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
         Return New Tuple(Of String, String, String, String)(person.Item1, person.Item2, address, err)
     End Function
@@ -116,8 +119,9 @@ Partial Public Class Sazman
     Public Shared Async Function CheckWaybillAssign(trCode As String) As Task(Of Tuple(Of CheckWaybillAssignCnt, String))
         Dim result As CheckWaybillAssignCnt = Nothing
         Dim err As String = ""
+        Dim client As TRNServiceClient = Nothing
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -129,6 +133,8 @@ Partial Public Class Sazman
             Next
         Catch ex As Exception
             err &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
         If result Is Nothing Then result = New CheckWaybillAssignCnt
         Return New Tuple(Of CheckWaybillAssignCnt, String)(result, err)
@@ -141,8 +147,9 @@ Partial Public Class Sazman
     Public Shared Async Function TradeDocInformation(ReferenceDocumentNumber As String, DocumentType As Integer) As Task(Of Tuple(Of String, String))
         Dim text As String = ""
         Dim err As String = ""
+        Dim client As TRNServiceClient = Nothing
         Try
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -166,6 +173,8 @@ Partial Public Class Sazman
             Next
         Catch ex As Exception
             err &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
         Return New Tuple(Of String, String)(text, err)
     End Function

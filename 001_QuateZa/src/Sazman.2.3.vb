@@ -17,7 +17,7 @@ Partial Public Class Sazman
     Public Shared Async Function Inquiry_BarnamehTraceCode_client(ByVal Inquery1 As String, ByVal Inquery2 As String) As Task(Of Tuple(Of String, String))
         Dim Om As String = ""
         Dim OOm As String = ""
-        Dim ClientService As TRNServiceClient
+        Dim ClientService As TRNServiceClient = Nothing
         Try
             ClientService = New TRNServiceClient(binding, adress)
             ClientService.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -51,6 +51,8 @@ Partial Public Class Sazman
 
         Catch exc As Exception
             Om += exc.Message & ""
+        Finally
+            If ClientService IsNot Nothing AndAlso ClientService.State <> CommunicationState.Closed Then ClientService.Abort()
         End Try
         Return New Tuple(Of String, String)(OOm, Om)
     End Function

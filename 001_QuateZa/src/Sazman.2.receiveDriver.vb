@@ -17,10 +17,11 @@ Partial Public Class Sazman
     Public Shared Async Function receiveDriver(ByVal SmartCardNumber As String) As Task(Of Tuple(Of Str_Driver, String))
         Dim str_Driver As Str_Driver = Nothing
         Dim striError As String = ""
+        Dim client As SazmanService.TRNServiceClient = Nothing
         Try
             Dim smartCardNumberVal As String = SmartCardNumber
             Call WriteToLogFile("در حال اتصال به سازمان بار...")
-            Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
+            client = New SazmanService.TRNServiceClient(Binding, Adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -66,6 +67,8 @@ Partial Public Class Sazman
             striError &= FaultMessage.Message & vbCrLf
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
 
         Return New Tuple(Of Str_Driver, String)(str_Driver, striError)

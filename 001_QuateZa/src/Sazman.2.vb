@@ -21,9 +21,10 @@ Partial Public Class Sazman
         ShomareBeyanname = CStr(CInt(ShomareBeyanname))
         Dim striError As String = ""
         Dim strShomarePRO As String = ""
+        Dim client As SazmanService.TRNServiceClient = Nothing
         Try
             Call Log(My.Resources.str_SazmanConnection)
-            Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
+            client = New SazmanService.TRNServiceClient(Binding, Adress)
             ' The stored credentials are decrypted on every call. A new client is built and opened
             ' for each request.
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -57,6 +58,8 @@ Partial Public Class Sazman
             striError &= FaultMessage.Message & vbCrLf
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
         ' This runs after both success and failure. The Await has no ConfigureAwait(False), so it
         ' resumes on the calling context before touching the WPF cursor.
@@ -69,10 +72,11 @@ Partial Public Class Sazman
     Public Shared Async Function NavganInf(ByVal SmartCardNumber As String) As Task(Of Tuple(Of Str_Navgan, String))
         Dim str_Freighter As Str_Navgan = Nothing
         Dim striError As String = ""
+        Dim client As SazmanService.TRNServiceClient = Nothing
         Try
             Dim smartCardNumberVal As String = SmartCardNumber
             Call Log(My.Resources.str_SazmanConnection)
-            Dim client As New SazmanService.TRNServiceClient(Binding, Adress)
+            client = New SazmanService.TRNServiceClient(Binding, Adress)
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             client.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             client.Open()
@@ -129,6 +133,8 @@ Partial Public Class Sazman
             striError &= FaultMessage.Message & vbCrLf
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
 
         ' Check the error string first. On a fault, the first item holds whatever was filled

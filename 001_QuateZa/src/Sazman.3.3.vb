@@ -30,17 +30,18 @@ Partial Public Class Sazman
         ' The catch clauses run from most to least specific. The typed FaultException(Of T)
         ' handlers must stay ahead of plain FaultException and Exception, because the first
         ' matching clause wins and later ones would never be reached.
+        Dim com As SazmanService.TRNServiceClient = Nothing
         Try
             ' A new client is built for each call, and the user name and password are decrypted
             ' from the stored settings every time.
-            Dim com As New SazmanService.TRNServiceClient(binding, adress)
+            com = New SazmanService.TRNServiceClient(binding, adress)
             com.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             com.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
             com.Open()
             Dim tempres As New SazmanService.InquiryResultCnt
 
-            ' The client stays open across this await and is closed only after the reply arrives.
+            ' The client stays open across this await; a failed call leaves it to the Finally below.
             res = Await com.Inquiry_RealPersonAsync(pCodeMeli)
 
             tempres = res
@@ -78,6 +79,8 @@ Partial Public Class Sazman
             err = err & ex.Message & vbNewLine
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
+        Finally
+            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -94,8 +97,9 @@ Partial Public Class Sazman
 
         Dim res As SazmanService.InquiryResultCnt
 
+        Dim com As SazmanService.TRNServiceClient = Nothing
         Try
-            Dim com As New SazmanService.TRNServiceClient(binding, adress)
+            com = New SazmanService.TRNServiceClient(binding, adress)
             com.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             com.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
@@ -139,6 +143,8 @@ Partial Public Class Sazman
             err = err & ex.Message & vbNewLine
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
+        Finally
+            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -156,8 +162,9 @@ Partial Public Class Sazman
 
         Dim res As SazmanService.InquiryResultCnt
 
+        Dim com As SazmanService.TRNServiceClient = Nothing
         Try
-            Dim com As New SazmanService.TRNServiceClient(binding, adress)
+            com = New SazmanService.TRNServiceClient(binding, adress)
             com.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             com.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
@@ -202,6 +209,8 @@ Partial Public Class Sazman
             err = err & ex.Message & vbNewLine
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
+        Finally
+            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -216,8 +225,9 @@ Partial Public Class Sazman
         Dim err As String = ""
         Dim exm As String = ""
 
+        Dim com As SazmanService.TRNServiceClient = Nothing
         Try
-            Dim com As New SazmanService.TRNServiceClient(binding, adress)
+            com = New SazmanService.TRNServiceClient(binding, adress)
             com.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
             com.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
 
@@ -242,6 +252,8 @@ Partial Public Class Sazman
             err = err & ex.Message & vbNewLine
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
+        Finally
+            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
         End Try
         Return New Tuple(Of String, String)(exm, err)
     End Function

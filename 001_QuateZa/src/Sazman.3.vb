@@ -11,9 +11,10 @@ Partial Public Class Sazman
 
         Dim strDriver As New Str_Driver
         Dim ErrMSG As String = ""
+        Dim client As TRNServiceClient = Nothing
         Try
             Log("u8000")
-            Dim client As New TRNServiceClient(binding, adress)
+            client = New TRNServiceClient(binding, adress)
             ' Credentials must be set before Open, because WCF does not accept credential changes
             ' on an opened client.
             client.ClientCredentials.UserName.UserName = CodingWindows.Decrypt(co.BarnameOnlineId, True)
@@ -112,6 +113,8 @@ Partial Public Class Sazman
         Catch ex As Exception
             ErrMSG += ex.Message + " "
 
+        Finally
+            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
         End Try
         Return New Tuple(Of Str_Driver, String)(strDriver, ErrMSG)
     End Function

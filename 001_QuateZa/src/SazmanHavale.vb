@@ -77,13 +77,16 @@ Public Class SazmanHavale
     Private Shared Async Function Ask(Of T)(callService As Func(Of WSCompanySoapClient, Task(Of T)), failed As T) As Task(Of Tuple(Of T, String))
         Dim value As T = failed
         Dim err As String = ""
+        Dim c As WSCompanySoapClient = Nothing
         Try
-            Dim c = NewClient()
+            c = NewClient()
             Dim answer = Await callService(c)
             c.Close()
             value = answer
         Catch ex As Exception
             err = ex.Message
+        Finally
+            If c IsNot Nothing AndAlso c.State <> CommunicationState.Closed Then c.Abort()
         End Try
         Return New Tuple(Of T, String)(value, err)
     End Function
