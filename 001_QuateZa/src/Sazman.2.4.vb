@@ -17,11 +17,11 @@ Partial Public Class Sazman
             cli.ClientCredentials.UserName.Password = CodingWindows.Decrypt(co.BarnameOnlinePass, True)
             cli.Open()
             Try
-                ' Any failure of this call, service faults included, gets this one generic
-                ' message and an empty report. The typed fault handlers at the end therefore
-                ' never see faults from this call.
+                ' Any failure of this call other than a service fault gets this one generic
+                ' message and an empty report. Service faults go to the typed fault handlers at
+                ' the end.
                 data = Await cli.GetBillOfLadingByPlaqueAsync(plaqueNumber, plaqueSerial)
-            Catch ex As Exception
+            Catch ex As Exception When Not TypeOf ex Is FaultException
                 errorString += " خطایی در عملیات وجود دارد یا ناوگان غیر فعال است " & vbCrLf
                 Return New Tuple(Of String, String)(res, errorString)
             End Try
