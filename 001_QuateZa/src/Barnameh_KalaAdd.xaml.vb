@@ -449,7 +449,7 @@ Public Class Barnameh_KalaAdd
         If IsNothing(Package_form.IdM) = True Then
             Exit Sub
         End If
-        Dim x = db.Package.Where(Function(w) w.Code = CInt(Package_form.IdM)).Select(Function(s) s).FirstOrDefault
+        Dim x = db.Package.Where(Function(w) w.Code = Package_form.IdM).Select(Function(s) s).FirstOrDefault
         txtbastebandi.Tag = Package_form.IdM
         txtbastebandi.Text = x.name
     End Sub
@@ -655,7 +655,7 @@ Public Class Barnameh_KalaAdd
         Dim upfz = db.Pishfarz.Select(Function(s) s).FirstOrDefault
         txtArzesh.Text = upfz.ArzeshKala.Value
         Try
-            Dim cd = db.Package.Where(Function(w) w.Code = CInt(upfz.NoveBasteBandi)).Select(Function(s) s).FirstOrDefault
+            Dim cd = db.Package.Where(Function(w) w.Code = upfz.NoveBasteBandi).Select(Function(s) s).FirstOrDefault
             txtbastebandi.Text = cd.name
             txtbastebandi.Tag = cd.Code
         Catch ex As Exception

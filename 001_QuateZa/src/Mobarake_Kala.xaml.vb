@@ -307,13 +307,12 @@ Public Class Mobarake_Kala
         Try
 
 
-            ' closeStatus False means a goods row was picked. IdM must then convert to an Integer,
-            ' otherwise the catch leaves both fields unchanged.
+            ' closeStatus False means a goods row was picked; its code is matched as text.
             If Kala_form.closeStatus = False Then
 
 
                 Dim kl As Kala = (From values In hamlEntity.Kala
-                                  Where values.Code = CInt(Kala_form.IdM)
+                                  Where values.Code = Kala_form.IdM
                                   Select values).FirstOrDefault
 
                 txtkalaasliCode.Text = kl.Code
