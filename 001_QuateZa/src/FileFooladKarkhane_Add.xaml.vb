@@ -66,7 +66,8 @@ Public Class FileFooladKarkhane_Add
         ' When the list form is in this state, the row whose ID is vaziatValue is loaded and the
         ' dialog turns into an edit form.
         If FileFooladKarkhane_View.vaziarAdd = "ویرایش" Then
-            Dim Query = db.GarveraMogeyat.Where(Function(p) p.ID = CInt(FileFooladKarkhane_View.vaziatValue)).Select(Function(p) p).FirstOrDefault()
+            Dim editID As Integer = CInt(FileFooladKarkhane_View.vaziatValue)
+            Dim Query = db.GarveraMogeyat.Where(Function(p) p.ID = editID).Select(Function(p) p).FirstOrDefault()
 
 
             txtDateElam.Text = Sazman.tarikhSplit(Query.DateElam)
@@ -168,7 +169,8 @@ Public Class FileFooladKarkhane_Add
                     ' The row is fetched again through the same context. Entity Framework tracks
                     ' it, so the assignments below are saved by SaveChanges without an explicit
                     ' update call.
-                    Dim LogForm = db.GarveraMogeyat.Where(Function(p) p.ID = CInt(FileFooladKarkhane_View.vaziatValue)).Select(Function(p) p).FirstOrDefault()
+                    Dim editID As Integer = CInt(FileFooladKarkhane_View.vaziatValue)
+                    Dim LogForm = db.GarveraMogeyat.Where(Function(p) p.ID = editID).Select(Function(p) p).FirstOrDefault()
 
                     LogForm.DateElam = txtDateElam.Text.Replace("/", "")
                     LogForm.ajanscode = txtajanscode.Text
