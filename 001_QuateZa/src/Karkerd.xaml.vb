@@ -31,7 +31,7 @@ Public Class Karkerd
     End Sub
 
     Private Sub BtnFilter_Click(sender As Object, e As RoutedEventArgs)
-        If txtTarikhAz.Text > txtTarikhTa.Text Then
+        If txtTarikhAz.SelectedDate > txtTarikhTa.SelectedDate Then
             PersianMessageBox_Mhclass.show("تاریخ شروع نمی تواند از تاریخ پایان بزرگتر باشد", "", 0, 1)
             Exit Sub
         End If
