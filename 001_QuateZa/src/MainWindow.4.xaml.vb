@@ -37,14 +37,7 @@ Partial Public Class MainWindow
         Dim query As String = IrTxt10 & Trim(_Code_Bargir) & IrTxt8
 
         Dim sqlData1 As SqlCommand = New SqlCommand(query, conObj)
-        conObj.Open()
-        Dim dt As DataTable = New DataTable
-        Try
-            Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
-            dt.Load(dr2)
-        Finally
-            conObj.Close()
-        End Try
+        Dim dt As DataTable = LoadTable(sqlData1)
 
         If Convert.ToUInt32(dt.Rows.Count) < 1 Then
 
@@ -151,14 +144,7 @@ Partial Public Class MainWindow
         Dim query As String = IrTxt11 & Trim(_Code_Cities) & IrTxt8
 
         Dim sqlData1 As SqlCommand = New SqlCommand(query, conObj)
-        conObj.Open()
-        Dim dt As DataTable = New DataTable
-        Try
-            Dim dr2 As SqlDataReader = sqlData1.ExecuteReader(CommandBehavior.CloseConnection)
-            dt.Load(dr2)
-        Finally
-            conObj.Close()
-        End Try
+        Dim dt As DataTable = LoadTable(sqlData1)
 
         If Convert.ToUInt32(dt.Rows.Count) < 1 Then
 

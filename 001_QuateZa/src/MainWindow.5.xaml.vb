@@ -129,15 +129,7 @@ Partial Public Class MainWindow
         sql = "SELECT * " & "FROM DataSources.Kala where VID>@VID" & " order by VID"
         Dim ct As New SqlCommand(sql, conObj)
         ct.Parameters.AddWithValue("@VID", Trim(ShomareVaredateKalaDarCommunicator))
-        conObj.Open()
-        Dim davar As SqlDataReader
-        Dim t As New DataTable
-        Try
-            davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
-            t.Load(davar)
-        Finally
-            conObj.Close()
-        End Try
+        Dim t As DataTable = LoadTable(ct)
         If (Convert.ToUInt32(t.Rows.Count) >= 1) Then
             For Each row As DataRow In t.Rows
 
@@ -244,15 +236,7 @@ Partial Public Class MainWindow
         sql = "SELECT * " & "FROM DataSources.dastorolamalshahr where VID>@VID" & " order by VID"
         Dim ct As New SqlCommand(sql, conObj)
         ct.Parameters.AddWithValue("@VID", Trim(ShomareVaredateNumberCityDarCommunicator))
-        conObj.Open()
-        Dim davar As SqlDataReader
-        Dim t As New DataTable
-        Try
-            davar = ct.ExecuteReader(CommandBehavior.CloseConnection)
-            t.Load(davar)
-        Finally
-            conObj.Close()
-        End Try
+        Dim t As DataTable = LoadTable(ct)
         If (Convert.ToUInt32(t.Rows.Count) >= 1) Then
             For Each row As DataRow In t.Rows
 

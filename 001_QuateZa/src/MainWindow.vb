@@ -11,25 +11,31 @@ Partial Public Class MainWindow
     Private c49661eaa8063c20add6935a35a3c5bdc As String
     Public Shared conObj As SqlConnection
 
+    ''' <summary>
+    ''' Opens the shared conObj, buffers the command's rows and closes conObj again, also when the
+    ''' query or the load fails.
+    ''' </summary>
+    Private Shared Function LoadTable(command As SqlCommand) As DataTable
+        Dim table As New DataTable
+        conObj.Open()
+        Try
+            table.Load(command.ExecuteReader())
+        Finally
+            conObj.Close()
+        End Try
+        Return table
+    End Function
+
     Public Sub C_Ostan()
 
         Dim QS As String
         QS = "SELECT * FROM " + Trim(c99232e9058baf54ec1cd98e8e61a9c3c) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
-        conObj.Open()
-        ' CloseConnection closes conObj when the reader closes, and Finally closes it when the
-        ' query or Load fails. Open throws if the shared connection is already open, so these
-        ' methods must not overlap.
-        Dim tbl As New DataTable
-        Try
-            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-            ' Load buffers every source row in memory, so no reader is held open while the
-            ' SaveChanges calls below run.
-            tbl.Load(re)
-        Finally
-            conObj.Close()
-        End Try
+        ' Open throws if the shared connection is already open, so these methods must not
+        ' overlap. LoadTable buffers every source row in memory, so no reader is held open while
+        ' the SaveChanges calls below run.
+        Dim tbl As DataTable = LoadTable(ComObj)
         ' An empty source table changes nothing. Local rows missing from the source are never
         ' removed; they are only added or updated.
         If tbl.Rows.Count() >= 1 Then
@@ -107,14 +113,7 @@ Partial Public Class MainWindow
         QS = "SELECT * FROM " + Trim(c53a9de82f96a96a4122ecfce9f6ce314) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
-        conObj.Open()
-        Dim tbl As New DataTable
-        Try
-            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-            tbl.Load(re)
-        Finally
-            conObj.Close()
-        End Try
+        Dim tbl As DataTable = LoadTable(ComObj)
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
@@ -184,14 +183,7 @@ Partial Public Class MainWindow
         QS = "SELECT * FROM " + Trim(c10dd0c922494ec6924db07f00db07dcf) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
-        conObj.Open()
-        Dim tbl As New DataTable
-        Try
-            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-            tbl.Load(re)
-        Finally
-            conObj.Close()
-        End Try
+        Dim tbl As DataTable = LoadTable(ComObj)
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
@@ -262,14 +254,7 @@ Partial Public Class MainWindow
         QS = "SELECT * FROM " + Trim(c49661eaa8063c20add6935a35a3c5bdc) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
-        conObj.Open()
-        Dim tbl As New DataTable
-        Try
-            Dim re As SqlDataReader = ComObj.ExecuteReader(CommandBehavior.CloseConnection)
-            tbl.Load(re)
-        Finally
-            conObj.Close()
-        End Try
+        Dim tbl As DataTable = LoadTable(ComObj)
         If tbl.Rows.Count() >= 1 Then
             For Each Row As DataRow In tbl.Rows
 
