@@ -901,12 +901,7 @@ Public Class Barnameh_KalaAdd
 
             If result = True Then
                 btnBarIMG.Tag = "1"
-                barImage.BeginInit()
-                barImage.CacheOption = BitmapCacheOption.OnLoad
-                Using fsImg = System.IO.File.OpenRead(s.FileName)
-                    barImage.StreamSource = fsImg
-                    barImage.EndInit()
-                End Using
+                barImage = ToImage(System.IO.File.ReadAllBytes(s.FileName))
                 bi = barImage
                 Dim smhc = PersianMessageBox_Mhclass.Show("تصویر با موفقیت بارگزاری شد.", "", MsgMhButton.OK, MsgMhIcon.Information)
 

@@ -567,12 +567,24 @@ Public Class Moshakhasat
     Private Sub txtAdress_GotFocus(sender As Object, e As RoutedEventArgs) Handles txtAdress.GotFocus
     End Sub
 
+    ''' <summary>
+    ''' Reads the picked picture whole, so the file is closed again at once.
+    ''' </summary>
+    Private Shared Function ImageFromFile(fileName As String) As BitmapImage
+        Dim image As New BitmapImage
+        image.BeginInit()
+        image.CacheOption = BitmapCacheOption.OnLoad
+        Using stream As FileStream = File.OpenRead(fileName)
+            image.StreamSource = stream
+            image.EndInit()
+        End Using
+        Return image
+    End Function
+
     Private Sub btnNameSahebZob_Click(sender As Object, e As RoutedEventArgs)
         Try
-            ' The new image is built in a local and put in the field only after a file is picked.
-            ' A cancelled dialog leaves FileName empty, which FileInfo rejects, so the empty catch
-            ' ends the handler before the Select.
-            Dim newImgZob As New BitmapImage
+            ' The field is replaced only after a file is picked. A cancelled dialog leaves FileName
+            ' empty, which FileInfo rejects, so the empty catch ends the handler before the Select.
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -588,15 +600,8 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebZob.Tag = "1"
-                    newImgZob.BeginInit()
-                    ' The image reads from the open file stream during EndInit. The Shared copy is
-                    ' set so the view window shows the new pick before saving.
-                    newImgZob.CacheOption = BitmapCacheOption.OnLoad
-                    Using fsZob As FileStream = File.OpenRead(ofdd.FileName)
-                        newImgZob.StreamSource = fsZob
-                        newImgZob.EndInit()
-                    End Using
-                    _ImgZob = newImgZob
+                    ' The Shared copy is set so the view window shows the new pick before saving.
+                    _ImgZob = ImageFromFile(ofdd.FileName)
                     bi_Zob = _ImgZob
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
 
@@ -613,7 +618,6 @@ Public Class Moshakhasat
     End Sub
     Private Sub btnNameSahebFoolad_Click(sender As Object, e As RoutedEventArgs)
         Try
-            Dim newImgFoolad As New BitmapImage
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -628,13 +632,7 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebFoolad.Tag = "1"
-                    newImgFoolad.BeginInit()
-                    newImgFoolad.CacheOption = BitmapCacheOption.OnLoad
-                    Using fsFoolad As FileStream = File.OpenRead(ofdd.FileName)
-                        newImgFoolad.StreamSource = fsFoolad
-                        newImgFoolad.EndInit()
-                    End Using
-                    _ImgFoolad = newImgFoolad
+                    _ImgFoolad = ImageFromFile(ofdd.FileName)
                     bi_Foolad = _ImgFoolad
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
                     btnDelFoolad.Visibility = Visibility.Visible
@@ -649,7 +647,6 @@ Public Class Moshakhasat
     End Sub
     Private Sub btnNameSahebSayer_Click(sender As Object, e As RoutedEventArgs)
         Try
-            Dim newImgSayer As New BitmapImage
             Dim ofdd As New Microsoft.Win32.OpenFileDialog
             ofdd.FileName = ""
             ofdd.DefaultExt = ".Jpeg"
@@ -664,13 +661,7 @@ Public Class Moshakhasat
             Select Case dddd
                 Case True
                     btnNameSahebSayer.Tag = "1"
-                    newImgSayer.BeginInit()
-                    newImgSayer.CacheOption = BitmapCacheOption.OnLoad
-                    Using fsSayer As FileStream = File.OpenRead(ofdd.FileName)
-                        newImgSayer.StreamSource = fsSayer
-                        newImgSayer.EndInit()
-                    End Using
-                    _imgSayer = newImgSayer
+                    _imgSayer = ImageFromFile(ofdd.FileName)
                     bi_Sayer = _imgSayer
                     Dim result As MessageBoxResult = PersianMessageBox_Mhclass.Show("تصویر انتخابی با موفقیت اضافه شد", "", 0, 0)
                     btnDelSayer.Visibility = Visibility.Visible
