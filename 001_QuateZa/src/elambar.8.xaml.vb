@@ -133,8 +133,8 @@ Partial Public Class elambar
             End Using
         Catch ex As Exception
             ' Any failure, including an error status that GetResponse raises as WebException,
-            ' gives an empty string, so callers cannot tell a failure from an empty reply.
-            Return ""
+            ' is passed on to the caller, so it is not mistaken for an empty reply.
+            Throw
         End Try
     End Function
 End Class
