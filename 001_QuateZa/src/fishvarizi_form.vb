@@ -62,7 +62,7 @@ Partial Public Class Fishvarizi_form
             Try
 
                 ' Matched by tracking code rather than ID, the value the server deleted.
-                db.Fish.Remove(db.Fish.FirstOrDefault(Function(x) x.CodeRahgiri = cod))
+                db.Fish.Remove(db.Fish.FirstOrDefault(Function(x) x.CodeRahgiri = rec.CodeRahgiri))
                 db.SaveChanges()
             Catch ex As Exception
                 PersianMessageBox_Mhclass.Show("فیش در سازمان حذف گردید ولی به دلایل فنی در بانک اطلاعاتی حذف نشد", "", PersianMessageBox_Mhclass.MsgMhButton.Ok, PersianMessageBox_Mhclass.MsgMhIcon.Information)
