@@ -23,7 +23,10 @@ Public Class masiryabClass
             response = request.GetResponse()
         Catch ex As WebException
             If ex.Response IsNot Nothing Then
-                Dim Raeponse As String = New System.IO.StreamReader(ex.Response.GetResponseStream()).ReadToEnd().ToString()
+                Using errReader As New System.IO.StreamReader(ex.Response.GetResponseStream())
+                    Dim Raeponse As String = errReader.ReadToEnd().ToString()
+                End Using
+                ex.Response.Close()
             End If
             ' Any failed call, including HTTP error statuses, returns only the exception message.
             Return ex.Message.ToString()
@@ -32,8 +35,11 @@ Public Class masiryabClass
         dataStream = response.GetResponseStream()
         Dim reader As New System.IO.StreamReader(dataStream)
         Dim responseFromServer As String = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         Dim Masiryabresult = Newtonsoft.Json.JsonConvert.DeserializeObject(responseFromServer)
         If IsNothing(Masiryabresult) = False Then
+            Return responseFromServer
         Else
             ' An empty reply body deserializes to Nothing.
             Return ""
