@@ -27,6 +27,9 @@ Public Class showmap
         timer1.Start()
 
     End Sub
+    Private Sub showmap_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+        timer1.Stop()
+    End Sub
     Private Async Function scr() As Task
 
         Try
