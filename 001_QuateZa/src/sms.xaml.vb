@@ -126,6 +126,9 @@ Public Class sms
         dt.Stop()
         Me.Close()
     End Sub
+    Private Sub sms_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+        dt.Stop()
+    End Sub
     Dim bill_get As Boolean = False
 
     Private Sub btnpay_Click(sender As Object, e As RoutedEventArgs)
@@ -157,7 +160,7 @@ Public Class sms
         ' The total adds a 10% fee, e.g. 150,000 becomes 165,000. At the top limit of 100,000,000,
         ' the product of 1,000,000,000 still fits in an Integer.
         Dim price_finally As Double = Integer.Parse(txtprice.Text.Replace(",", "")) + ((Integer.Parse(txtprice.Text.Replace(",", "")) * 10) / 100) ' افزایش ۱۰ درصد برای هزینه تراکنش
-        Dim price_tooman As String = Integer.Parse(price_finally).ToString("n0") & " تومان"
+        Dim price_tooman As String = price_finally.ToString("n0") & " تومان"
         Dim result1 As MessageBoxResult = PersianMessageBox_Mhclass.Show("آیا پرداخت " & price_tooman & " مورد تایید است؟", "", PersianMessageBox_Mhclass.MsgMhButton.OKCancel, PersianMessageBox_Mhclass.MsgMhIcon.Question)
         If result1 = MessageBoxResult.OK Then
             Dim ci As CompanyInf = (From l In db.CompanyInf Select l).FirstOrDefault
