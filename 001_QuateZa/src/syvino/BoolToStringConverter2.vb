@@ -11,7 +11,7 @@ Public Class BoolToStringConverter2
           parameter As Object, culture As CultureInfo) As Object _
           Implements IValueConverter.Convert
 
-        Dim valueString As String = value.ToString()
+        Dim valueString As String = If(value?.ToString(), String.Empty)
 
         Try
             If IsNumeric(valueString) Then
