@@ -50,8 +50,9 @@ Partial Public Class Barnameh_form
             Try
 
                 CitySend = txtCitySend.Text
-                ' The Tag is converted to Integer here, so a non-numeric Tag throws and lands in
+                ' The Tag is converted to Integer here, so a missing or non-numeric Tag throws and lands in
                 ' the "origin not selected" warning below.
+                If txtCitySend.Tag Is Nothing Then Throw New InvalidOperationException()
                 CitySendVahed = txtCitySend.Tag
             Catch ex As Exception
                 Dim dr As MessageBoxResult = PersianMessageBox_Mhclass.Show("مبداء انتخاب نشده است", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
@@ -72,6 +73,7 @@ Partial Public Class Barnameh_form
             Dim CodeVahedBardar As Integer = 0
             Try
                 VahedBardar = txtNameBargir.Text
+                If txtNameBargir.Tag Is Nothing Then Throw New InvalidOperationException()
                 CodeVahedBardar = txtNameBargir.Tag
             Catch ex As Exception
                 Dim dr As MessageBoxResult = PersianMessageBox_Mhclass.Show("واحد بارگیر انتخاب نشده است", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
@@ -122,9 +124,11 @@ Partial Public Class Barnameh_form
             Dim ss As New ShowTonPrice
             ss.ShowDialog(msg)
         Catch ex As Exception
-            ' Any other exception in this method shows this single warning, including one thrown
+            ' Any other exception in this method shows its own message, including one thrown
             ' during the inquiry itself.
-            PersianMessageBox_Mhclass.Show("واحد تراکتور خود را وارد نمایید", "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
+            PersianMessageBox_Mhclass.Show(ex.Message, "توجه", MsgMhButton.OK, MsgMhIcon.Warning)
+        Finally
+            busyIndicator.IsBusy = False
         End Try
 
 
