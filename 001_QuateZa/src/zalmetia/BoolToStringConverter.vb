@@ -14,7 +14,7 @@ Namespace zalmetia
         End Property
 
         Public Function Convert(ByVal value As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
-            If value("").Equals(True) Then
+            If value.Equals(True) Then
                 Return ""
             Else
                 Return ""
