@@ -43,6 +43,7 @@ Partial Public Class elambar
             Try
                 response = Await request.GetResponseAsync()
             Catch wex As WebException
+                If wex.Response Is Nothing Then Return "Error:" + wex.Message
                 Using errResponse As WebResponse = wex.Response, errReader As New StreamReader(errResponse.GetResponseStream())
                     html = errReader.ReadToEnd().ToString()
                 End Using
@@ -66,8 +67,7 @@ Partial Public Class elambar
                                                         username As String, misc As String) As Task(Of permit_carriage_inquiry_result)
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
                                                SecurityProtocolType.Tls11 Or
-                                               SecurityProtocolType.Tls12 Or
-                                               SecurityProtocolType.Ssl3
+                                               SecurityProtocolType.Tls12
 
         ConnectionString_Naver()
 
@@ -108,13 +108,21 @@ Partial Public Class elambar
             Try
                 response = request.GetResponse()
             Catch wex As WebException
-                Dim html = New StreamReader(wex.Response.GetResponseStream()).ReadToEnd().ToString()
+                return_result.isSuccess = False
+                return_result.Message = wex.Message
+                If wex.Response Is Nothing Then Return return_result
+                Using errResponse As WebResponse = wex.Response, errReader As New StreamReader(errResponse.GetResponseStream())
+                    return_result.Message = errReader.ReadToEnd()
+                End Using
                 Return return_result
             End Try
 
-            Dim dataStream = response.GetResponseStream()
-            Dim reader As New StreamReader(dataStream)
-            Dim Card_responseFromServer As String = reader.ReadToEnd()
+            Dim Card_responseFromServer As String
+            Using response
+                Using reader As New StreamReader(response.GetResponseStream())
+                    Card_responseFromServer = reader.ReadToEnd()
+                End Using
+            End Using
             Dim jsonData = JsonConvert.DeserializeObject(Card_responseFromServer)
 
 
