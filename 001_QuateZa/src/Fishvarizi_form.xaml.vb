@@ -95,7 +95,7 @@ Partial Public Class Fishvarizi_form
 					Exit Sub
 				End If
 				Try
-					Dim mancodedb = db.Fish.Where(Function(p) p.CodeRahgiri = rahgiriID).Select(Function(p) p).FirstOrDefault
+					Dim mancodedb = db.Fish.Where(Function(p) p.CodeRahgiri = mancode.CodeRahgiri).Select(Function(p) p).FirstOrDefault
 					Dim deletemancodedb = db.Fish.Remove(mancodedb)
 					Dim x = db.SaveChanges
 				Catch ex As Exception
