@@ -74,7 +74,7 @@ Partial Public Class Sazman
 
             errors += FaultEx.Message & StringTable.GetText(17628)
         Finally
-            If cl IsNot Nothing AndAlso cl.State <> CommunicationState.Closed Then cl.Abort()
+            AbortUnlessClosed(cl)
         End Try
         Return Tuple.Create(Of String, String, Boolean)(CheckModels, errors, check)
 
@@ -147,7 +147,7 @@ Partial Public Class Sazman
 
             errors += FaultEx.Message & StringTable.GetText(17628)
         Finally
-            If cl IsNot Nothing AndAlso cl.State <> CommunicationState.Closed Then cl.Abort()
+            AbortUnlessClosed(cl)
         End Try
         Return Tuple.Create(Of String, String, Boolean)(CheckModels, errors, check)
 

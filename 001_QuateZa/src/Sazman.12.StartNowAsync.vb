@@ -46,7 +46,7 @@ Partial Public Class Sazman
             Dim e = ex
             msg &= e.Message + " "
         Finally
-            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
+            AbortUnlessClosed(soap)
         End Try
         Return New Tuple(Of String, String)(Result, msg)
     End Function

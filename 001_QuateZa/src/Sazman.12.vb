@@ -51,7 +51,7 @@ Partial Public Class Sazman
             Dim e = ex
             msg &= e.Message + " "
         Finally
-            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
+            AbortUnlessClosed(soap)
         End Try
 
         ' Callers should check for an empty first item rather than a non-empty message, because a
@@ -98,7 +98,7 @@ Partial Public Class Sazman
             Dim e = ex
             msg &= e.Message + " "
         Finally
-            If soap IsNot Nothing AndAlso soap.State <> CommunicationState.Closed Then soap.Abort()
+            AbortUnlessClosed(soap)
         End Try
         Return New Tuple(Of Boolean, String)(Result, msg)
     End Function

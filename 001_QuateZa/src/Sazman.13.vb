@@ -62,7 +62,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
 
         Return New Tuple(Of String, String)(res, resErrors)
@@ -107,7 +107,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
 
         ' Every failure leaves ResultStr empty, and an empty result maps to False. False on its

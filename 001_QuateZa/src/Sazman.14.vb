@@ -100,7 +100,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             msg01 += ex.Message & StringTable.GetString(17628)
         Finally
-            If trnServiceClient IsNot Nothing AndAlso trnServiceClient.State <> CommunicationState.Closed Then trnServiceClient.Abort()
+            AbortUnlessClosed(trnServiceClient)
         End Try
 
         Return New Tuple(Of String, String, String)(st, msg01, shmarandeposshperio)
@@ -159,7 +159,7 @@ Partial Public Class Sazman
                 msg01 += ex.Message & StringTable.GetString(17628)
             End If
         Finally
-            If trnServiceClient IsNot Nothing AndAlso trnServiceClient.State <> CommunicationState.Closed Then trnServiceClient.Abort()
+            AbortUnlessClosed(trnServiceClient)
         End Try
         Return New Tuple(Of String, String)(shmarandeposshbody, msg01)
     End Function

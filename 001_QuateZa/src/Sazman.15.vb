@@ -230,7 +230,7 @@ Partial Public Class Sazman
                 Msg &= gg.Message & vbCrLf
             End If
         Finally
-            If kc IsNot Nothing AndAlso kc.State <> ServiceModel.CommunicationState.Closed Then kc.Abort()
+            AbortUnlessClosed(kc)
         End Try
 
         Return New Tuple(Of DataTable, String, String)(dt, sh_Count, Msg)

@@ -53,7 +53,7 @@ Partial Public Class Sazman
         Catch exc As Exception
             innerExMessage = innerExMessage & (exc.Message & vbCrLf)
         Finally
-            If ts IsNot Nothing AndAlso ts.State <> CommunicationState.Closed Then ts.Abort()
+            AbortUnlessClosed(ts)
         End Try
 
         ' Returns the status text first and the accumulated error lines second.
@@ -107,7 +107,7 @@ Partial Public Class Sazman
         Catch exc As Exception
             innerExMessage = innerExMessage & (exc.Message & vbCrLf)
         Finally
-            If ts IsNot Nothing AndAlso ts.State <> CommunicationState.Closed Then ts.Abort()
+            AbortUnlessClosed(ts)
         End Try
 
         ' Returns the price as text, or an empty string on failure, followed by the error

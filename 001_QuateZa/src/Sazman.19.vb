@@ -69,6 +69,14 @@ Partial Public Class Sazman
     End Sub
 
     ''' <summary>
+    ''' Lets go a service client that a call left open or faulted; one that closed normally, or
+    ''' none at all, stays as it is.
+    ''' </summary>
+    Friend Shared Sub AbortUnlessClosed(client As ICommunicationObject)
+        If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+    End Sub
+
+    ''' <summary>
     ''' The trace line each service call writes before it connects.
     ''' </summary>
     Private Shared Sub Log(text As String)
@@ -107,7 +115,7 @@ Partial Public Class Sazman
             Log(ex.Message)
             err &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
         Return New Tuple(Of String, String, String, String)(person.Item1, person.Item2, address, err)
     End Function
@@ -134,7 +142,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
         If result Is Nothing Then result = New CheckWaybillAssignCnt
         Return New Tuple(Of CheckWaybillAssignCnt, String)(result, err)
@@ -174,7 +182,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
         Return New Tuple(Of String, String)(text, err)
     End Function

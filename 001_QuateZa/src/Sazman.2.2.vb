@@ -66,9 +66,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             resErrors = resErrors & ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then
-                client.Abort()
-            End If
+            AbortUnlessClosed(client)
         End Try
 
         Return New Tuple(Of String, String, String)(ResultStr, QPin, resErrors)

@@ -52,7 +52,7 @@ Partial Public Class Sazman
         Catch exc As Exception
             Om += exc.Message & ""
         Finally
-            If ClientService IsNot Nothing AndAlso ClientService.State <> CommunicationState.Closed Then ClientService.Abort()
+            AbortUnlessClosed(ClientService)
         End Try
         Return New Tuple(Of String, String)(OOm, Om)
     End Function

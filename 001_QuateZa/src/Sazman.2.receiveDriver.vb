@@ -68,7 +68,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
 
         Return New Tuple(Of Str_Driver, String)(str_Driver, striError)

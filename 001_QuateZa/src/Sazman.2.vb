@@ -59,7 +59,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
         ' This runs after both success and failure. The Await has no ConfigureAwait(False), so it
         ' resumes on the calling context before touching the WPF cursor.
@@ -134,7 +134,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             striError &= ex.Message & vbCrLf
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
 
         ' Check the error string first. On a fault, the first item holds whatever was filled

@@ -80,7 +80,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
         Finally
-            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
+            AbortUnlessClosed(com)
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -144,7 +144,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
         Finally
-            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
+            AbortUnlessClosed(com)
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -210,7 +210,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
         Finally
-            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
+            AbortUnlessClosed(com)
         End Try
         Return New Tuple(Of String, String, Boolean)(exm, err, isS)
 
@@ -253,7 +253,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             err = err & ex.Message & vbNewLine
         Finally
-            If com IsNot Nothing AndAlso com.State <> CommunicationState.Closed Then com.Abort()
+            AbortUnlessClosed(com)
         End Try
         Return New Tuple(Of String, String)(exm, err)
     End Function

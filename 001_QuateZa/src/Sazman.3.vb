@@ -114,7 +114,7 @@ Partial Public Class Sazman
             ErrMSG += ex.Message + " "
 
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
         Return New Tuple(Of Str_Driver, String)(strDriver, ErrMSG)
     End Function

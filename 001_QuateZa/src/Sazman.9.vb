@@ -74,7 +74,7 @@ Partial Public Class Sazman
         Catch ex As Exception
             error_validation &= ex.Message & " "
         Finally
-            If client IsNot Nothing AndAlso client.State <> CommunicationState.Closed Then client.Abort()
+            AbortUnlessClosed(client)
         End Try
 
         Return New Tuple(Of String, String, Boolean)(error_detailed, error_validation, result)

@@ -116,7 +116,7 @@ Innercall:
             str += exx2.Message.ToString()
 
         Finally
-            If v IsNot Nothing AndAlso v.State <> CommunicationState.Closed Then v.Abort()
+            AbortUnlessClosed(v)
         End Try
 #End Region
         ' If the call failed, r is still empty. Callers must check the message text to tell
@@ -193,7 +193,7 @@ Innercall:
             str += exx2.Message.ToString()
 
         Finally
-            If v IsNot Nothing AndAlso v.State <> CommunicationState.Closed Then v.Abort()
+            AbortUnlessClosed(v)
         End Try
         ' On any caught fault, r is the default InquiryResponse created above.
         Return New Tuple(Of InquiryResponse, String)(r, str)

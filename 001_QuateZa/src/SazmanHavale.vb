@@ -86,7 +86,7 @@ Public Class SazmanHavale
         Catch ex As Exception
             err = ex.Message
         Finally
-            If c IsNot Nothing AndAlso c.State <> CommunicationState.Closed Then c.Abort()
+            Sazman.AbortUnlessClosed(c)
         End Try
         Return New Tuple(Of T, String)(value, err)
     End Function
