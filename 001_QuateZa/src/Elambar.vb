@@ -7,6 +7,17 @@ Imports Newtonsoft.Json
 Partial Public Class elambar
     Inherits System.Windows.Window
 
+    ''' <summary>
+    ''' The whole text of a service's reply, read before the reply is closed.
+    ''' </summary>
+    Private Shared Function ReadResponseText(response As WebResponse) As String
+        Using response
+            Using reader As New StreamReader(response.GetResponseStream())
+                Return reader.ReadToEnd()
+            End Using
+        End Using
+    End Function
+
 #Region "getToken"
 
     Public Shared Function BarPinNew_wasteWaybill(adress As String, apikey As String, waybillNumber As String, waybillSerial As String, trackingNumber As String) As String
@@ -123,11 +134,7 @@ Partial Public Class elambar
         Catch ex As WebException
             Dim error_Details As String
             If ex.Response IsNot Nothing Then
-                Using errorResponse As WebResponse = ex.Response
-                    Using errorReader As New StreamReader(errorResponse.GetResponseStream)
-                        error_Details = errorReader.ReadToEnd().ToString
-                    End Using
-                End Using
+                error_Details = ReadResponseText(ex.Response)
             Else
                 error_Details = ex.Message
             End If
@@ -139,13 +146,7 @@ Partial Public Class elambar
             Return ReturnJsonObj
         End Try
 
-        Dim Res As String
-        Using response
-            Dim dataStream2 As Stream = response.GetResponseStream()
-            Using reader As New StreamReader(dataStream2)
-                Res = reader.ReadToEnd()
-            End Using
-        End Using
+        Dim Res As String = ReadResponseText(response)
 
         Dim AddeEmployee As Object = JsonConvert.DeserializeObject(Res)
 
@@ -232,11 +233,7 @@ Partial Public Class elambar
         Catch ex As WebException
             Dim error_Details As String
             If ex.Response IsNot Nothing Then
-                Using errorResponse As WebResponse = ex.Response
-                    Using errorReader As New StreamReader(errorResponse.GetResponseStream)
-                        error_Details = errorReader.ReadToEnd().ToString
-                    End Using
-                End Using
+                error_Details = ReadResponseText(ex.Response)
             Else
                 error_Details = ex.Message
             End If
@@ -249,13 +246,7 @@ Partial Public Class elambar
             Return ReturnJsonObj
         End Try
 
-        Dim Res As String
-        Using response
-            Dim dataStream2 As Stream = response.GetResponseStream()
-            Using reader As New StreamReader(dataStream2)
-                Res = reader.ReadToEnd()
-            End Using
-        End Using
+        Dim Res As String = ReadResponseText(response)
 
         Dim AddeEmployee As Object = JsonConvert.DeserializeObject(Res)
 

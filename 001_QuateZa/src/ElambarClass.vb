@@ -33,12 +33,7 @@ Partial Public Class elambar
             End Using
             ' GetResponse throws WebException on non-success HTTP status, so those replies end in
             ' the outer catch and return Nothing.
-            Dim responseText As String
-            Using response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
-                Using reader As New StreamReader(response.GetResponseStream())
-                    responseText = reader.ReadToEnd()
-                End Using
-            End Using
+            Dim responseText As String = ReadResponseText(request.GetResponse())
             Dim result As Object = JsonConvert.DeserializeObject(responseText)
             Dim permit As New BarpinNew_waybillPermitReturn
             If Not IsNothing(result) Then

@@ -60,10 +60,7 @@ Partial Public Class elambar
             resp = request.GetResponse()
         Catch ex As WebException
             If ex.Response Is Nothing Then Throw
-            Dim stream2 As String
-            Using errResp = ex.Response, errReader = New StreamReader(errResp.GetResponseStream())
-                stream2 = errReader.ReadToEnd().ToString()
-            End Using
+            Dim stream2 As String = ReadResponseText(ex.Response)
             If stream2.Contains(StringTable.GetText(8224)) Or stream2.Contains(StringTable.GetText(8335)) Then
             Else
             End If

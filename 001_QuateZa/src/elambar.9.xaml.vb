@@ -44,9 +44,7 @@ Partial Public Class elambar
                 response = Await request.GetResponseAsync()
             Catch wex As WebException
                 If wex.Response Is Nothing Then Return "Error:" + wex.Message
-                Using errResponse As WebResponse = wex.Response, errReader As New StreamReader(errResponse.GetResponseStream())
-                    html = errReader.ReadToEnd().ToString()
-                End Using
+                html = ReadResponseText(wex.Response)
                 Return "Error:" + html
             End Try
             Using response
@@ -111,18 +109,11 @@ Partial Public Class elambar
                 return_result.isSuccess = False
                 return_result.Message = wex.Message
                 If wex.Response Is Nothing Then Return return_result
-                Using errResponse As WebResponse = wex.Response, errReader As New StreamReader(errResponse.GetResponseStream())
-                    return_result.Message = errReader.ReadToEnd()
-                End Using
+                return_result.Message = ReadResponseText(wex.Response)
                 Return return_result
             End Try
 
-            Dim Card_responseFromServer As String
-            Using response
-                Using reader As New StreamReader(response.GetResponseStream())
-                    Card_responseFromServer = reader.ReadToEnd()
-                End Using
-            End Using
+            Dim Card_responseFromServer As String = ReadResponseText(response)
             Dim jsonData = JsonConvert.DeserializeObject(Card_responseFromServer)
 
 
