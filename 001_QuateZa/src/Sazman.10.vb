@@ -40,9 +40,8 @@ Partial Public Class Sazman
                 res = Await trnSvc.Inquiry_RealPersonAsync(NatCode) 'فراخوانی متد 
 
                 trnSvc.Close() 'بستن ارتباط با سرویس
-            Catch
-                trnSvc.Abort()
-                Throw
+            Finally
+                AbortUnlessClosed(trnSvc)
             End Try
 
             ' A successful call with IsSuccessful False still returns normally, so the flag is
@@ -130,9 +129,8 @@ Partial Public Class Sazman
                 res = Await trnSvc.Inquiry_LegalPersonAsync(NationalID) 'فراخوانی متد 
 
                 trnSvc.Close() 'بستن ارتباط با سرویس
-            Catch
-                trnSvc.Abort()
-                Throw
+            Finally
+                AbortUnlessClosed(trnSvc)
             End Try
 
             If res.IsSuccessful Then
