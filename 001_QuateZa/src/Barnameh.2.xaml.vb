@@ -20,7 +20,7 @@ Partial Public Class Barnameh_form
         If txtinput_navgan_hooshmand.Text <> "" And isNew = True Then
             ' With duplicate card numbers the first match is used. With no match, the not-found
             ' branch opens the registration form.
-            Dim ce = (From x In c32145e0f63a361e9f97eee7db71ef37c.Navgan Where x.CartHooshmand = txtinput_navgan_hooshmand.Text Select x).FirstOrDefault
+            Dim ce = (From x In dbEntities.Navgan Where x.CartHooshmand = txtinput_navgan_hooshmand.Text Select x).FirstOrDefault
             If Not IsNothing(ce) Then
                 txtinput_navgan_hooshmand_update_value = ce.Id
 
@@ -39,7 +39,7 @@ Partial Public Class Barnameh_form
                     vaziatElambar = False
                     ' The record is read again by card number after the dialog closes, so the
                     ' checks and fields below use it as found then.
-                    ce = (From x In c32145e0f63a361e9f97eee7db71ef37c.Navgan Where x.CartHooshmand = ce.CartHooshmand Select x).FirstOrDefault
+                    ce = (From x In dbEntities.Navgan Where x.CartHooshmand = ce.CartHooshmand Select x).FirstOrDefault
                 End If
                 ' A TypeBargir_Id of "0" stops here before any waybill field is filled, so the
                 ' fields keep what they showed before.
@@ -179,7 +179,7 @@ Partial Public Class Barnameh_form
 
                     ' When no Bargir row has this code, Bargir1 is Nothing and the exception is
                     ' swallowed. The base service fee then keeps its previous value.
-                    Dim Bargir1 = (From x In c32145e0f63a361e9f97eee7db71ef37c.Bargir Where x.Code = ce.TypeBargir_Id Select x).FirstOrDefault
+                    Dim Bargir1 = (From x In dbEntities.Bargir Where x.Code = ce.TypeBargir_Id Select x).FirstOrDefault
                     txtHazineKhadamatPaye.Text = Bargir1.KhPayane.ToString
                 Catch ex As Exception
 
@@ -188,12 +188,12 @@ Partial Public Class Barnameh_form
                 If ce.TozihatEnzebati <> "" Then
                     Dim _aa = PersianMessageBox_Mhclass.Show(ce.TozihatEnzebati.ToString, "توضیحات و راهنمایی",, PersianMessageBox_Mhclass.MsgMhIcon.Info)
                 End If
-                Dim Pfr = (From x In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz _
+                Dim Pfr = (From x In dbEntities.Pishfarz _
                      Select x).FirstOrDefault
                 ' The online check runs only when the default settings enable it and the first
                 ' company record has a non-empty Email. The search runs before the daily inquiry.
                 If Pfr.Ch_FarayandOnline = True Then
-                    Dim c = (From x In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf _
+                    Dim c = (From x In dbEntities.CompanyInf _
                                 Select x).FirstOrDefault
 
                     If c.Email <> "" Then
@@ -209,7 +209,7 @@ Partial Public Class Barnameh_form
                     PersianMessageBox_Mhclass.Show("لطفا شهر پلاک تحت بار را وارد کنید" & vbCrLf & "پلاک استاندارد ذخیره می شود",, PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Info)
                 End If
                 Try
-                    Dim Bargir = (From x In c32145e0f63a361e9f97eee7db71ef37c.Bargir Where x.Code = ce.TypeBargir_Id Select x).FirstOrDefault
+                    Dim Bargir = (From x In dbEntities.Bargir Where x.Code = ce.TypeBargir_Id Select x).FirstOrDefault
                     ' The vehicle type's SD must equal startDate, both "1" or both "2". For
                     ' example, SD "2" with startDate "1" shows the mismatch notice. A missing
                     ' Bargir row throws inside the Try, so no notice appears then.
@@ -283,7 +283,7 @@ Partial Public Class Barnameh_form
             ' empty or not registered. In edit mode it is replaced below by btnAddNavgan.Tag.
             Try
                 If txtinput_navgan_hooshmand.Text <> "" Then
-                    Dim c = (From x In c32145e0f63a361e9f97eee7db71ef37c.Navgan
+                    Dim c = (From x In dbEntities.Navgan
                         Where x.CartHooshmand = txtinput_navgan_hooshmand.Text
                         Select x).FirstOrDefault
                     If IsNothing(c) Then
@@ -333,8 +333,8 @@ Partial Public Class Barnameh_form
         Else
             ' A new context is created so the record saved by the dialog is read from the
             ' database, not from entities the old context already tracks.
-            c32145e0f63a361e9f97eee7db71ef37c = New QuateZaEntities()
-            Dim a = (From x In c32145e0f63a361e9f97eee7db71ef37c.Navgan Where x.Id = Navgan_form.id_navgan Select x).FirstOrDefault
+            dbEntities = New QuateZaEntities()
+            Dim a = (From x In dbEntities.Navgan Where x.Id = Navgan_form.id_navgan Select x).FirstOrDefault
             If a.TypeBargir_Id = "0" Then
                 Dim qsfg = PersianMessageBox_Mhclass.Show("لطفا ارسال بار را ثبت کنید" & vbCrLf & "بدون ارسال بار امکان ویرایش ناوگان وجود ندارد..",, PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
 
@@ -483,7 +483,7 @@ Partial Public Class Barnameh_form
             End Try
             If a.MakhsoosSherkat = True Then PersianMessageBox_Mhclass.Show("ناوگان دارای معافیت کمیسیون " & vbCrLf & "کمیسیون ثبت نام هزینه ندارد")
             Try
-                Dim Bargir1 = (From x In c32145e0f63a361e9f97eee7db71ef37c.Bargir Where x.Code = a.TypeBargir_Id Select x).FirstOrDefault
+                Dim Bargir1 = (From x In dbEntities.Bargir Where x.Code = a.TypeBargir_Id Select x).FirstOrDefault
                 txtHazineKhadamatPaye.Text = Bargir1.KhPayane.ToString
             Catch ex As Exception
 
@@ -492,10 +492,10 @@ Partial Public Class Barnameh_form
             ' when they exist.
             If a.TozihatEnzebati <> "" Then _
             Dim _rt = PersianMessageBox_Mhclass.Show(a.TozihatEnzebati.ToString, "توضیحات و راهنمایی",, PersianMessageBox_Mhclass.MsgMhIcon.Info)
-            Dim Pfr = (From x In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz _
+            Dim Pfr = (From x In dbEntities.Pishfarz _
     Select x).FirstOrDefault
             If Pfr.Ch_FarayandOnline = True Then
-                Dim c = (From x In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf _
+                Dim c = (From x In dbEntities.CompanyInf _
                             Select x).FirstOrDefault
 
                 If c.Email <> "" Then
@@ -510,7 +510,7 @@ Partial Public Class Barnameh_form
             End If
             Try
                 Dim aa = a.TypeBargir_Id
-                Dim Bargir = (From x In c32145e0f63a361e9f97eee7db71ef37c.Bargir Where x.Code = aa Select x).FirstOrDefault
+                Dim Bargir = (From x In dbEntities.Bargir Where x.Code = aa Select x).FirstOrDefault
                 If Bargir.SD = "1" And startDate = "1" Then
                 ElseIf Bargir.SD = "2" And startDate = "2" Then
                 Else

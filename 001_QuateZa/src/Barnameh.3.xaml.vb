@@ -29,9 +29,9 @@ Partial Public Class Barnameh_form
                 ' Me.Tag must hold the record ID as text. A missing Tag, a non-numeric Tag or no
                 ' matching row throws here, and the empty Catch lets the window still close.
                 Dim ID As Integer = Convert.ToInt32(Me.Tag.ToString())
-                Dim edb As Barnameh = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Where(Function(c) c.ID = ID).[Select](Function(n) n).FirstOrDefault()
+                Dim edb As Barnameh = dbEntities.Barnameh.Where(Function(c) c.ID = ID).[Select](Function(n) n).FirstOrDefault()
                 edb.opend = False
-                c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                dbEntities.SaveChanges()
 
             Catch ex As Exception
 

@@ -60,7 +60,7 @@ Partial Public Class Barnameh_form
         If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
             ' FirstOrDefault has no ordering here, so if several rows share this ID, any one of
             ' them may be used.
-            Dim Tahvilgirande As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
+            Dim Tahvilgirande As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
             ' Each field sits in its own Try so that a failure on one still lets the others fill.
             ' If no record matches, every Try fails on its first member access, and the fields
             ' keep their previous text and colour.
@@ -97,7 +97,7 @@ Partial Public Class Barnameh_form
         ' For an 11-character ID the record holds the company, so the manager's ID, mobile and
         ' birth date come from the Modir columns. The company ID comes from CodeMS.
         If code_melli_girande <> "" And code_melli_girande.Length = 11 Then
-            Dim PEROSHANDE As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
+            Dim PEROSHANDE As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
             Try
                 If PEROSHANDE.ModirMellicode = "" Then
                     txtcodemellimodiramelsherkatpardakhtkonande.Background = Media.Brushes.Orange
@@ -164,7 +164,7 @@ Partial Public Class Barnameh_form
     ''' </summary>
     Private Sub btndarjferestandebarnameh_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
         If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 10 Then
-            Dim Tahvilgirande As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
+            Dim Tahvilgirande As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
             Try
                 If Tahvilgirande.DateOfBirth = "" Then
                     txttarikhtavaldodshakhshaghighipardakhtkonande.Background = Media.Brushes.Orange
@@ -194,7 +194,7 @@ Partial Public Class Barnameh_form
             End Try
         End If
         If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 11 Then
-            Dim PEROSHANDE As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
+            Dim PEROSHANDE As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = txtCodeMelliSend.Text)
             Try
                 If PEROSHANDE.ModirMellicode = "" Then
                     txtcodemellimodiramelsherkatpardakhtkonande.Background = Media.Brushes.Orange
@@ -253,7 +253,7 @@ Partial Public Class Barnameh_form
         Try
             ' The default receiver is the row whose CodePosti is "10". The default payer uses
             ' "12".
-            Dim x As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "10")
+            Dim x As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "10")
             If Not IsNothing(x) Then
                 txtcodemellishakhstahvilgirande.Text = x.CodeMS
                 txtmobileshakhstahvilgirande.Text = x.Hamrah
@@ -270,7 +270,7 @@ Partial Public Class Barnameh_form
 
     Private Sub btnPardakhtkonandeDefault_Click(sender As Object, e As RoutedEventArgs)
         Try
-            Dim x As ReceiverSend = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "12")
+            Dim x As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodePosti = "12")
             If Not IsNothing(x) Then
                 ' Only the natural-person payer fields are filled from the default. The company
                 ' payer fields are not changed.
@@ -292,7 +292,7 @@ Partial Public Class Barnameh_form
         ' The code is sent only for a 10-character sender ID. The mobile number comes from the
         ' stored record, not from any field on screen.
         If txtCodeMelliSend.Text <> "" And txtCodeMelliSend.Text.Length = 10 Then
-            Dim Tahvilgirande = (Await c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefaultAsync(Function(p) p.CodeMS = txtCodeMelliSend.Text))
+            Dim Tahvilgirande = (Await dbEntities.ReceiverSend.FirstOrDefaultAsync(Function(p) p.CodeMS = txtCodeMelliSend.Text))
             Dim Mobile_Send = Tahvilgirande.Hamrah
             Dim Paye = New Payamak3()
             ' The template argument is the literal text {1}.

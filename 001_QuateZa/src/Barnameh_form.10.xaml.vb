@@ -68,7 +68,7 @@ Partial Public Class Barnameh_form
         End If
 
         Try
-            Dim ca = (From c0 In c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend Where c0.CodeMS = CodeMelli Select c0).FirstOrDefault
+            Dim ca = (From c0 In dbEntities.ReceiverSend Where c0.CodeMS = CodeMelli Select c0).FirstOrDefault
             If ca.enzebati <> "" And Not IsNothing(ca.enzebati) Then
                 PersianMessageBox_Mhclass.Show(My.Resources.txt_filter_krvkhane_kvta & ca.enzebati, My.Resources.txt_message_kar_mavard_akhtar, PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
             End If

@@ -7,7 +7,7 @@ Partial Public Class Barnameh_form
     Protected Sub loadPishfarz()
         ' This expects at least one Pishfarz row, and the first row supplies every default on the
         ' form.
-        Dim Pishfarz = (From p In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault()
+        Dim Pishfarz = (From p In dbEntities.Pishfarz).FirstOrDefault()
         txtOnvanHazineEzafiDriver.Text = Pishfarz.OnvanHazineEzafiRanande
         txtMablaghHazineEzafiDriver.Text = Pishfarz.MablaghHazineEzafiRanande
         txtHazineCodeRahgiri.Text = Pishfarz.HazineCodeRahgiri
@@ -36,7 +36,7 @@ Partial Public Class Barnameh_form
                 ' Any failure here, such as no matching sender or a non-numeric stored id, is
                 ' swallowed. The sender fields then keep their earlier values, possibly only
                 ' partly overwritten.
-                Dim Sender = (From s In c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend Where s.ID = CInt(Pishfarz.FerestandeDarBarnamehKham)).FirstOrDefault
+                Dim Sender = (From s In dbEntities.ReceiverSend Where s.ID = CInt(Pishfarz.FerestandeDarBarnamehKham)).FirstOrDefault
                 txtNameSend.Text = Sender.Name
                 txtFamilySend.Text = Sender.Family
                 txtTelSend.Text = Sender.Tel
@@ -128,7 +128,7 @@ Partial Public Class Barnameh_form
     End Sub
 
     Public Sub SooratHesabAutomatic()
-        Dim Pishfarz = (From p In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault()
+        Dim Pishfarz = (From p In dbEntities.Pishfarz).FirstOrDefault()
         If Not Pishfarz.Ch_MohasebeSooratHesabAutomatic Then
             txtSooratHesabBedehiHavale.Text = ""
             Return
@@ -139,7 +139,7 @@ Partial Public Class Barnameh_form
         Dim Tarikh As String = toEnglishDigits(Convert.ToString(nowTarikh.ToString("yyyyMMdd")))
         ' This matches TarikhSodoor in yyyyMMdd form with Latin digits, so stored dates must use
         ' exactly that form to be counted.
-        Dim Count = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.TarikhSodoor = Tarikh).Count + 1
+        Dim Count = (From p In dbEntities.Barnameh Where p.TarikhSodoor = Tarikh).Count + 1
         ' The invoice number is the date followed by the day's count plus one, padded to three
         ' digits. For example, with 7 waybills already issued today the suffix is "008". From 999
         ' waybills on, the suffix grows to four digits because PadLeft never truncates.

@@ -13,7 +13,7 @@ Partial Public Class Barnameh_form
         Dim barnam As New Barnameh
         If mee <> "" Then
             If copystatus = False Then
-                barnam = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.ID = mee Select p).FirstOrDefault
+                barnam = (From p In dbEntities.Barnameh Where p.ID = mee Select p).FirstOrDefault
             Else
                 barnam = New Barnameh
                 barnam.SabtNahai = True
@@ -136,7 +136,7 @@ Partial Public Class Barnameh_form
 
             ' If Pishfarz has no rows, pishs is Nothing and the exception is caught, so no
             ' commission is added.
-            Dim pishs = (From p In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
+            Dim pishs = (From p In dbEntities.Pishfarz).FirstOrDefault
 
             If pishs.Ch_komisionexit = True Then
                 ' The commission is added only when barmas equals this literal. Otherwise
@@ -202,7 +202,7 @@ Partial Public Class Barnameh_form
                 ' The serial is stored as right part, "-", left part. For example, "12" and "345"
                 ' give "12-345".
                 Dim serialbarma As String = txtSerialBarnamehR.Text & "-" & txtSerialBarnamehL.Text
-                Dim countShomareSerial = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.ShomareBarnameh = txtShomareBarnameh.Text.Trim And p.SerialBarnameh = serialbarma).Count
+                Dim countShomareSerial = (From p In dbEntities.Barnameh Where p.ShomareBarnameh = txtShomareBarnameh.Text.Trim And p.SerialBarnameh = serialbarma).Count
                 If countShomareSerial > 0 Then
                     Dim result = PersianMessageBox_Mhclass.Show("شماره نوع بارنامه نمی تواند خالی باشد و یا تکراری باشد", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
                     Return False
@@ -220,7 +220,7 @@ Partial Public Class Barnameh_form
 
         ' This check runs for edits too. It rejects a number already finally saved on today's
         ' Persian date, which is formatted yyyy/MM/dd before CompareDate.
-        Dim countnahaee = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.TarikhSodoor = compare_Date And p.ShomareBarnameh = txtShomareBarnameh.Text And p.SabtNahai = True).Count
+        Dim countnahaee = (From p In dbEntities.Barnameh Where p.TarikhSodoor = compare_Date And p.ShomareBarnameh = txtShomareBarnameh.Text And p.SabtNahai = True).Count
         If countnahaee > 0 Then
             Dim result = PersianMessageBox_Mhclass.Show("شماره بارنامه تکراری است", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
 

@@ -13,7 +13,7 @@ Partial Public Class Barnameh_form
         If mee <> "" Then
             ' A copy always becomes a new row, and the row with ID mee is never changed by it.
             If copystatus = False Then
-                Barname_sv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where pp.ID = mee).FirstOrDefault
+                Barname_sv = (From pp In dbEntities.Barnameh Where pp.ID = mee).FirstOrDefault
             Else
                 Barname_sv = New Barnameh
             End If
@@ -137,7 +137,7 @@ Partial Public Class Barnameh_form
 
             Dim idDriver1 As Integer = Convert.ToInt32(btnAddDriver1.Tag)
             Dim dv As Driver
-            dv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Driver Where pp.ID = idDriver1).FirstOrDefault
+            dv = (From pp In dbEntities.Driver Where pp.ID = idDriver1).FirstOrDefault
             If IsNothing(dv.ShabaBanki) = False And dv.ShabaBanki <> "" Then
                 Barname_sv.ShabaBankiDrv1 = dv.ShabaBanki
 
@@ -201,7 +201,7 @@ Partial Public Class Barnameh_form
             Dim dv As Driver
             ' The second driver is matched by ShomareHooshmand against the trimmed text, not by
             ' the ID in btnAddDriver2.Tag.
-            dv = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Driver Where pp.ShomareHooshmand = txtHooshmandDriver2.Text.Trim).FirstOrDefault
+            dv = (From pp In dbEntities.Driver Where pp.ShomareHooshmand = txtHooshmandDriver2.Text.Trim).FirstOrDefault
 
             Barname_sv.SherkatDriver2 = dv.MakhsoosSherkat
             Barname_sv.TypeDriver2 = dv.TypeDriver.ToString
@@ -284,7 +284,7 @@ Partial Public Class Barnameh_form
 
         ' When no vehicle matches the trimmed CartHooshmand, sh is Nothing. Each field read from
         ' it below then keeps its prior value.
-        sh = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Navgan Where pp.CartHooshmand = txtHooshmandVasile.Text.Trim).FirstOrDefault
+        sh = (From pp In dbEntities.Navgan Where pp.CartHooshmand = txtHooshmandVasile.Text.Trim).FirstOrDefault
 
 
         Try
@@ -345,7 +345,7 @@ Partial Public Class Barnameh_form
         ' Only the first Pishfarz row is used. With no row, Tsabet keeps its prior value.
         Try
             Dim smm As Pishfarz
-            smm = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
+            smm = (From pp In dbEntities.Pishfarz).FirstOrDefault
             Barname_sv.Tsabet = smm.TozihSabet.ToString
         Catch ex As Exception
 
@@ -356,7 +356,7 @@ Partial Public Class Barnameh_form
             ' Only the first CompanyInf row is read. The fields are set in order, so a null field
             ' stops the rest. With a null Name, SazmanCode is written, but ShName, AdressCompany
             ' and codeEghtesadi keep their prior values.
-            pis = (From pp In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf).FirstOrDefault
+            pis = (From pp In dbEntities.CompanyInf).FirstOrDefault
             Barname_sv.SazmanCode = pis.SazmanCode.ToString
             Barname_sv.ShName = pis.Name.ToString
             Barname_sv.AdressCompany = pis.Address.ToString
@@ -423,7 +423,7 @@ Partial Public Class Barnameh_form
             ' unchanged.
             ccs = Convert.ToInt32(Mid(txtCitySend.Tag, 1, 2) & "000")
             Dim ostanSend As Ostan
-            ostanSend = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Ostan Where pp.Code = ccs).FirstOrDefault
+            ostanSend = (From pp In dbEntities.Ostan Where pp.Code = ccs).FirstOrDefault
             Barname_sv.OstanSendCode = ostanSend.Code
             Barname_sv.OstanSendName = ostanSend.Name
         Catch ex As Exception
@@ -644,11 +644,11 @@ Partial Public Class Barnameh_form
         Barname_sv.TozihBarnameh = txtTozihBarnameh.Text
         Try
             Dim bimer As Pishfarz
-            bimer = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
+            bimer = (From pp In dbEntities.Pishfarz).FirstOrDefault
             Dim salsakht As InsuranceCompany
             ' The main insurer is found by Pishfarz.maincodebimegar. If it is not found, the
             ' insurer name, contract number and code all keep their prior values.
-            salsakht = (From pp In c32145e0f63a361e9f97eee7db71ef37c.InsuranceCompany Where pp.Id = bimer.maincodebimegar).FirstOrDefault
+            salsakht = (From pp In dbEntities.InsuranceCompany Where pp.Id = bimer.maincodebimegar).FirstOrDefault
             Barname_sv.NameBimeGar = salsakht.Fname
             Barname_sv.ShomareGharardadBimegar = bimer.mainshbime
             Barname_sv.CodeBimeGar = bimer.maincodebimegar
@@ -663,7 +663,7 @@ Partial Public Class Barnameh_form
 
         Try
             Dim bimer As Pishfarz
-            bimer = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
+            bimer = (From pp In dbEntities.Pishfarz).FirstOrDefault
             Barname_sv.MablaghArzeshTambarBarnameh = bimer.MablaghArzeshTambar
             ' Decimal.Parse uses the current culture. If it fails, the stamp value above is still
             ' set but DarsadEjareMahal is not.
@@ -682,7 +682,7 @@ Partial Public Class Barnameh_form
         Try
             Dim opUserName As String = MainWindow.username
             Dim userinfffo As Account
-            userinfffo = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Account Where pp.UserName = opUserName).FirstOrDefault
+            userinfffo = (From pp In dbEntities.Account Where pp.UserName = opUserName).FirstOrDefault
             Barname_sv.NameOperator = userinfffo.Name
         Catch ex As Exception
             Barname_sv.NameOperator = ""
@@ -799,9 +799,9 @@ Partial Public Class Barnameh_form
         ' Unlike the lookups above, this one runs outside a Try, so a Pishfarz row must exist when
         ' saving.
         Dim bimer2 As Pishfarz
-        bimer2 = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz).FirstOrDefault
+        bimer2 = (From pp In dbEntities.Pishfarz).FirstOrDefault
         Dim salsakht2 As InsuranceCompany
-        salsakht2 = (From pp In c32145e0f63a361e9f97eee7db71ef37c.InsuranceCompany Where pp.Id = bimer2.internalcodebimegar).FirstOrDefault
+        salsakht2 = (From pp In dbEntities.InsuranceCompany Where pp.Id = bimer2.internalcodebimegar).FirstOrDefault
         Try
             Barname_sv.NameBimeGarinternal = salsakht2.Fname
         Catch ex As Exception
@@ -930,18 +930,18 @@ Partial Public Class Barnameh_form
         ' has to be added first.
         If mee <> "" Then
             If copystatus = False Then
-                Dim co44 As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                Dim co44 As Integer = dbEntities.SaveChanges
             Else
-                c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Add(Barname_sv)
+                dbEntities.Barnameh.Add(Barname_sv)
             End If
         Else
-            Dim nv = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Add(Barname_sv)
+            Dim nv = dbEntities.Barnameh.Add(Barname_sv)
         End If
 
         Try
             ' ID is read after SaveChanges so that a newly added row carries the value it was
             ' stored with.
-            Dim co55 As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+            Dim co55 As Integer = dbEntities.SaveChanges
             idbarnameh = Barname_sv.ID
         Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
@@ -965,11 +965,11 @@ Partial Public Class Barnameh_form
         ' waybill's lines in place and only adds its own.
         If mee <> "" Then
             If copystatus = False Then
-                Dim sds As IEnumerable(Of Barnameh_Kala) = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala Where pp.ParentID = CType(Barname_sv.ID, Long?))
-                Dim certf = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                Dim sds As IEnumerable(Of Barnameh_Kala) = dbEntities.Barnameh_Kala.RemoveRange(From pp In dbEntities.Barnameh_Kala Where pp.ParentID = CType(Barname_sv.ID, Long?))
+                Dim certf = dbEntities.SaveChanges
 
-                c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB Where pp.idbarnameh = CType(Barname_sv.ID, Long?))
-                Dim certf3 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                dbEntities.Barnameh_kala_khorde_DB.RemoveRange(From pp In dbEntities.Barnameh_kala_khorde_DB Where pp.idbarnameh = CType(Barname_sv.ID, Long?))
+                Dim certf3 = dbEntities.SaveChanges
 
             Else
 
@@ -1120,10 +1120,10 @@ Partial Public Class Barnameh_form
 
                     ' Each goods line is saved at once so that bnr.ID exists before its receivers
                     ' are written with it as ParentID.
-                    c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.Add(bnr)
+                    dbEntities.Barnameh_Kala.Add(bnr)
 
                     Try
-                        Dim co As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                        Dim co As Integer = dbEntities.SaveChanges
                     Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
 
@@ -1142,9 +1142,9 @@ Partial Public Class Barnameh_form
                         If copystatus = False Then
 
 
-                            Dim sdsf2 As IEnumerable(Of Barnameh_Girande) = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.RemoveRange(From pp In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande Where pp.ParentID = CType(bnr.ID, Long?))
+                            Dim sdsf2 As IEnumerable(Of Barnameh_Girande) = dbEntities.Barnameh_Girande.RemoveRange(From pp In dbEntities.Barnameh_Girande Where pp.ParentID = CType(bnr.ID, Long?))
 
-                            Dim certf2 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                            Dim certf2 = dbEntities.SaveChanges
                         End If
                     End If
 
@@ -1214,15 +1214,15 @@ Partial Public Class Barnameh_form
                                         ' receiver's city code in column 4.
                                         ccs = Convert.ToInt32(Mid(D_table.Rows(i5)(4), 1, 2) & "000")
                                         Dim ostanSend As Ostan
-                                        ostanSend = (From pp In c32145e0f63a361e9f97eee7db71ef37c.Ostan Where pp.Code = ccs).FirstOrDefault
+                                        ostanSend = (From pp In dbEntities.Ostan Where pp.Code = ccs).FirstOrDefault
                                         br.OstanCode = ostanSend.Code
                                         br.OstanName = ostanSend.Name
                                     Catch ex As Exception
 
                                     End Try
-                                    Dim cert2 = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.Add(br)
+                                    Dim cert2 = dbEntities.Barnameh_Girande.Add(br)
 
-                                    Dim certf2 = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                                    Dim certf2 = dbEntities.SaveChanges
                                 End If
                                 i5 = i5 + 1
                             Next
@@ -1268,9 +1268,9 @@ Partial Public Class Barnameh_form
                     brr.AddressGirande = dt_Sharayet.Rows(inn)(18)
                     brr.CodeSazmaniCityMaghsadGirande = dt_Sharayet.Rows(inn)(20)
 
-                    Dim adsa = c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.Add(brr)
+                    Dim adsa = dbEntities.Barnameh_kala_khorde_DB.Add(brr)
                     Try
-                        Dim co As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                        Dim co As Integer = dbEntities.SaveChanges
                     Catch ex As System.Data.Entity.Validation.DbEntityValidationException
 
 

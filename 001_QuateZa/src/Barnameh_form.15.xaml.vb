@@ -50,7 +50,7 @@ Partial Public Class Barnameh_form
         Try
             ' If the clause dialog returns no match, dttt is Nothing. The resulting exception is
             ' swallowed and the text stays unchanged.
-            Dim dttt = (From i In c32145e0f63a361e9f97eee7db71ef37c.TozihatBarname Where i.Id = CInt(fr.IdM) Select i).FirstOrDefault
+            Dim dttt = (From i In dbEntities.TozihatBarname Where i.Id = CInt(fr.IdM) Select i).FirstOrDefault
             txtTozihBarnameh.Text = dttt.Passage
             Dim msg = PersianMessageBox_Mhclass.Show("ماده ی پیشرفته شماره" & dttt.Subject & "متن زیر إعمال شود", "", MsgMhButton.Ok, MsgMhIcon.Information)
         Catch ex As Exception
@@ -209,7 +209,7 @@ Partial Public Class Barnameh_form
         Try
 
 
-            Dim Dttip = (From i In c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend Where i.ID = CInt(ReceiveSend_form.id_barnameh1) Select i).FirstOrDefault
+            Dim Dttip = (From i In dbEntities.ReceiverSend Where i.ID = CInt(ReceiveSend_form.id_barnameh1) Select i).FirstOrDefault
 
             ' A withdrawn shareholder only triggers a warning; the selection is still applied
             ' below.
@@ -227,7 +227,7 @@ Partial Public Class Barnameh_form
     Private Sub btnJamKol_Click(sender As Object, e As RoutedEventArgs)
         ' Only the first active TarifBime row is read. When its Mohasebe_DarsadKeraye is True, the
         ' back-calculation is refused.
-        Dim Mohasebe_DarsadKeraye_True = (From i In c32145e0f63a361e9f97eee7db71ef37c.TarifBime Where i.Vaziat = True).FirstOrDefault
+        Dim Mohasebe_DarsadKeraye_True = (From i In dbEntities.TarifBime Where i.Vaziat = True).FirstOrDefault
         If Mohasebe_DarsadKeraye_True IsNot Nothing AndAlso Mohasebe_DarsadKeraye_True.Mohasebe_DarsadKeraye = True Then
             Dim msg = PersianMessageBox_Mhclass.Show("در حال حاضر امکان محاسبه حق کسیون وجود ندارد" & vbCrLf & _
                            "لطفاً با پشتیبانی نرم افزار تماس بگیرید", "", MsgMhButton.Ok, MsgMhIcon.Warning)
@@ -321,7 +321,7 @@ Partial Public Class Barnameh_form
                 End Try
 
                 Try
-                    Dim Pishfarz = (From i In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz Select i).FirstOrDefault
+                    Dim Pishfarz = (From i In dbEntities.Pishfarz Select i).FirstOrDefault
                     ' The exit commission joins the divisor only when the first Pishfarz row has
                     ' Ch_komisionexit set. A null flag counts as unset.
                     If CType(Pishfarz.Ch_komisionexit, Boolean?) = True Then

@@ -19,7 +19,7 @@ Partial Public Class Barnameh_form
 
 
         Dim current = New With {.Id = idbarnameh}
-        Dim defaults = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.Select(Function(c) c).FirstOrDefault
+        Dim defaults = dbEntities.Pishfarz.Select(Function(c) c).FirstOrDefault
 
 
 
@@ -56,8 +56,8 @@ Partial Public Class Barnameh_form
         ' print soorathesab, havaleBargiri, barnameh, havaleKarkhne.
         Array.Sort(sort)
 
-        Dim configapp = c32145e0f63a361e9f97eee7db71ef37c.ConfigApp.FirstOrDefault
-        Dim companyInf = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(c) c).FirstOrDefault
+        Dim configapp = dbEntities.ConfigApp.FirstOrDefault
+        Dim companyInf = dbEntities.CompanyInf.Select(Function(c) c).FirstOrDefault
 
 
 
@@ -115,9 +115,9 @@ Partial Public Class Barnameh_form
                         ' FooladPrint twice, each for the whole waybill. A row with no matching
                         ' order throws on order.TypeSefaresh, the exception is swallowed, and only
                         ' that row is skipped. Types other than the two tested print nothing.
-                        For Each item In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.Where(Function(gfg) gfg.ParentID = current.Id)
+                        For Each item In dbEntities.Barnameh_Kala.Where(Function(gfg) gfg.ParentID = current.Id)
                             Try
-                                Dim order As Sefaresh = c32145e0f63a361e9f97eee7db71ef37c.Sefaresh.Where(Function(j) j.ShomareSefaresh = item.RadifSefareshKarkhane).FirstOrDefault
+                                Dim order As Sefaresh = dbEntities.Sefaresh.Where(Function(j) j.ShomareSefaresh = item.RadifSefareshKarkhane).FirstOrDefault
 
 
                                 If order.TypeSefaresh = "act_Foulad" Then
@@ -173,10 +173,10 @@ Partial Public Class Barnameh_form
                 ' The window Tag holds the waybill ID. If it is not numeric or no row matches, the
                 ' catch skips clearing opend, but the window still closes.
                 Dim id As Integer = Convert.ToInt32(.Tag.ToString())
-                Dim m = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.Where(Function(c) c.ID = id).Select(Function(c) c).FirstOrDefault
+                Dim m = dbEntities.Barnameh.Where(Function(c) c.ID = id).Select(Function(c) c).FirstOrDefault
                 m.opend = False
 
-                Dim saver = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                Dim saver = dbEntities.SaveChanges()
 
             End With
 

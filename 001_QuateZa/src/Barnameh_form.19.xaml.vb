@@ -189,7 +189,7 @@ Partial Public Class Barnameh_form
     End Function
     Private Sub btnDarjGirandeBarnameh_Click(sender As Object, e As RoutedEventArgs)
         If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
-            Dim dbo = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = code_melli_girande)
+            Dim dbo = dbEntities.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = code_melli_girande)
             Try
                 If dbo.DateOfBirth = "" Then
                     txttarikhshakhstahvilgirande.Background = Brushes.Orange

@@ -23,7 +23,7 @@ Partial Class Barnameh_form
     ''' <summary>
     ''' A single entity context serves the window for its whole lifetime.
     ''' </summary>
-    Private c32145e0f63a361e9f97eee7db71ef37c As New QuateZaEntities()
+    Private dbEntities As New QuateZaEntities()
     Dim dt_Barnameh = New DataTable
     Dim dt_Sharayet = New DataTable
     Dim dt_Safar = New DataTable
@@ -43,20 +43,8 @@ Partial Class Barnameh_form
     Public Shared isElamBar_aweight As String = ""
     Public Shared vaziatElambar As Boolean = False
     Public idbarnameh As String = ""
-    Dim cff5f76a5180c81e6b621d39690090292 As Boolean = False
-    Private c1e6e7df007067acece9876d13b24a151 As String = ""
-    Private c0950ce8102ee4aaf35875c5d03cc7822 As String = ""
-    Private cc5204f1b2c6150185588d8032fb824ae As String = ""
+    Private copyCodeRahgiri As String = ""
     Private c3bcfda60ec16645195b8950b3b410c9e As String
-    Private c8a53733cc9020d2b46056f5b870970bc As String = ""
-    Private cb58704935dd4fc07ce45401bbc79e8b5 As String = ""
-    Private c012a5b38653345e7778c51b1464ad7ef As String = ""
-    Private c0bb717cf463360101b3fd5c32f5a7a2a As String = ""
-    Private c5f9ab509ce4ad4a8e1335b1e0aa766f9 As String = ""
-    Private cb5f7b2656bf30c35eb6f800c846b6ae7 As String = ""
-    Private c05c42d0b306062587c78a832aeb7b135 As String = ""
-    Private c2d05a16c8b10d67ef2c7f7f6df8ebcc2 As String = ""
-    Private c7144de7191130915b4188655bd5fa1a5 As String = ""
     ''' <summary>
     ''' These String fields are initialised from False and therefore hold the text "False", not a
     ''' Boolean.
@@ -69,18 +57,12 @@ Partial Class Barnameh_form
     Public Shared txtinput_navgan_hooshmand_update As Boolean = False
     Public AdminUpdate As String = False
 
-    Dim cf580ade57e70136859d6f4e56d5e52af As Boolean = False
 
     Public ReturnKhataSazman As String = ""
     Private c09cd438cc64e1d420fca2c16203ed3c9 As Boolean = False
-    Private cbb82a858e6335d78162bcc703f8766e4 As String = ""
+    Private noveKeshande As String = ""
     Private c91f44a6f06922941699dff5a074689e8 As String = ""
-    Private c42a9677d6a0e0d9b830cd7e9bbb11562 As String = ""
-    Private cea27e5217f2f9ce762be5c74986d891e As String = ("status")
-    Dim ca3b181ac2dd1df8a7e751298fa0b3302 As Boolean = False
-    Private cf8eb0886125874009c756e5491b6ab5a As Integer = 0
 
-    Private c56f917284ff4121cd28fec672ea77fd2 As String = ""
 #End Region
 
     Public Sub New()
@@ -150,7 +132,7 @@ Partial Class Barnameh_form
                     ' and the shorter message above is shown instead.
                     message = "اعلام می نمایم همکار محترم از آنجا که شما بارنامه جدید را بر اساس بارنامه " +
                "ثابت شماره " & vbCrLf & txtCitySend.Text & "  ...  " & vbCrLf & txtCitySend.Tag.ToString() & vbCrLf &
-                 " با  رهگیری  " & cc5204f1b2c6150185588d8032fb824ae.ToString() & "  ...  " & vbCrLf &
+                 " با  رهگیری  " & copyCodeRahgiri.ToString() & "  ...  " & vbCrLf &
                  c3bcfda60ec16645195b8950b3b410c9e.ToString() & vbCrLf & "ایجاد کرده اید تمامی مبالغ به صورت اتومان وارد شده اند"
                 Catch ex As Exception
 
@@ -179,7 +161,7 @@ Partial Class Barnameh_form
         txtSaatSafarEnd.Text = (txtsaat.Text)
         ' The settings table must hold at least one row. Otherwise model is Nothing and the next
         ' line throws outside any Try.
-        Dim model = c32145e0f63a361e9f97eee7db71ef37c.PishfarzCopyBarnameh.Select(Function(s) s).FirstOrDefault
+        Dim model = dbEntities.PishfarzCopyBarnameh.Select(Function(s) s).FirstOrDefault
         ' Each flag set to False clears that section. True keeps the values copied from the source
         ' waybill. Receiver governs the vehicle and trailer fields.
         If model.Driver1 = False Then
@@ -268,9 +250,9 @@ Partial Class Barnameh_form
             ' whatever the source waybill carried.
             txtDarsadKomisiomKham.Text = txtDarsadKomisiomKham.Tag
         End If
-        Dim za = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault
+        Dim za = dbEntities.Pishfarz.FirstOrDefault
 
-        Dim info = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(s) s).FirstOrDefault
+        Dim info = dbEntities.CompanyInf.Select(Function(s) s).FirstOrDefault
         ' And does not short-circuit, so info.Email is read even when the online flag is off. Both
         ' Pishfarz and CompanyInf must therefore have a row.
         If za.Ch_FarayandOnline And info.Email <> ("") Then

@@ -30,7 +30,7 @@ Partial Public Class Barnameh_form
     ''' </summary>
     Private Sub AddDriver1(checkCodeMelli As Boolean)
         If Not txtinput_driver1_codemelli.Text = "" And checkCodeMelli Then
-            Dim get_driver_id = (From d In c32145e0f63a361e9f97eee7db71ef37c.Driver
+            Dim get_driver_id = (From d In dbEntities.Driver
                                  Where d.CodeMelli = txtinput_driver1_codemelli.Text
                                  Select d).FirstOrDefault
             If Not IsNothing(get_driver_id) Then
@@ -54,7 +54,7 @@ Partial Public Class Barnameh_form
                     ' Queries again after the editor closes so that values changed in Driver_form
                     ' are shown. If the user answers No, the fields come from the first lookup
                     ' instead.
-                    Dim driver_edit = (From d In c32145e0f63a361e9f97eee7db71ef37c.Driver
+                    Dim driver_edit = (From d In dbEntities.Driver
                                   Where d.CodeMelli = txtinput_driver1_codemelli.Text
                                   Select d).FirstOrDefault
                     get_driver_id = driver_edit
@@ -164,7 +164,7 @@ Partial Public Class Barnameh_form
         Else
             Try
                 If Not txtinput_driver1_codemelli.Text = "" Then
-                    Dim get_driver_id = (From d In c32145e0f63a361e9f97eee7db71ef37c.Driver
+                    Dim get_driver_id = (From d In dbEntities.Driver
                                          Where d.CodeMelli = txtinput_driver1_codemelli.Text
                                          Select d).FirstOrDefault
                     If IsNothing(get_driver_id) Then
@@ -218,8 +218,8 @@ Partial Public Class Barnameh_form
         End If
         ' A fresh context is needed because Entity Framework does not overwrite entities it
         ' already tracks. The old context could show values from before the editor saved.
-        c32145e0f63a361e9f97eee7db71ef37c = New QuateZaEntities
-        Dim driver = (From d In c32145e0f63a361e9f97eee7db71ef37c.Driver
+        dbEntities = New QuateZaEntities
+        Dim driver = (From d In dbEntities.Driver
                       Where d.ID = Driver_form.id_driver
                       Select d).FirstOrDefault
 
@@ -289,9 +289,9 @@ Partial Public Class Barnameh_form
 
         ' The inquiries run only when online processing is on and the company record has a
         ' non-empty Email. The handlers are called with Nothing as sender and event args.
-        Dim pishfarz = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault
+        Dim pishfarz = dbEntities.Pishfarz.FirstOrDefault
         If pishfarz.Ch_FarayandOnline = True Then
-            Dim con = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(p) p).FirstOrDefault
+            Dim con = dbEntities.CompanyInf.Select(Function(p) p).FirstOrDefault
             If Not con.Email = "" Then
                 btnSearchDriver1_Click(Nothing, Nothing)
                 btnEstelam_Driver1_Day_Click(Nothing, Nothing)

@@ -19,7 +19,7 @@ Partial Public Class Barnameh_form
     Private Sub SearchDriver2(isEdit As Boolean)
 
         If txtinput_driver2_codemelli.Text <> "" And isEdit Then
-            Dim qdriver = (From q1 In c32145e0f63a361e9f97eee7db71ef37c.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
+            Dim qdriver = (From q1 In dbEntities.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
                            Select q1).FirstOrDefault
             If IsNothing(qdriver) = False Then
                 ' These flags are Public Shared, so any other form sees which driver slot is being
@@ -44,7 +44,7 @@ Partial Public Class Barnameh_form
                     Dim dresults1 = formDrivers.ShowDialog()
                     ' The lookup is repeated after the dialog so the fields below use the record
                     ' as it stands after editing.
-                    qdriver = (From q1 In c32145e0f63a361e9f97eee7db71ef37c.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
+                    qdriver = (From q1 In dbEntities.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
                                Select q1).FirstOrDefault
                 End If
 
@@ -165,7 +165,7 @@ Partial Public Class Barnameh_form
                 ' Reached only when isEdit is False.
                 Try
                     If txtinput_driver2_codemelli.Text <> "" Then
-                        Dim qdriver = (From q1 In c32145e0f63a361e9f97eee7db71ef37c.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
+                        Dim qdriver = (From q1 In dbEntities.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
                                        Select q1).FirstOrDefault
                         If IsNothing(qdriver) Then
                             Dim resultmessagebox1 = MhclassLib.PersianMessageBox_Mhclass.Show("راننده با این کدملی در سیستم ثبت نشده است. آیا میخواهید در برنامه نرم افزار این راننده ثبت شود؟", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
@@ -224,10 +224,10 @@ Partial Public Class Barnameh_form
 
         ' A new context is used so the query reads the saved state rather than entities tracked by
         ' the previous context.
-        c32145e0f63a361e9f97eee7db71ef37c = New QuateZaEntities
+        dbEntities = New QuateZaEntities
         ' id_driver is a string and is converted to Double to match the ID column; a non-numeric
         ' value throws here.
-        Dim q1Driverid1 = (From q1 In c32145e0f63a361e9f97eee7db71ef37c.Driver Where q1.ID = CType(Driver_form.id_driver, Double)
+        Dim q1Driverid1 = (From q1 In dbEntities.Driver Where q1.ID = CType(Driver_form.id_driver, Double)
                    Select q1).FirstOrDefault
         ' Unlike the fields below, these three are outside Try blocks, so an error on them ends
         ' the method.
@@ -296,9 +296,9 @@ Partial Public Class Barnameh_form
 
         ' Online inquiries run only when the first Pishfarz row has Ch_FarayandOnline set and the
         ' first CompanyInf row's Email differs from this fixed value.
-        Dim v1 = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault
+        Dim v1 = dbEntities.Pishfarz.FirstOrDefault
         If v1.Ch_FarayandOnline = True Then
-            Dim imageByteAct = (From p In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select p).FirstOrDefault
+            Dim imageByteAct = (From p In dbEntities.CompanyInf Select p).FirstOrDefault
             If imageByteAct.Email <> "123sazesh" Then
                 btnSearchDriver2_Click(sender, CType(e, RoutedEventArgs))
                 btnEstelam_Driver2_Day_Click(sender, CType(e, RoutedEventArgs))

@@ -46,7 +46,7 @@ Partial Public Class Barnameh_form
             statusbtnF5 = ""
             Exit Sub
         End If
-        Dim vPishfarz = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault
+        Dim vPishfarz = dbEntities.Pishfarz.FirstOrDefault
         Dim a1 = vPishfarz.ElzamBeTaeidSender
         If a1 = True Then
             ' Accepts an optional +98 or 0, then 9 and nine more digits, e.g. 09121234567 or

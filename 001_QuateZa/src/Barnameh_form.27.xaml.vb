@@ -51,11 +51,11 @@ Partial Public Class Barnameh_form
 
                     Try
 
-                        Dim H = (From c In c32145e0f63a361e9f97eee7db71ef37c.El_Havale Where c.FieldCodeRahgiriHavale = txtCodeRahgiriHavale.Text.Trim Select c).FirstOrDefault
+                        Dim H = (From c In dbEntities.El_Havale Where c.FieldCodeRahgiriHavale = txtCodeRahgiriHavale.Text.Trim Select c).FirstOrDefault
 
                         H.EbtalSazman = True
 
-                        Dim s = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                        Dim s = dbEntities.SaveChanges
 
                         ' The field is cleared only after SaveChanges returns, so a failed save
                         ' leaves the code in place.

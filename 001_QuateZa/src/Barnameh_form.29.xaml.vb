@@ -21,7 +21,7 @@ Partial Public Class Barnameh_form
 
             ' With no CompanyInf row this is Nothing. The next line then throws, and the outer
             ' Catch ends the click without a message.
-            Dim companyOptions As CompanyInf = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(c) c).FirstOrDefault()
+            Dim companyOptions As CompanyInf = dbEntities.CompanyInf.Select(Function(c) c).FirstOrDefault()
 
             ' In VB a Nothing string compares equal to "", so the first test alone already
             ' excludes Nothing. And does not short-circuit, but neither side can throw here.
@@ -273,7 +273,7 @@ Partial Public Class Barnameh_form
                         Catch ex As Exception
                         End Try
 
-                        Dim selectedKala As Kala = c32145e0f63a361e9f97eee7db71ef37c.Kala.Where(Function(c) c.Code = kalaCode).FirstOrDefault()
+                        Dim selectedKala As Kala = dbEntities.Kala.Where(Function(c) c.Code = kalaCode).FirstOrDefault()
                         ' ostanParts(2) is a String compared with an Integer, so VB converts it to
                         ' a number at run time. If it is non-numeric, or there are fewer than
                         ' three parts, the outer Catch ends the click.
@@ -633,7 +633,7 @@ Partial Public Class Barnameh_form
                             ' Tag ends up holding either a Driver ID, when the national code is
                             ' found, or the raw national code when the lookup fails.
                             ' btnAddDriver1_Click has to accept both forms.
-                            btnAddDriver1.Tag = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(c) c.CodeMelli = driverInfo_nationalCode).Select(Function(c) c).FirstOrDefault.ID.ToString
+                            btnAddDriver1.Tag = dbEntities.Driver.Where(Function(c) c.CodeMelli = driverInfo_nationalCode).Select(Function(c) c).FirstOrDefault.ID.ToString
                         Catch ex As Exception
                             btnAddDriver1.Tag = driverInfo_nationalCode
                         End Try
@@ -658,7 +658,7 @@ Partial Public Class Barnameh_form
                     If driver2NationalCode <> "" And Not IsNothing(driver2NationalCode) Then
 
                         Try
-                            btnAddDriver2.Tag = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(c) c.CodeMelli = driver2NationalCode).Select(Function(c) c).FirstOrDefault.ID.ToString
+                            btnAddDriver2.Tag = dbEntities.Driver.Where(Function(c) c.CodeMelli = driver2NationalCode).Select(Function(c) c).FirstOrDefault.ID.ToString
                         Catch ex As Exception
                             btnAddDriver2.Tag = driver2NationalCode
                         End Try

@@ -31,18 +31,18 @@ Partial Public Class Barnameh_form
 
     Protected Sub UpdateDB()
         Dim IDBarname_ As Integer = Convert.ToInt32(Me.Tag.ToString())
-        Dim ItemBarname = c32145e0f63a361e9f97eee7db71ef37c.Barnameh.FirstOrDefault(Function(x) x.ID = IDBarname_)
+        Dim ItemBarname = dbEntities.Barnameh.FirstOrDefault(Function(x) x.ID = IDBarname_)
 
         Try
             ItemBarname.opend = True
-            c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+            dbEntities.SaveChanges()
         Catch ex As Exception
 
         End Try
 
         nahaiShode = ItemBarname.SabtNahai
 
-        Dim ItemsPishfarz = c32145e0f63a361e9f97eee7db71ef37c.Pishfarz.FirstOrDefault()
+        Dim ItemsPishfarz = dbEntities.Pishfarz.FirstOrDefault()
 
         If AdminUpdate = True Or Code200 = True Then
             txtArzeshafzoodeBime.Tag = ItemBarname.DarsadArzeshafzoodeBime
@@ -68,7 +68,7 @@ Partial Public Class Barnameh_form
             txtTarikhSodoor.Text = ItemBarname.TarikhSodoor
             txtsaat.Text = ItemBarname.saat
             Dim PakiItems As Object = Nothing
-            PakiItems = c32145e0f63a361e9f97eee7db71ef37c.BarnameMasrafi.Where(Function(x) x.Vaziat = True).Select(Function(x) x).FirstOrDefault
+            PakiItems = dbEntities.BarnameMasrafi.Where(Function(x) x.Vaziat = True).Select(Function(x) x).FirstOrDefault
             txtSerialBarnamehR.Text = SplitSerial(PakiItems.Serial).Item1
             txtSerialBarnamehL.Text = SplitSerial(PakiItems.Serial).Item2
 
@@ -184,7 +184,7 @@ Partial Public Class Barnameh_form
         txtSooratHesabBedehiHavale.Text = ItemBarname.SooratHesabBedehiHavale
         Dim CompanyInfoItem As CompanyInf = Nothing
         Try
-            CompanyInfoItem = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(x) x).FirstOrDefault
+            CompanyInfoItem = dbEntities.CompanyInf.Select(Function(x) x).FirstOrDefault
             txtelambar_sh.Text = ItemBarname.elambar_sh
             If Not CompanyInfoItem.nobatdehi_elambar = "" And Not IsNothing(CompanyInfoItem.nobatdehi_elambar) Then
                 btnchooseelambar.IsEnabled = True
@@ -215,7 +215,7 @@ Partial Public Class Barnameh_form
 
         Try
 
-            Driver1 = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver1).FirstOrDefault
+            Driver1 = dbEntities.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver1).FirstOrDefault
             Try
                 txtdriverbank1.Text = Driver1.BankName
             Catch
@@ -232,7 +232,7 @@ Partial Public Class Barnameh_form
         Dim Driver2 As Driver
 
         Try
-            Driver2 = c32145e0f63a361e9f97eee7db71ef37c.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver2).FirstOrDefault
+            Driver2 = dbEntities.Driver.Where(Function(x) x.ID = ItemBarname.IDDriver2).FirstOrDefault
             Try
                 txtdriverbank2.Text = Driver2.BankName
             Catch
@@ -248,7 +248,7 @@ Partial Public Class Barnameh_form
 
         Dim Navgan As Navgan
         Try
-            Navgan = c32145e0f63a361e9f97eee7db71ef37c.Navgan.Where(Function(x) x.Id = ItemBarname.IDNavgan).FirstOrDefault
+            Navgan = dbEntities.Navgan.Where(Function(x) x.Id = ItemBarname.IDNavgan).FirstOrDefault
             If Not IsNothing(Navgan) Then
                 If Trim(Navgan.TozihatEnzebati) <> "" Then
                     Dim a = PersianMessageBox_Mhclass.Show(Navgan.TozihatEnzebati, "هشدار", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Warning)
@@ -646,7 +646,7 @@ Partial Public Class Barnameh_form
         End If
 
         ' The stored lines go into the form's tables in the column order SaveToDB reads them back.
-        For Each k In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Kala.Where(Function(x) x.ParentID = IDBarname_).ToList()
+        For Each k In dbEntities.Barnameh_Kala.Where(Function(x) x.ParentID = IDBarname_).ToList()
             dt_Barnameh.Rows.Add(k.ID, k.KalaAsli, k.CodeKala, k.KalaFari, k.Vazn, k.Nahai, k.NameBasteBandi, k.CodeBasteBandi, k.TedadBaste,
                 k.ArzeshKala, k.MablaghBime, k.RadifBarbari, k.RadifSefareshKarkhane, k.Tozihat, k.IranCode, k.MeghdareTabieiLitr,
                 k.VaznMakhsoos, k.ShomareHavaleKarkhane, k.RadifSefaresh, k.ShomareBaskool, k.TarikhBaskool, k.Vazn2, k.namesefaresh,
@@ -655,7 +655,7 @@ Partial Public Class Barnameh_form
         Next
         Gridkala.ItemsSource = dt_Barnameh.DefaultView
         If copystatus = False Then
-            For Each k In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_kala_khorde_DB.Where(Function(x) x.idbarnameh = IDBarname_).ToList()
+            For Each k In dbEntities.Barnameh_kala_khorde_DB.Where(Function(x) x.idbarnameh = IDBarname_).ToList()
                 dt_Sharayet.Rows.Add(k.id, k.NameKala, k.CodeSazman, k.CodeLojestic, k.Vazn, k.ArzeshKala, k.TedadBaste, k.NameSender,
                     k.FamilySender, k.CityMabdaSender, k.CodePostiSender, k.CodeMelliSender, k.AddressSender, k.NameGirande, k.FamilyGirande,
                     k.CityGirandeMaghsad, k.CodePostiGirande, k.CodeMelliGirande, k.AddressGirande, k.CodeSazmaniCityMabdaSender,
@@ -666,7 +666,7 @@ Partial Public Class Barnameh_form
 
         JamKala()
         ' A receiver belongs to the bill through BarnamehID and to its goods line through ParentID.
-        For Each g In c32145e0f63a361e9f97eee7db71ef37c.Barnameh_Girande.Where(Function(x) x.BarnamehID = IDBarname_).ToList()
+        For Each g In dbEntities.Barnameh_Girande.Where(Function(x) x.BarnamehID = IDBarname_).ToList()
             dt_Safar.Rows.Add(g.ParentID, g.Name, g.Family, g.City, g.CodeCity, g.CityFari, g.Address, g.CodePosti, g.CodeMelli, g.Tel,
                 g.Mobile, g.CodeAnbar, g.SazmanName, g.SazmanFamily, g.SazmanAddress, g.email)
         Next
@@ -676,7 +676,7 @@ Partial Public Class Barnameh_form
         If copystatus = True Then
             Dim Email As String = ""
 
-            Dim ItemS = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.ID = ItemBarname.IDSender)
+            Dim ItemS = dbEntities.ReceiverSend.FirstOrDefault(Function(x) x.ID = ItemBarname.IDSender)
             Try
 
                 Email = ItemS.email
@@ -731,7 +731,7 @@ Partial Public Class Barnameh_form
 
             Try
                 If ItemBarname.CodeMelliDriver1 <> "" Then
-                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver1)
+                    Dim dd = dbEntities.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver1)
                     If dd.Enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.Enzebati) Then
                         s &= vbNewLine & dd.Enzebati.ToString
 
@@ -742,7 +742,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.CodeMelliDriver2 <> "" Then
-                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver2)
+                    Dim dd = dbEntities.Driver.FirstOrDefault(Function(x) x.CodeMelli = ItemBarname.CodeMelliDriver2)
                     If dd.Enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.Enzebati) Then
                         s &= vbNewLine & dd.Enzebati.ToString
 
@@ -753,7 +753,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.HooshmandVasile <> "" Then
-                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.Navgan.FirstOrDefault(Function(x) x.CartHooshmand = ItemBarname.HooshmandVasile)
+                    Dim dd = dbEntities.Navgan.FirstOrDefault(Function(x) x.CartHooshmand = ItemBarname.HooshmandVasile)
                     If dd.TozihatEnzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.TozihatEnzebati) Then
                         s &= vbNewLine & dd.TozihatEnzebati.ToString
 
@@ -764,7 +764,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.CodeMelliSend <> "" Then
-                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = ItemBarname.CodeMelliSend)
+                    Dim dd = dbEntities.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = ItemBarname.CodeMelliSend)
                     If dd.enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.enzebati) Then
                         s &= vbNewLine & dd.enzebati.ToString
 
@@ -775,7 +775,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If Me.code_melli_girande <> "" Then
-                    Dim dd = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = Me.code_melli_girande)
+                    Dim dd = dbEntities.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = Me.code_melli_girande)
                     If dd.enzebati <> "" And Not IsNothing(dd) And Not IsNothing(dd.enzebati) Then
                         s &= vbNewLine & dd.enzebati.ToString
 
@@ -786,7 +786,7 @@ Partial Public Class Barnameh_form
             End Try
             Try
                 If ItemBarname.IDSahamdarBarnameh <> "" Then
-                    Dim ssl = c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend.Where(Function(x) x.ID = CInt(ItemBarname.IDSahamdarBarnameh)).Select(Function(x) x).FirstOrDefault
+                    Dim ssl = dbEntities.ReceiverSend.Where(Function(x) x.ID = CInt(ItemBarname.IDSahamdarBarnameh)).Select(Function(x) x).FirstOrDefault
 
                     Dim dd = ssl
 
@@ -805,7 +805,7 @@ Partial Public Class Barnameh_form
         End If
 
         Try
-            Dim vas As CompanyInf = c32145e0f63a361e9f97eee7db71ef37c.CompanyInf.Select(Function(x) x).FirstOrDefault
+            Dim vas As CompanyInf = dbEntities.CompanyInf.Select(Function(x) x).FirstOrDefault
             If vas.Pishok = False Or IsNothing(vas.Pishok) = True Then
                 txtPishKeraye.Text = "0000"
                 txtPishKeraye.IsReadOnly = True

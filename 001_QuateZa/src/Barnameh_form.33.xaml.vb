@@ -93,9 +93,9 @@ Partial Public Class Barnameh_form
     ''' </summary>
     Private Sub IdBarnamehAutomatic()
         Try
-            Dim daftar = c32145e0f63a361e9f97eee7db71ef37c.BarnameMasrafi.Where(Function(x) x.Vaziat = True).FirstOrDefault
+            Dim daftar = dbEntities.BarnameMasrafi.Where(Function(x) x.Vaziat = True).FirstOrDefault
             Dim serial As String = daftar.Serial
-            txtShomareBarnameh.Text = BarnamehShomare.Badi(daftar.Shomare1, daftar.Shomare2, (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.SerialBarnameh = serial Select p.ShomareBarnameh).ToList())
+            txtShomareBarnameh.Text = BarnamehShomare.Badi(daftar.Shomare1, daftar.Shomare2, (From p In dbEntities.Barnameh Where p.SerialBarnameh = serial Select p.ShomareBarnameh).ToList())
         Catch ex As Exception
         End Try
     End Sub
@@ -110,7 +110,7 @@ Partial Public Class Barnameh_form
         Dim serial As String = txtSerialBarnamehR.Text & "-" & txtSerialBarnamehL.Text
         Dim id As Long = 0
         If mee <> "" And Not CBool(copystatus) Then id = CLng(mee)
-        Dim count = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.ShomareBarnameh = shomare And p.SerialBarnameh = serial And p.ID <> id).Count
+        Dim count = (From p In dbEntities.Barnameh Where p.ShomareBarnameh = shomare And p.SerialBarnameh = serial And p.ID <> id).Count
         If count > 0 Then
             PersianMessageBox_Mhclass.Show("شماره بارنامه تکراری است", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
             Return False

@@ -25,10 +25,10 @@ Partial Public Class Barnameh_form
 
                 Dim vv = Convert.ToInt32(Tag.ToString())
 
-                Dim mydataC = (From c In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where c.ID = vv).FirstOrDefault
+                Dim mydataC = (From c In dbEntities.Barnameh Where c.ID = vv).FirstOrDefault
                 mydataC.opend = False
 
-                Dim ctt = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                Dim ctt = dbEntities.SaveChanges
             Catch ex As Exception
                 ' A new waybill has no Tag and no stored row whose flag needs clearing.
                 If Tag IsNot Nothing Then MhclassLib.PersianMessageBox_Mhclass.Show(ex.Message, "هشدار", MsgMhButton.OK, MsgMhIcon.Error)

@@ -24,11 +24,11 @@ Partial Public Class Barnameh_form
                 ' Tag must hold the waybill ID as integer text. A Nothing or non-numeric Tag
                 ' throws here and skips straight to Close.
                 Dim barnamehID As Integer = Convert.ToInt32(Tag.ToString)
-                Dim cur_barnameh = (From p In c32145e0f63a361e9f97eee7db71ef37c.Barnameh Where p.ID = barnamehID Select p).FirstOrDefault
+                Dim cur_barnameh = (From p In dbEntities.Barnameh Where p.ID = barnamehID Select p).FirstOrDefault
                 ' FirstOrDefault gives Nothing when no waybill has this ID, so this line then
                 ' throws and the catch below absorbs it.
                 cur_barnameh.opend = False
-                Dim ww = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges
+                Dim ww = dbEntities.SaveChanges
             Catch ex As Exception
                 If Tag IsNot Nothing Then PersianMessageBox_Mhclass.Show(ex.Message, "هشدار", MsgMhButton.OK, MsgMhIcon.Error)
             End Try
@@ -223,7 +223,7 @@ Partial Public Class Barnameh_form
             ' inner catch then sets the fallback label, the If below throws, and the outer catch
             ' clears txtelambar_sh.
             Try
-                Dim cmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select p).FirstOrDefault
+                Dim cmp = (From p In dbEntities.CompanyInf Select p).FirstOrDefault
 
                 Try
                     ' Only the text before the first "*" is shown. For "A*B" the label uses "A". A
@@ -247,7 +247,7 @@ Partial Public Class Barnameh_form
             ' A second, separate lookup. If it fails, btnSelectWay, txtHaghSazman and
             ' Ch_AsarHaghSazmanKolKeraye keep their designer states.
             Try
-                Dim cmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select p).FirstOrDefault
+                Dim cmp = (From p In dbEntities.CompanyInf Select p).FirstOrDefault
                 If cmp.masiryab_Elzam = True Then btnSelectWay.IsEnabled = True
                 ' Both an explicit False and Nothing disable the organisation-fee box and its
                 ' checkbox. Only True enables them.
@@ -263,7 +263,7 @@ Partial Public Class Barnameh_form
             End Try
             ' There is no Try around this block. Pishfarz must contain a row, or the property
             ' access below throws out of Loaded.
-            Dim ch = From p In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz Select p
+            Dim ch = From p In dbEntities.Pishfarz Select p
             Dim cur_pishfarz As Pishfarz = ch.FirstOrDefault
             ' Exactly one of the two labels is made visible. In both cases the mode value is
             ' stored in the Tag of label _1.
@@ -295,7 +295,7 @@ Partial Public Class Barnameh_form
                 End If
 
                 ' Reads the defaults row again. This needs the same non-empty Pishfarz table.
-                Dim pishfarz_komision As Pishfarz = (From p In c32145e0f63a361e9f97eee7db71ef37c.Pishfarz Select p).FirstOrDefault
+                Dim pishfarz_komision As Pishfarz = (From p In dbEntities.Pishfarz Select p).FirstOrDefault
                 With pishfarz_komision
                     If .Ch_komisionexit = True Then
                         ' Shown only when Ch_komisionexit is set. The button the user picks is not

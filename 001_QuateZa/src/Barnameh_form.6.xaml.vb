@@ -164,9 +164,9 @@ Partial Public Class Barnameh_form
             estenavgan.Tag = "نمایش اطلاعات کامل"
             ' Cleared before the dialog opens. After the modal window closes, it takes whatever
             ' the dialog's txtnovekeshande shows, even an empty text.
-            cbb82a858e6335d78162bcc703f8766e4 = ""
+            noveKeshande = ""
             Dim d As Boolean? = estenavgan.ShowDialog
-            cbb82a858e6335d78162bcc703f8766e4 = estenavgan.txtnovekeshande.Text.ToString
+            noveKeshande = estenavgan.txtnovekeshande.Text.ToString
         End If
     End Sub
 
@@ -206,12 +206,12 @@ Partial Public Class Barnameh_form
         Try
             ' A new context is made on each pick, so the sender row is read as it is in the
             ' database now.
-            c32145e0f63a361e9f97eee7db71ef37c = New QuateZaEntities
+            dbEntities = New QuateZaEntities
             Dim rs_ID As Integer = ReceiveSend_form.id_barnameh1
             ' FirstOrDefault gives Nothing when no row has this ID. The next line then throws, and
             ' the outer Catch swallows it, so the sender fields keep their earlier values and no
             ' message is shown.
-            Dim receivesend As ReceiverSend = (From l In c32145e0f63a361e9f97eee7db71ef37c.ReceiverSend Where l.ID = rs_ID Select l).FirstOrDefault
+            Dim receivesend As ReceiverSend = (From l In dbEntities.ReceiverSend Where l.ID = rs_ID Select l).FirstOrDefault
 
             ' Each field is written to the text box first and then copied from the box into
             ' sendValuesSender, so both hold the same text.
@@ -273,7 +273,7 @@ Partial Public Class Barnameh_form
             ' Only the first CompanyInf row is used. If the table is empty, Company_info is
             ' Nothing and the next line throws into the outer Catch. Both the city warning and the
             ' enzebati warning are then skipped.
-            Dim Company_info As CompanyInf = (From s In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select s).FirstOrDefault
+            Dim Company_info As CompanyInf = (From s In dbEntities.CompanyInf Select s).FirstOrDefault
             ' Cities are compared by code, not by name. A mismatch only warns, and the chosen
             ' sender is kept.
             If Company_info.CityCode = receivesend.CodeCity Then

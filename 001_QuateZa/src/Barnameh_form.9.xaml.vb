@@ -105,7 +105,7 @@ Partial Public Class Barnameh_form
 
             Dim tarifmohasebebime As TarifBime
             ' Only the first tariff with Vaziat = True is used.
-            tarifmohasebebime = c32145e0f63a361e9f97eee7db71ef37c.TarifBime.Where(Function(s) s.Vaziat = True).FirstOrDefault
+            tarifmohasebebime = dbEntities.TarifBime.Where(Function(s) s.Vaziat = True).FirstOrDefault
             If tarifmohasebebime.Mohasebe_DarsadKeraye Then ' مبنای محاسبه بیمه در مقادیر بسته بندی شده
                 Dim bimematn As Decimal = Decimal.Parse(tarifmohasebebime.DarsadKeraye, CultureInfo.InvariantCulture)
                 ' DarsadKeraye is a percentage of the base fare, so 2 and 500000 give 10000.

@@ -4,11 +4,11 @@ Imports System.Data.SqlClient
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    Dim c32145e0f63a361e9f97eee7db71ef37c As New QuateZaEntities
-    Private c99232e9058baf54ec1cd98e8e61a9c3c As String
-    Private c53a9de82f96a96a4122ecfce9f6ce314 As String
-    Private c10dd0c922494ec6924db07f00db07dcf As String
-    Private c49661eaa8063c20add6935a35a3c5bdc As String
+    Dim dbEntities As New QuateZaEntities
+    Private ostanTable As String
+    Private packageTable As String
+    Private vasileNameTable As String
+    Private barnameErrorTable As String
     Public Shared conObj As SqlConnection
 
     ''' <summary>
@@ -29,7 +29,7 @@ Partial Public Class MainWindow
     Public Sub C_Ostan()
 
         Dim QS As String
-        QS = "SELECT * FROM " + Trim(c99232e9058baf54ec1cd98e8e61a9c3c) + " "
+        QS = "SELECT * FROM " + Trim(ostanTable) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
         ' Open throws if the shared connection is already open, so these methods must not
@@ -48,7 +48,7 @@ Partial Public Class MainWindow
 
                 ' The match compares Code with the text form of source column 3. If several local
                 ' rows share that code, only the first one found is updated.
-                tmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.Ostan Where p.Code = CodeRaw).FirstOrDefault
+                tmp = (From p In dbEntities.Ostan Where p.Code = CodeRaw).FirstOrDefault
 
                 If IsNothing(tmp) Then
 
@@ -74,11 +74,11 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    c32145e0f63a361e9f97eee7db71ef37c.Ostan.Add(NewItem)
+                    dbEntities.Ostan.Add(NewItem)
                     ' Saving after every row means a later row with the same code finds this
                     ' record and updates it, so no duplicate is added. An exception from
                     ' SaveChanges stops the loop, and rows saved before it stay saved.
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 Else
                     ' The same per-field Try rule applies here: a failed field keeps its current
@@ -99,7 +99,7 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 End If
             Next
@@ -110,7 +110,7 @@ Partial Public Class MainWindow
     Public Sub C_Package()
 
         Dim QS As String
-        QS = "SELECT * FROM " + Trim(c53a9de82f96a96a4122ecfce9f6ce314) + " "
+        QS = "SELECT * FROM " + Trim(packageTable) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
         Dim tbl As DataTable = LoadTable(ComObj)
@@ -124,7 +124,7 @@ Partial Public Class MainWindow
 
                 ' Package follows the same rules as C_Ostan: match on column 3 text, save one row
                 ' at a time, and never delete.
-                tmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.Package Where p.Code = CodeRaw).FirstOrDefault
+                tmp = (From p In dbEntities.Package Where p.Code = CodeRaw).FirstOrDefault
 
                 If IsNothing(tmp) Then
 
@@ -147,8 +147,8 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    c32145e0f63a361e9f97eee7db71ef37c.Package.Add(NewItem)
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    dbEntities.Package.Add(NewItem)
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 Else
                     Try
@@ -168,7 +168,7 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 End If
             Next
@@ -180,7 +180,7 @@ Partial Public Class MainWindow
     Public Sub C_VasileName()
 
         Dim QS As String
-        QS = "SELECT * FROM " + Trim(c10dd0c922494ec6924db07f00db07dcf) + " "
+        QS = "SELECT * FROM " + Trim(vasileNameTable) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
         Dim tbl As DataTable = LoadTable(ComObj)
@@ -194,7 +194,7 @@ Partial Public Class MainWindow
 
                 Dim tmp As VasileName
 
-                tmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.VasileName Where p.Id = Codeconcat).FirstOrDefault
+                tmp = (From p In dbEntities.VasileName Where p.Id = Codeconcat).FirstOrDefault
 
                 If IsNothing(tmp) Then
 
@@ -217,8 +217,8 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    c32145e0f63a361e9f97eee7db71ef37c.VasileName.Add(NewItem)
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    dbEntities.VasileName.Add(NewItem)
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 Else
 
@@ -239,7 +239,7 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 End If
             Next
@@ -251,7 +251,7 @@ Partial Public Class MainWindow
     Public Sub C_Khataha()
 
         Dim QS As String
-        QS = "SELECT * FROM " + Trim(c49661eaa8063c20add6935a35a3c5bdc) + " "
+        QS = "SELECT * FROM " + Trim(barnameErrorTable) + " "
 
         Dim ComObj As New SqlCommand(QS, conObj)
         Dim tbl As DataTable = LoadTable(ComObj)
@@ -267,7 +267,7 @@ Partial Public Class MainWindow
 
                 ' ID is matched against the source value's text form. A match updates every field,
                 ' including ID itself.
-                tmp = (From p In c32145e0f63a361e9f97eee7db71ef37c.BarnameError Where p.ID = IDraaaw).FirstOrDefault
+                tmp = (From p In dbEntities.BarnameError Where p.ID = IDraaaw).FirstOrDefault
 
                 If IsNothing(tmp) Then
 
@@ -298,10 +298,10 @@ Partial Public Class MainWindow
 
                     End Try
 
-                    c32145e0f63a361e9f97eee7db71ef37c.BarnameError.Add(NewItem)
+                    dbEntities.BarnameError.Add(NewItem)
                     ' The BarnameError save follows the same per-row rule, so duplicate IDs in the
                     ' source update one record.
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 Else
                     Try
@@ -330,7 +330,7 @@ Partial Public Class MainWindow
                     Catch ex As Exception
 
                     End Try
-                    Dim w As Integer = c32145e0f63a361e9f97eee7db71ef37c.SaveChanges()
+                    Dim w As Integer = dbEntities.SaveChanges()
 
                 End If
             Next

@@ -42,7 +42,7 @@ Partial Public Class Barnameh_form
             busyIndicator.IsBusy = True
             txtloading.Text = "در حال فراخوانی ..."
 
-            Dim row = (From rr In c32145e0f63a361e9f97eee7db71ef37c.CompanyInf Select rr).FirstOrDefault()
+            Dim row = (From rr In dbEntities.CompanyInf Select rr).FirstOrDefault()
             Dim UserOstanCode As Integer = Convert.ToInt32(Mid(row.SazmanCode, 1, 2) & "000000")
 
             Dim CitySend As String = ""
