@@ -1,6 +1,6 @@
 ' Another version of the server-time call, kept out of the build: it calls
 ' an operation (StartNowAsync) that the service proxy does not have and a Date.ToFa that exists
-' nowhere. ZamanServer (Sazman.13.vb) is built.
+' nowhere. ZamanServer (Sazman.ZamanServer.vb) is built.
 Imports System.ServiceModel
 Imports QuateZa.SazmanService
 

@@ -1,6 +1,6 @@
 ' Another version of the driver lookup, kept out of the build: it reads
 ' DriverInfo members and calls an operation (GetDriverPersianBirthDateAsync) that the service
-' proxy does not have, and fills Str_Driver fields that do not exist. DriverInf (Sazman.3.vb) is built.
+' proxy does not have, and fills Str_Driver fields that do not exist. DriverInf (Sazman.DriverInf.vb) is built.
 Imports System.ServiceModel
 Imports System.ServiceModel.Channels
 Imports System.ServiceModel.Description
