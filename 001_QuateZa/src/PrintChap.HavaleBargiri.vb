@@ -1,4 +1,4 @@
-' Prints of the bill form and the bill lists (Barnameh_form.16, Barnameh_list.7, PooyeshList.4/.5),
+' Prints of the bill form and the bill lists (Barnameh_form.CloseAndInquiry, Barnameh_list.7, PooyeshList.4/.5),
 ' with the template, cache and viewer handling of FooladPrint and Digitalthermal.
 Imports System.IO
 Imports System.Runtime.InteropServices

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The strings of Resource1.resx: the bill form's messages and the column names of its goods,
-''' small-parcel and receiver tables, which Barnameh_form.5 builds from them.
+''' small-parcel and receiver tables, which Barnameh_form.Loaded builds from them.
 ''' </summary>
 Friend Module Resource1
     Private _resourceManager As Global.System.Resources.ResourceManager

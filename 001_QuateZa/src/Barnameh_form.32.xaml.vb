@@ -1,3 +1,0 @@
-Partial Public Class Barnameh_form
-
-End Class
