@@ -1,4 +1,4 @@
-' Prints of the bill form and the bill lists (Barnameh_form.CloseAndInquiry, Barnameh_list.7, PooyeshList.4/.5),
+' Prints of the bill form and the bill lists (Barnameh_form.CloseAndInquiry, Barnameh_list.PrintHavale, PooyeshList.GridkalaSelect and .ChangeSazman),
 ' with the template, cache and viewer handling of FooladPrint and Digitalthermal.
 Imports System.IO
 Imports System.Runtime.InteropServices

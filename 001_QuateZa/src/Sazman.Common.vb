@@ -54,7 +54,7 @@ Partial Public Class Sazman
     End Property
 
     ''' <summary>
-    ''' The name under which an order's online owner is this organisation (Barnameh_list.18 tests
+    ''' The name under which an order's online owner is this organisation (Barnameh_list.ViewKalaChilds tests
     ''' the same field against the same text).
     ''' </summary>
     Public Shared Name As String = "SahebOnline"

@@ -7,6 +7,12 @@ Imports QuateZa.Enumerations
 Imports System.Data.Entity
 Imports Nobat
 Imports Stimulsoft.Report
+Imports Xceed.Wpf.Toolkit
+Imports Microsoft.Win32
+Imports System.Data.OleDb
+Imports System.Data.Sql
+Imports MD.PersianDateTime.Standard
+Imports System.Net.Mail
 
 Partial Public Class Barnameh_list
     Inherits Window
