@@ -11,8 +11,17 @@ Imports System.Windows.Threading
 Imports Stimulsoft
 Imports Stimulsoft.Base
 Imports Stimulsoft.Base.Json.Linq
+Imports System.Net.Sockets
+Imports System.ServiceModel.Channels
+Imports Microsoft.Web.WebView2.Wpf
+Imports Stimulsoft.Report
+Imports Stimulsoft.Report.Dictionary
+Imports System.Windows.Controls.DataVisualization.Charting
+Imports System.Windows.Markup
+Imports System.Collections.Concurrent
+Imports System.Data.Entity
 
 Partial Class Brisano_form
-    Inherits System.Windows.Window
+    Inherits Window
 
 End Class

@@ -1,4 +1,4 @@
-' What Brisano_form.3's Excel export and print (btnExcel_Click, btnPrint_Click) call.
+' What Brisano_form.ExcelAndPrint's Excel export and print (btnExcel_Click, btnPrint_Click) call.
 Imports System.IO
 Imports System.Windows.Input
 Imports MhclassLib

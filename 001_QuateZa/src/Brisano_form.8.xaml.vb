@@ -1,6 +1,0 @@
-Imports System.Windows
-
-Partial Public Class Brisano_form
-    Inherits Window
-
-End Class
