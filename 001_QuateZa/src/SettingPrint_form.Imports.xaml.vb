@@ -1,7 +1,16 @@
+Imports System.Data.OleDb
+Imports Microsoft.Win32
+Imports Microsoft.WindowsAPICodePack.Dialogs
+Imports QuateZa.Classes
+Imports QuateZa.Services
+Imports System.Windows
+Imports System.Windows.Controls
+Imports PersianDate
+Imports System.Drawing.Printing
+Imports Stimulsoft.Base.Json
 Imports System.Data.Entity
 Imports System.Data.SqlClient
 Imports System.Management
-Imports System.Drawing.Printing
 Imports System.Printing
 Imports Newtonsoft.Json
 Imports System.Windows.Forms
@@ -9,8 +18,13 @@ Imports Stimulsoft.Base.Imaging
 Imports Stimulsoft.Report
 Imports Stimulsoft.Report.Engine
 
-
 Partial Public Class SettingPrint_form
     Inherits System.Windows.Window
+
+
+#Region "Variables"
+
+#End Region
+
 
 End Class

@@ -1,4 +1,0 @@
-Partial Public Class SettingPrint_form
-    Inherits System.Windows.Window
-
-End Class
