@@ -1,6 +1,0 @@
-Imports System.Windows.Controls
-
-Partial Public Class PooyeshList
-    Inherits System.Windows.Window
-
-End Class
