@@ -21,16 +21,16 @@ Partial Public Class Barnameh_list
 
     Private context As New QuateZaEntities
 
-    Private Sub ttssstt()
-        pprroocceess("ایجاد بارنامه جدید")
+    Private Sub RunFilterNewBarnameh()
+        RunFilter("ایجاد بارنامه جدید")
 
         IMGlOADING.Visibility = Visibility.Hidden
         Mouse.OverrideCursor = Nothing
     End Sub
 
 
-    Private Sub ttssstt_tative()
-        pprroocceess("ایجاد بارنامه تطبیقی")
+    Private Sub RunFilterTatbighi()
+        RunFilter("ایجاد بارنامه تطبیقی")
         IMGlOADING.Visibility = Visibility.Hidden
         Mouse.OverrideCursor = Nothing
     End Sub
@@ -56,7 +56,7 @@ Partial Public Class Barnameh_list
     ''' Sends the selected waybill to the online waybill registry, only when the company settings
     ''' allow it. Every exit path hides the loading image and restores the default cursor.
     ''' </summary>
-    Private Sub sendtossee()
+    Private Sub SendToSee()
 
         Try
 

@@ -18,10 +18,10 @@ Partial Public Class Barnameh_list
     Dim pathxml As String = ""
 
     ''' <summary>
-    ''' Runs on a pool thread. pprroocceess reads the filter controls, so it runs on the window's thread.
+    ''' Runs on a pool thread. RunFilter reads the filter controls, so it runs on the window's thread.
     ''' </summary>
     Private Sub LoadFilterData()
-        Dispatcher.Invoke(Sub() pprroocceess())
+        Dispatcher.Invoke(Sub() RunFilter())
     End Sub
 
     Private Sub FilterDataLoaded(task As Task)

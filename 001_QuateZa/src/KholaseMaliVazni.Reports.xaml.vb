@@ -21,7 +21,7 @@ Partial Public Class KholaseMaliVazni
     ''' Runs on the UI thread after the filter's first task: loads the grid, then hides the loading
     ''' image and gives back the cursor, also when the load fails, whose error is shown.
     ''' </summary>
-    Private Sub Proods(ByVal ts As Task)
+    Private Sub ShowFilterResult(ByVal ts As Task)
         Try
             pross()
         Catch ex As Exception

@@ -92,10 +92,10 @@ Partial Public Class KholaseMaliVazni
         Mouse.OverrideCursor = Cursors.Wait
 
         ' The first task does nothing: pross reads the boxes and fills the grid, so it runs in
-        ' Proods, which is scheduled on the synchronization context that is current at this call;
+        ' ShowFilterResult, which is scheduled on the synchronization context that is current at this call;
         ' BtnFilter_Click must run on the UI thread.
         Dim ts As Task = Task.Factory.StartNew(Sub()
-                                               End Sub).ContinueWith(AddressOf Proods, System.Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
+                                               End Sub).ContinueWith(AddressOf ShowFilterResult, System.Threading.Tasks.TaskScheduler.FromCurrentSynchronizationContext)
 
     End Sub
 

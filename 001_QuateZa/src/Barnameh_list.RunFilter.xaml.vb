@@ -21,7 +21,7 @@ Partial Public Class Barnameh_list
     ''' select a query. Any other value leaves ThisStr empty, so no query runs and the grid just
     ''' shows the last stored result again.
     ''' </summary>
-    Protected Sub pprroocceess(Optional mabda As String = "filter")
+    Protected Sub RunFilter(Optional mabda As String = "filter")
         Dim lx As Byte
         Dim x As Int32
         Dim c, d As Byte
