@@ -21,7 +21,7 @@ Public Class ServicesTests
         service.Dispose()
     End Sub
 
-    ' tanzimat shows Item1 as the price and takes a non-empty Item2 as the failure.
+    ' Barnameh_form's price lookup shows Item1 as the price and takes a non-empty Item2 as the failure.
     <Fact>
     Public Async Function RefusedTariffInquiryGivesNoPriceAndTheServiceText() As Task
         service.FaultText = "no tariff for this route"
@@ -65,7 +65,7 @@ Public Class ServicesTests
         Assert.Contains("no bill for this driver", result.Item2)
     End Function
 
-    ' A settings row without the service's address: CaptchaCs shows Item2 as the error.
+    ' A settings row without the service's address: ConfirmEbtal shows Item2 as the error.
     <Fact>
     Public Async Function OneTimeCodeWithoutServiceAddressGivesTheErrorText() As Task
         Sazman.co.SazmanBarnameOnlineWebserviceAddress = ""
