@@ -103,7 +103,7 @@ Public Class Account_form
             txtpassword2.Password = ""
             txtname.Text = ""
             txtfamily.Text = ""
-            O1.IsChecked = 1
+            O1.IsChecked = True
         End If
 
     End Sub
@@ -261,11 +261,11 @@ Public Class Account_form
             txtname.Text = k.Name
             txtfamily.Text = k.Family
             If k.UserType = 1 Then
-                O1.IsChecked = 1
+                O1.IsChecked = True
             ElseIf k.UserType = 2 Then
-                O2.IsChecked = 1
+                O2.IsChecked = True
             Else
-                O1.IsChecked = 1
+                O1.IsChecked = True
             End If
             griddarj.Visibility = Windows.Visibility.Visible
         Catch ex As Exception

@@ -41,7 +41,7 @@ Public Class Karkerd
             PersianMessageBox_Mhclass.show("جهت جست و جو کادر نام را انتخاب نمایید", "", 0, 1)
             Exit Sub
         End If
-        IMGlOADING.Visibility = 0
+        IMGlOADING.Visibility = Visibility.Visible
         Mouse.OverrideCursor = Cursors.Wait
         ' The 100 ms delay lets the loading image and wait cursor render before the query blocks.
         ' The continuation runs on the UI thread because pross reads the text boxes and sets the
@@ -52,9 +52,8 @@ Public Class Karkerd
                                                                                          Catch ex As Exception
                                                                                              PersianMessageBox_Mhclass.show(ex.Message.ToString)
                                                                                          Finally
-                                                                                             ' Visibility 1 is Hidden, which hides the loading
-                                                                                             ' image again. The 0 above is Visible.
-                                                                                             IMGlOADING.Visibility = 1
+                                                                                             ' Hides the loading image again.
+                                                                                             IMGlOADING.Visibility = Visibility.Hidden
                                                                                              Mouse.OverrideCursor = Nothing
                                                                                          End Try
                                                                                      End Sub, TaskScheduler.FromCurrentSynchronizationContext())

@@ -28,15 +28,14 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub BtnSetBarname2pooyesh_Click(sender As Object, e As RoutedEventArgs)
-        IMGlOADING_Plase.Visibility = 0
+        IMGlOADING_Plase.Visibility = Visibility.Visible
         Mouse.OverrideCursor = Cursors.Wait
         ' The pool thread hands SetBarname2Pooyesh to the UI thread, as it touches controls and the
         ' cursor and shows a message. The continuation is queued on the UI synchronization context
         ' too. ContinueWith runs even when the task faults, so the loading image and cursor are
         ' always restored.
         Task.Factory.StartNew(Sub() Dispatcher.Invoke(AddressOf SetBarname2Pooyesh)).ContinueWith(New Action(Of Task)(Sub()
-                                                                                        ' Visibility 1 is Hidden and 0 is Visible.
-                                                                                        IMGlOADING_Plase.Visibility = 1
+                                                                                        IMGlOADING_Plase.Visibility = Visibility.Hidden
                                                                                         Mouse.OverrideCursor = Cursors.Arrow
                                                                                     End Sub), Tasks.TaskScheduler.FromCurrentSynchronizationContext)
     End Sub
@@ -115,12 +114,12 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnsms_Click(sender As Object, e As RoutedEventArgs)
-        imgLoadingsms.Visibility = 0
+        imgLoadingsms.Visibility = Visibility.Visible
         Mouse.OverrideCursor = Cursors.Wait
         ' Same pattern as BtnSetBarname2pooyesh_Click: ShowSmsBalance opens its window on the UI
         ' thread and the indicator is reset there whatever the outcome.
         Task.Factory.StartNew(Sub() Dispatcher.Invoke(AddressOf ShowSmsBalance)).ContinueWith(New Action(Of Task)(Sub()
-                                                                                imgLoadingsms.Visibility = 1
+                                                                                imgLoadingsms.Visibility = Visibility.Hidden
                                                                                 Mouse.OverrideCursor = Cursors.Arrow
                                                                             End Sub), Tasks.TaskScheduler.FromCurrentSynchronizationContext)
     End Sub
