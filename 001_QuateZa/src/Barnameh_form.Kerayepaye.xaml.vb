@@ -104,7 +104,7 @@ Partial Public Class Barnameh_form
     ''' False, after telling the user, when another bill already holds this number under this
     ''' serial (right part, "-", left part, as SaveToDB stores it).
     ''' </summary>
-    Private Function checkDuplicatee() As Boolean
+    Private Function checkDuplicate() As Boolean
         If Not IsNumeric(txtShomareBarnameh.Text) Then Return True
         Dim shomare As String = txtShomareBarnameh.Text.Trim
         Dim serial As String = txtSerialBarnamehR.Text & "-" & txtSerialBarnamehL.Text

@@ -23,7 +23,7 @@ Partial Public Class Barnameh_form
 
         ' The duplicate check runs before any field is written, so returning 0 here leaves a
         ' loaded waybill untouched.
-        If checkDuplicatee() = False Then
+        If checkDuplicate() = False Then
             Return 0
         End If
 
