@@ -57,7 +57,6 @@ Partial Class Barnameh_form
     Public Shared txtinput_navgan_hooshmand_update As Boolean = False
     Public AdminUpdate As String = False
 
-
     Public ReturnKhataSazman As String = ""
     Private c09cd438cc64e1d420fca2c16203ed3c9 As Boolean = False
     Private noveKeshande As String = ""
