@@ -110,6 +110,10 @@ Public Class Account_form
 
     Private Sub btnDelete_Click(sender As Object, e As RoutedEventArgs)
         griddarj.Visibility = Windows.Visibility.Hidden
+        If typeuser = 1 Then
+            PersianMessageBox_Mhclass.Show("شما اجازه پاک کردن کاربر ندارید", "", MsgMhButton.OK, MsgMhIcon.Warning)
+            Exit Sub
+        End If
         Try
             Dim select1 = DataGrid.SelectedItem
             Dim id As Long = TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(select1), TextBlock).Text
@@ -144,7 +148,7 @@ Public Class Account_form
     End Sub
     Protected Sub search()
         If typeuser = 1 Then
-            DataGrid.ItemsSource = db.Account.Where(Function(c) c.UserName.Contains(txt1.Text) And c.UserType = typeuser).ToList
+            DataGrid.ItemsSource = db.Account.Where(Function(c) c.UserName.Contains(txt1.Text) And c.UserName = username And c.UserType = typeuser).ToList
         End If
         If typeuser = 2 Or typeuser = 3 Then
             DataGrid.ItemsSource = db.Account.Where(Function(c) c.UserName.Contains(txt1.Text)).ToList
@@ -218,6 +222,10 @@ Public Class Account_form
                 End If
                 If O2.IsChecked = True And typeuser = 1 Then
                     PersianMessageBox_Mhclass.Show("شما اجازه تغییر سطح دسترسی را ندارید", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                    Exit Sub
+                End If
+                If typeuser = 1 And username <> username1 Then
+                    PersianMessageBox_Mhclass.Show("شما اجازه ویرایش کاربر دیگر را ندارید", "", MsgMhButton.OK, MsgMhIcon.Warning)
                     Exit Sub
                 End If
 
