@@ -62,7 +62,7 @@ Public Class NazarSanji
         Dim conf = (From p In db.ConfigApp).FirstOrDefault()
         Dim compinf = (From p In db.CompanyInf).FirstOrDefault()
 
-        Dim cn As String = "Data Source=" & conf.IpDBServer.ToString() & ";Initial Catalog=DBRahbari;Persist Security Info=True;User ID=sa;Password=YOUR_PASSWORD"
+        Dim cn As String = "Data Source=" & conf.IpDBServer.ToString() & ";" & System.Configuration.ConfigurationManager.ConnectionStrings("rahbaricon").ConnectionString
         Dim Natije As String = ""
         Dim TypeNazar As String = ""
         If R1.IsChecked = True Then

@@ -45,8 +45,9 @@ Public Class seebarname
             End Try
 
 
-            Dim sqlstr As String = "insert into seenafar (idDoc,shomareh,shomarebarnameh,serialbarnameh,tarikhsodoor,codemellisend,codepostisend,codemelligir,codepostigir,hooshmandvasile,codemellidrv1,rahgiribarname,ebtalsazman,id_subject,codesazman,jamarzeshkala,mablaghbimeh,haghsazman,arzeshafzodeh,meghdarkomisiom,kolkeraye,namefamildrv1,namebargir,pelakvasile,serialvasile,shahrpelak,codeshahrmabda,shahrmabda,codeshahrmaghsad,shahrmaghsad,codekala,esmkala,shabadrv1,banknameshabadrv1,kerayepaye,huzurbarname,rahgirihavaleh) values(@shomare,@shomarebarnameh,@serialbarnameh,@tarikhsodoor,@codemellisend,@codepostisend,@codemelligir,@codepostigir,@hooshmandvasile,@codemellidrv,@rahgiribarnameh,@ebtal,@tokensubject,@codesazmankamel,@JamArzeshKala,@MablaghBime,@HaghSazman,@ArzeshafzoodeBime,@MeghdarKomisiomKham,@KolKeraye,@namefamilDriver1,@NameBargir,@PelakVasile,@SerialVasile,@CityPelakVasile,@codeshahrmabda,@esmshahrmabda,@codeshahrmaghsad,@esmshahrmaghsad,@kalacode,@esmkala,@shabaDriver1,@banknameshabaDriver1,@kerayepaye,@rahgirihavaleh,'un-read')"
+            Dim sqlstr As String = "insert into seenafar (idDoc,shomareh,shomarebarnameh,serialbarnameh,tarikhsodoor,codemellisend,codepostisend,codemelligir,codepostigir,hooshmandvasile,codemellidrv1,rahgiribarname,ebtalsazman,id_subject,codesazman,jamarzeshkala,mablaghbimeh,haghsazman,arzeshafzodeh,meghdarkomisiom,kolkeraye,namefamildrv1,namebargir,pelakvasile,serialvasile,shahrpelak,codeshahrmabda,shahrmabda,codeshahrmaghsad,shahrmaghsad,codekala,esmkala,shabadrv1,banknameshabadrv1,kerayepaye,huzurbarname,rahgirihavaleh) values(@idreturn,@shomare,@shomarebarnameh,@serialbarnameh,@tarikhsodoor,@codemellisend,@codepostisend,@codemelligir,@codepostigir,@hooshmandvasile,@codemellidrv,@rahgiribarnameh,@ebtal,@tokensubject,@codesazmankamel,@JamArzeshKala,@MablaghBime,@HaghSazman,@ArzeshafzoodeBime,@MeghdarKomisiomKham,@KolKeraye,@namefamilDriver1,@NameBargir,@PelakVasile,@SerialVasile,@CityPelakVasile,@codeshahrmabda,@esmshahrmabda,@codeshahrmaghsad,@esmshahrmaghsad,@kalacode,@esmkala,@shabaDriver1,@banknameshabaDriver1,@kerayepaye,@rahgirihavaleh,'un-read')"
             Dim sqlcommand As New SqlClient.SqlCommand(sqlstr, conn)
+            sqlcommand.Parameters.AddWithValue("@idreturn", If(idreturn, ""))
             sqlcommand.Parameters.AddWithValue("@shomare", If(shomare, ""))
             sqlcommand.Parameters.AddWithValue("@shomarebarnameh", If(shomarebarnameh, ""))
             sqlcommand.Parameters.AddWithValue("@serialbarnameh", If(serialbarnameh, ""))
@@ -121,8 +122,12 @@ Public Class seebarname
         Try
 
             Dim conn As New SqlClient.SqlConnection(config)
-            Dim sqlcom As String = "insert into nazaresanji_sazmanha (codesazman,companyname,entekhab,field) values(" & codesazman & "," & companyname & "," & entekhab & "," & fieldentekhab & ")"
+            Dim sqlcom As String = "insert into nazaresanji_sazmanha (codesazman,companyname,entekhab,field) values(@codesazman,@companyname,@entekhab,@field)"
             Dim sqlcommand As New SqlClient.SqlCommand(sqlcom, conn)
+            sqlcommand.Parameters.AddWithValue("@codesazman", codesazman)
+            sqlcommand.Parameters.AddWithValue("@companyname", companyname)
+            sqlcommand.Parameters.AddWithValue("@entekhab", entekhab)
+            sqlcommand.Parameters.AddWithValue("@field", fieldentekhab)
             conn.Open()
             Dim shart As Integer = sqlcommand.ExecuteNonQuery
             conn.Close()
