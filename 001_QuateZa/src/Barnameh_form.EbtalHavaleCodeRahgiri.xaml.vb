@@ -62,10 +62,10 @@ Partial Public Class Barnameh_form
                         txtCodeRahgiriHavale.Text = ""
 
                     Catch ex As Exception
-
+                        PersianMessageBox_Mhclass.Show("ابطال در سامانه انجام شد ولی حواله در سیستم ابطال نشد: " & ex.Message,, PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Error)
                     End Try
-                    ' The reply is shown even when the local lookup or save threw, since the catch
-                    ' is empty.
+                    ' The service has cancelled the order either way, so its reply is shown after
+                    ' a failed local lookup or save as well.
                     PersianMessageBox_Mhclass.Show(tt.Item1.ToString)
                 End If
 

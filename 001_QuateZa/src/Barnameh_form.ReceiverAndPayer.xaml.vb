@@ -57,7 +57,7 @@ Partial Public Class Barnameh_form
     ''' other length changes nothing.
     ''' </summary>
     Private Sub btndarjgirandebarnameh2_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
+        If code_melli_girande <> "" AndAlso code_melli_girande.Length = 10 Then
             ' FirstOrDefault has no ordering here, so if several rows share this ID, any one of
             ' them may be used.
             Dim Tahvilgirande As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
@@ -96,7 +96,7 @@ Partial Public Class Barnameh_form
         End If
         ' For an 11-character ID the record holds the company, so the manager's ID, mobile and
         ' birth date come from the Modir columns. The company ID comes from CodeMS.
-        If code_melli_girande <> "" And code_melli_girande.Length = 11 Then
+        If code_melli_girande <> "" AndAlso code_melli_girande.Length = 11 Then
             Dim PEROSHANDE As ReceiverSend = dbEntities.ReceiverSend.FirstOrDefault(Function(p) p.CodeMS = code_melli_girande)
             Try
                 If PEROSHANDE.ModirMellicode = "" Then

@@ -188,7 +188,7 @@ Partial Public Class Barnameh_form
         End If
     End Function
     Private Sub btnDarjGirandeBarnameh_Click(sender As Object, e As RoutedEventArgs)
-        If code_melli_girande <> "" And code_melli_girande.Length = 10 Then
+        If code_melli_girande <> "" AndAlso code_melli_girande.Length = 10 Then
             Dim dbo = dbEntities.ReceiverSend.FirstOrDefault(Function(x) x.CodeMS = code_melli_girande)
             Try
                 If dbo.DateOfBirth = "" Then
@@ -224,7 +224,7 @@ Partial Public Class Barnameh_form
             End Try
         End If
 
-        If code_melli_girande <> "" And code_melli_girande.Length = 11 Then
+        If code_melli_girande <> "" AndAlso code_melli_girande.Length = 11 Then
             Dim sd = PersianMessageBox_Mhclass.Show("این کد متعلق به یک فرد حقیقی است و نمیتواند طرف قرار داد باشد" & vbCrLf & "لطفا مشخصات را از کسانی که به عنوان راننده تعریف شده اند انتخاب کنید", "توجه", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
         End If
     End Sub
