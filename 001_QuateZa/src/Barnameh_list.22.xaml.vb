@@ -397,15 +397,15 @@ Partial Public Class Barnameh_list
         LabelAll.Visibility = Visibility.Visible
     End Sub
     ''' <summary>
-    ''' When t is still held, this blocks on the UI thread until that task ends, then shows test
-    ''' instead of running a new inquiry.
+    ''' When t is still held, this waits for that task to end, then shows test instead of running
+    ''' a new inquiry.
     ''' </summary>
     Private Async Sub ReceiveInfoFromTamin(sender As Object, e As RoutedEventArgs)
 
         busyIndicator.IsBusy = True
         If Not t Is Nothing Then
             If String.IsNullOrWhiteSpace(test) Then test = Now.ToString
-            t.Wait()
+            Await t
             busyIndicator.IsBusy = False
             MHMessageBox.Show(test.ToString, Ttile:="اطلاعات از سامانه استعلام ", MsgBoxStyle.Information)
 

@@ -86,8 +86,8 @@ Partial Public Class Barnameh_list
             End If
         End If
 
-        ' An internet export queries the procedure only when no text field is filled. Otherwise it
-        ' does not query again and narrows whatever t already holds in memory.
+        ' An internet export queries the procedure for the current dates and flags with no text
+        ' filter. When a text field is filled, those rows are then narrowed in memory.
         If ThisStr = "internetExport" And mabda = "Export" Then
             If (Me.txtRadif.Text = "" And Me.txtShomareBarname.Text = "" And Me.txtNameKala.Text = "" And
                 Me.txtNameKalaFari.Text = "" And Me.txtcitysend.Text = "" And Me.txtsendname.Text = "" And
@@ -98,6 +98,7 @@ Partial Public Class Barnameh_list
                 ThisStr = "localNoFilter"
                 t = db.Sp_BarnameListKol(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, lx.ToString, c.ToString, d.ToString, e.ToString, f.ToString, g.ToString, New Integer?(CInt(x)), ThisStr, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList()
             Else
+                t = db.Sp_BarnameListKol(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, lx.ToString, c.ToString, d.ToString, e.ToString, f.ToString, g.ToString, New Integer?(CInt(x)), "localNoFilter", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList()
                 ' This uses VB Like with "*" on both sides, so an empty box becomes "**" and
                 ' matches everything. Characters such as ?, # and [ typed into a box act as
                 ' pattern symbols, not literal text. Some columns are trimmed before matching and

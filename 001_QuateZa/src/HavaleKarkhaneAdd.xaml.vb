@@ -251,6 +251,10 @@ Public Class HavaleKarkhaneAdd
             Dim msgb = PersianMessageBox_Mhclass.Show("تمام موارد باید تکمیل شوند", , 0, 1)
             Exit Sub
         End If
+        If Not Integer.TryParse(txtVaznAzadshode.Text, Nothing) Then
+            Dim msgb = PersianMessageBox_Mhclass.Show("وزن آزاد شده باید عدد صحیح باشد", , 0, 1)
+            Exit Sub
+        End If
         Try
             If btnDarj2.Content = "ثبت" Then
                 Dim dr2 = Gridkala.SelectedItem

@@ -228,7 +228,7 @@ Public Class TozihatBarname_form
     End Sub
     Protected Sub sendvalue()
         Dim row As Object = Me.DataGrid.SelectedItem
-        If Me.Tag = "Barnameh" Then
+        If Me.Tag = "Barnameh" AndAlso DataGrid.SelectedCells.Count > 0 Then
             IdM = TryCast(DataGrid.SelectedCells(0).Column.GetCellContent(row), TextBlock).Text
             Me.Close()
         End If
