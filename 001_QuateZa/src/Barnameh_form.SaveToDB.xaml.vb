@@ -961,8 +961,8 @@ Partial Public Class Barnameh_form
         End Try
 
         ' On an edit, the old goods lines, their receivers and the small-parcel lines are deleted
-        ' before the grids are written back, so the stored lines always match the form. A copy leaves the source
-        ' waybill's lines in place and only adds its own.
+        ' before the grids are written back, so the stored lines always match the form. A copy
+        ' leaves the source waybill's lines in place and only adds its own.
         If mee <> "" Then
             If copystatus = False Then
                 Dim sds As IEnumerable(Of Barnameh_Kala) = dbEntities.Barnameh_Kala.RemoveRange(From pp In dbEntities.Barnameh_Kala Where pp.ParentID = CType(Barname_sv.ID, Long?))

@@ -89,16 +89,14 @@ Partial Public Class Barnameh_list
         ' An internet export queries the procedure for the current dates and flags with no text
         ' filter. When a text field is filled, those rows are then narrowed in memory.
         If ThisStr = "internetExport" And mabda = "Export" Then
-            If (Me.txtRadif.Text = "" And Me.txtShomareBarname.Text = "" And Me.txtNameKala.Text = "" And
+            ThisStr = "localNoFilter"
+            t = db.Sp_BarnameListKol(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, lx.ToString, c.ToString, d.ToString, e.ToString, f.ToString, g.ToString, New Integer?(CInt(x)), ThisStr, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList()
+            If Not (Me.txtRadif.Text = "" And Me.txtShomareBarname.Text = "" And Me.txtNameKala.Text = "" And
                 Me.txtNameKalaFari.Text = "" And Me.txtcitysend.Text = "" And Me.txtsendname.Text = "" And
                 Me.txtsendfamily.Text = "" And Me.txtgirandecity.Text = "" And Me.txtcitymaghsad.Text = "" And Me.txtgirandenahai.Text = "" And
                 Me.txtdrivername.Text = "" And Me.txtdriverfamily.Text = "" And Me.txtcodemelliranande.Text = "" And Me.txtpelak.Text = "" And
                 Me.txthooshmandvasile.Text = "" And Me.txtnamebargir.Text = "" And Me.txtsahamdar.Text = "" And Me.txtFoolad.Text = "" And
                 Me.txtghabzBaskool.Text = "" And Me.txtshenasesender.Text = "" And Me.txtshenasegirande.Text = "" And Me.txtdrivermob.Text = "" And Me.txttokenserch.Text = "") Then
-                ThisStr = "localNoFilter"
-                t = db.Sp_BarnameListKol(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, lx.ToString, c.ToString, d.ToString, e.ToString, f.ToString, g.ToString, New Integer?(CInt(x)), ThisStr, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList()
-            Else
-                t = db.Sp_BarnameListKol(txtTarikhAz.Text, txtSaatAz.Text, txtTarikhTa.Text, txtSaatTa.Text, lx.ToString, c.ToString, d.ToString, e.ToString, f.ToString, g.ToString, New Integer?(CInt(x)), "localNoFilter", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "").ToList()
                 ' This uses VB Like with "*" on both sides, so an empty box becomes "**" and
                 ' matches everything. Characters such as ?, # and [ typed into a box act as
                 ' pattern symbols, not literal text. Some columns are trimmed before matching and
