@@ -91,7 +91,12 @@ Public Class Backup
                                   End Sub) _
                   .ContinueWith(Sub(ca)
 
-                                    Dim temp = pross()
+                                    Dim temp As String
+                                    Try
+                                        temp = pross()
+                                    Catch ex As Exception
+                                        temp = "عملیات با خطا مواجه شده است."
+                                    End Try
                                     If temp = "success" And Show = "ShowLogin" Then
                                         Application.Current.Shutdown()
                                     ElseIf temp = "success" Then
@@ -111,8 +116,8 @@ Public Class Backup
     End Sub
     Public Function pross() As String
         Dim dt As New MD.PersianDateTime.PersianDateTime(Now())
-        ' Both tables must hold a row. These lines run before the Try, so a failure here is not
-        ' turned into the error text.
+        ' Both tables must hold a row. These lines run before the Try, so a failure here goes to
+        ' the caller, which shows the same error text.
         Dim ConfigApp = DB.ConfigApp.Select(Function(x) x).FirstOrDefault
         Dim CompanyInf = DB.CompanyInf.Select(Function(x) x).FirstOrDefault
         ' SazmanCode 123 becomes "0000123", and longer codes keep their first 7 characters. "hh"

@@ -51,13 +51,10 @@ Partial Public Class Barnameh_form
                     ' Moves keyboard focus to the remove button before the modal editor opens.
                     Dim d_focus = Me.btnRemoveDriver1.Focus
                     Dim rs = nc.ShowDialog
-                    ' Queries again after the editor closes so that values changed in Driver_form
-                    ' are shown. If the user answers No, the fields come from the first lookup
-                    ' instead.
-                    Dim driver_edit = (From d In dbEntities.Driver
-                                  Where d.CodeMelli = txtinput_driver1_codemelli.Text
-                                  Select d).FirstOrDefault
-                    get_driver_id = driver_edit
+                    ' Reads the record again from the database after the editor closes so that
+                    ' values changed in Driver_form are shown. If the user answers No, the fields
+                    ' come from the first lookup instead.
+                    dbEntities.Entry(get_driver_id).Reload()
                 End If
                 txtNameDriver1.Text = get_driver_id.Name
                 txtFamilyDriver1.Text = get_driver_id.Family

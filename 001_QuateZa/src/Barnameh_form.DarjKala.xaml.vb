@@ -296,8 +296,10 @@ Partial Public Class Barnameh_form
                     girandeRow(0) = rowno
                     ' If dt_Safar has no rows or too few columns, the exception is swallowed
                     ' and no receiver is copied in this step. A failure partway through also
-                    ' leaves girandeRow unadded.
+                    ' leaves girandeRow unadded. A row 0 of the first line is left to the loop
+                    ' below, which copies every receiver of that line.
                     Try
+                        If dt_Safar.Rows(0)(0) = dt_Barnameh.Rows(0)(0) Then Exit Try
                         girandeRow(1) = dt_Safar.Rows(0)(1)
                         girandeRow(2) = dt_Safar.Rows(0)(2)
                         girandeRow(3) = dt_Safar.Rows(0)(3)

@@ -37,9 +37,9 @@ Partial Public Class Barnameh_form
                     ' vaziatElambar is cleared after every dialog so the next call starts in add
                     ' mode unless something sets it again.
                     vaziatElambar = False
-                    ' The record is read again by card number after the dialog closes, so the
-                    ' checks and fields below use it as found then.
-                    ce = (From x In dbEntities.Navgan Where x.CartHooshmand = ce.CartHooshmand Select x).FirstOrDefault
+                    ' The record is read again from the database after the dialog closes, so the
+                    ' checks and fields below use it as saved there.
+                    dbEntities.Entry(ce).Reload()
                 End If
                 ' A TypeBargir_Id of "0" stops here before any waybill field is filled, so the
                 ' fields keep what they showed before.

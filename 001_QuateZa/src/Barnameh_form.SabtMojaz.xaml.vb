@@ -218,9 +218,11 @@ Partial Public Class Barnameh_form
         Dim tarikhsabt As String = persianddate.ToString("yyyy/MM/dd")
         Dim compare_Date As String = CompareDate(tarikhsabt)
 
-        ' This check runs for edits too. It rejects a number already finally saved on today's
-        ' Persian date, which is formatted yyyy/MM/dd before CompareDate.
-        Dim countnahaee = (From p In dbEntities.Barnameh Where p.TarikhSodoor = compare_Date And p.ShomareBarnameh = txtShomareBarnameh.Text And p.SabtNahai = True).Count
+        ' This check runs for edits too. It rejects a number that another bill already finally
+        ' saved on today's Persian date, which is formatted yyyy/MM/dd before CompareDate.
+        Dim id As Long = 0
+        If mee <> "" And Not CBool(copystatus) Then id = CLng(mee)
+        Dim countnahaee = (From p In dbEntities.Barnameh Where p.TarikhSodoor = compare_Date And p.ShomareBarnameh = txtShomareBarnameh.Text And p.SabtNahai = True And p.ID <> id).Count
         If countnahaee > 0 Then
             Dim result = PersianMessageBox_Mhclass.Show("شماره بارنامه تکراری است", "", PersianMessageBox_Mhclass.MsgMhButton.OKOnly, PersianMessageBox_Mhclass.MsgMhIcon.Exclamation)
 

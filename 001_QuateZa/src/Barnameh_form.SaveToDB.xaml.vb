@@ -987,25 +987,25 @@ Partial Public Class Barnameh_form
                 If dt_Barnameh.Rows.IndexOf(dr) <> -1 Then
                     Dim bnr As New Barnameh_Kala
                     bnr.ParentID = Convert.ToInt32(Barname_sv.ID)
-                    ' Columns 1 to 14 have no Try around them. A DBNull or unconvertible cell
-                    ' throws out of this method after the waybill row and any earlier lines have
-                    ' already been saved.
-                    bnr.KalaAsli = dt_Barnameh.Rows(i)(1)
-                    bnr.CodeKala = dt_Barnameh.Rows(i)(2)
-                    bnr.KalaFari = dt_Barnameh.Rows(i)(3)
+                    ' Columns 1 to 14 have no Try around them. An empty text cell is stored as "";
+                    ' an empty or unconvertible number cell throws out of this method after the
+                    ' waybill row and any earlier lines have already been saved.
+                    bnr.KalaAsli = Convert.ToString(dt_Barnameh.Rows(i)(1))
+                    bnr.CodeKala = Convert.ToString(dt_Barnameh.Rows(i)(2))
+                    bnr.KalaFari = Convert.ToString(dt_Barnameh.Rows(i)(3))
                     ' If the cell holds a fraction, Convert.ToInt32 rounds half to even, so 12.5
                     ' gives 12 and 13.5 gives 14. CLng below rounds the same way.
                     bnr.Vazn = Convert.ToInt32(dt_Barnameh.Rows(i)(4))
                     bnr.Nahai = Convert.ToBoolean(dt_Barnameh.Rows(i)(5))
-                    bnr.NameBasteBandi = dt_Barnameh.Rows(i)(6)
-                    bnr.CodeBasteBandi = dt_Barnameh.Rows(i)(7)
+                    bnr.NameBasteBandi = Convert.ToString(dt_Barnameh.Rows(i)(6))
+                    bnr.CodeBasteBandi = Convert.ToString(dt_Barnameh.Rows(i)(7))
                     bnr.TedadBaste = CLng(dt_Barnameh.Rows(i)(8))
                     bnr.ArzeshKala = CLng(dt_Barnameh.Rows(i)(9))
                     bnr.MablaghBime = CLng(dt_Barnameh.Rows(i)(10))
-                    bnr.RadifBarbari = dt_Barnameh.Rows(i)(11)
-                    bnr.RadifSefareshKarkhane = dt_Barnameh.Rows(i)(12)
-                    bnr.Tozihat = dt_Barnameh.Rows(i)(13)
-                    bnr.IranCode = dt_Barnameh.Rows(i)(14)
+                    bnr.RadifBarbari = Convert.ToString(dt_Barnameh.Rows(i)(11))
+                    bnr.RadifSefareshKarkhane = Convert.ToString(dt_Barnameh.Rows(i)(12))
+                    bnr.Tozihat = Convert.ToString(dt_Barnameh.Rows(i)(13))
+                    bnr.IranCode = Convert.ToString(dt_Barnameh.Rows(i)(14))
 
 
                     Try

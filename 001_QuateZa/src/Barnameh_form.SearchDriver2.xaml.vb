@@ -42,10 +42,9 @@ Partial Public Class Barnameh_form
                     formDrivers.Tag = "editDriver"
                     Dim idd = btnRemoveDriver2.Focus()
                     Dim dresults1 = formDrivers.ShowDialog()
-                    ' The lookup is repeated after the dialog so the fields below use the record
-                    ' as it stands after editing.
-                    qdriver = (From q1 In dbEntities.Driver Where q1.CodeMelli = txtinput_driver2_codemelli.Text
-                               Select q1).FirstOrDefault
+                    ' The record is read again from the database after the dialog so the fields
+                    ' below use it as it stands after editing.
+                    dbEntities.Entry(qdriver).Reload()
                 End If
 
 

@@ -69,8 +69,8 @@ Partial Public Class Barnameh_form
             txtsaat.Text = ItemBarname.saat
             Dim PakiItems As Object = Nothing
             PakiItems = dbEntities.BarnameMasrafi.Where(Function(x) x.Vaziat = True).Select(Function(x) x).FirstOrDefault
-            txtSerialBarnamehR.Text = SplitSerial(PakiItems.Serial).Item1
-            txtSerialBarnamehL.Text = SplitSerial(PakiItems.Serial).Item2
+            txtSerialBarnamehR.Text = SplitSerial(PakiItems?.Serial).Item1
+            txtSerialBarnamehL.Text = SplitSerial(PakiItems?.Serial).Item2
 
             Try
                 txtelambar_sh.Tag = ItemBarname.elambar_sh

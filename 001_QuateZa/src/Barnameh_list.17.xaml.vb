@@ -247,6 +247,8 @@ Partial Public Class Barnameh_list
             BarnamehChange.NameBasteBandi = NameBasteBandi
             BarnamehChange.CodeBasteBandi = CodeBasteBandi
             BarnamehChange.TedadBaste = TedadBaste
+            BarnamehChange.ArzeshKala = Val(Arzesh.Replace(",", ""))
+            BarnamehChange.MablaghBime = Val(Mablaghbime.Replace(",", ""))
             BarnamehChange.HSCode = hscode
             BarnamehChange.ContainerCount = Convert.ToInt32(ContainerCount)
             BarnamehChange.GrossWeight = GrossWeight

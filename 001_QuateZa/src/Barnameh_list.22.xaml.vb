@@ -414,6 +414,7 @@ Partial Public Class Barnameh_list
         ' t is stored before awaiting, so clicks made meanwhile take the branch above.
         t = ReceiveInfoFromTaminTask()
         Await t
+        t = Nothing
 
         busyIndicator.IsBusy = False
 
@@ -421,8 +422,8 @@ Partial Public Class Barnameh_list
     End Sub
 
     ''' <summary>
-    ''' t is cleared only after both saves succeed; after any earlier exit or failure, later clicks
-    ''' take the waiting branch.
+    ''' t is cleared after both saves succeed, and by the click once the inquiry has ended either
+    ''' way, so a later click runs the inquiry again.
     ''' </summary>
     Private Async Function ReceiveInfoFromTaminTask() As Task
         Try

@@ -96,7 +96,7 @@ Partial Public Class DriverAdd
         If (InfDriver.Tel <> "") Then txtmob.Text = InfDriver.Tel
         ' TypeDriver 1 to 4 maps to index value minus one, for example 3 gives 2. Any other value
         ' leaves the selection unchanged.
-        Select Case InfDriver.TypeDriver
+        Select Case Val(InfDriver.TypeDriver)
             Case 1
                 comboTypeDriver.SelectedIndex = 0
             Case 2

@@ -41,7 +41,7 @@ Public Class EstelamDriver
     End Sub
     ''' <summary>
     ''' Runs the whole lookup for the entered national ID. Any exception ends in the Catch below,
-    ''' which only hides the busy overlay, so the fields keep whatever they already showed.
+    ''' which hides the busy overlay and shows the error; the fields keep what they already showed.
     ''' </summary>
     Private Async Sub btnSearchDriver_Click(sender As Object, e As RoutedEventArgs)
         If txtcodemelli.Text = "" Then
@@ -89,10 +89,9 @@ Public Class EstelamDriver
             End If
 
             Dim strtype As String = drstr.Item1.TypeDriver
-            ' The text is compared against numbers, so it is converted first. Text that is not
-            ' numeric throws into the Catch, and the remaining fields are skipped. Numbers other
-            ' than 1 to 4 leave the box unchanged.
-            Select Case strtype
+            ' The text is compared against numbers through Val, so empty or non-numeric text
+            ' reads as 0. Numbers other than 1 to 4 leave the box unchanged.
+            Select Case Val(strtype)
                 Case 1
                     txttypedriver.Text = "کامیونت"
                 Case 2
@@ -194,13 +193,14 @@ Public Class EstelamDriver
             ' accepted without a warning.
             If Me.Tag = "False" Then
 
-                If drstr.Item1.TypeDriver <> 2 Then
+                If Val(drstr.Item1.TypeDriver) <> 2 Then
                     Dim ms As MessageBoxResult = MhclassLib.PersianMessageBox_Mhclass.Show("این خودروی سواری نمی باشد", "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Error)
                 End If
             End If
 
         Catch ex As Exception
             busyIndicator.IsBusy = False
+            MhclassLib.PersianMessageBox_Mhclass.Show("خطا در دریافت:" & ex.Message, "", MhclassLib.PersianMessageBox_Mhclass.MsgMhButton.OK, MhclassLib.PersianMessageBox_Mhclass.MsgMhIcon.Warning)
         End Try
 
         UpdateLayout()

@@ -306,7 +306,7 @@ Public Class HavaleKarkhaneAdd
                 Add()
             End If
         Else
-            If (From hav In db.HavaleKarkhane.ToList Where hav.ShomareHavale = txtshomarehavale.Text).Count = 2 Then
+            If (From hav In db.HavaleKarkhane.ToList Where hav.ShomareHavale = txtshomarehavale.Text And hav.ID <> Convert.ToInt32(Me.Tag)).Count > 0 Then
                 Dim msgb As MessageBoxResult = PersianMessageBox_Mhclass.Show("شماره حواله انتخابی تکراری است", , 0, 1)
                 Exit Sub
             Else

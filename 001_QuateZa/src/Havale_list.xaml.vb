@@ -202,6 +202,7 @@ Public Class Havale_list
     End Sub
 
     Private Sub RemoveHavale_Click(sender As Object, e As RoutedEventArgs)
+        If datagrid.SelectedCells.Count = 0 Then Exit Sub
         Dim item = datagrid.SelectedItem
         Dim p3 = TryCast(datagrid.SelectedCells(5).Column.GetCellContent(item), TextBlock).Text
         Dim Id As Integer
@@ -214,6 +215,7 @@ Public Class Havale_list
             entites.El_Havale.Remove(LfirstDesrowmade)
             entites.SaveChanges()
             PersianMessageBox_Mhclass.Show("حواله با موفقیت حذف شد", "", PersianMessageBox_Mhclass.MsgMhButton.OK, PersianMessageBox_Mhclass.MsgMhIcon.Information)
+            BtnFilter_Click(sender, e)
             search()
         End If
     End Sub

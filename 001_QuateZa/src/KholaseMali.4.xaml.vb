@@ -194,15 +194,14 @@ Partial Public Class KholaseMali
             End Try
 
             Try
-                ' These totals read ReportItems, so corporation rows are included even in the
-                ' person report.
-                SumItemCurRem = Convert.ToString(ReportItems.AsEnumerable.Where(Function(p) (p.BedRec = True Or p.BstRec = True)).Sum(Function(p) p.BedItemCurRem + p.BstItemCurRem).ToString())
+                ' Each row adds its two amounts as numbers.
+                SumItemCurRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) (p.BedRec = True Or p.BstRec = True)).Sum(Function(p) ParseAmount(p.BedItemCurRem) + ParseAmount(p.BstItemCurRem)).ToString())
             Catch ex As Exception
                 SumItemCurRem = "0"
             End Try
 
             Try
-                SumTasCurRem = Convert.ToString(ReportItems.AsEnumerable.Where(Function(p) p.BstRec = True).Sum(Function(p) p.BstTasCurRem).ToString())
+                SumTasCurRem = Convert.ToString(QTalabKar.AsEnumerable.Where(Function(p) p.BstRec = True).Sum(Function(p) p.BstTasCurRem).ToString())
             Catch ex As Exception
                 SumTasCurRem = "0"
             End Try

@@ -114,7 +114,7 @@ Partial Public Class elambar
                         dvtItems.RowFilter = "حمل >='1' and حمل <= '1000000000000'"
                     End If
                     If Ch_4.IsChecked Then
-                        dvtItems.RowFilter = "amval <='0'"
+                        dvtItems.RowFilter = "حمل >='0' and حمل <= '1000000000000'"
                     End If
                     ' These Persian headers map onto the same internal names as the
                     ' stored-procedure path.

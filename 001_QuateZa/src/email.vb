@@ -44,7 +44,7 @@ Public Class email
             ' LinkedResource opens this file right away, so the waybill image must already be
             ' under Export\, named by ShomareBarname, or this line throws outside the Try.
             Dim inline = New LinkedResource(System.AppDomain.CurrentDomain.BaseDirectory + "Export\" + bbb.ShomareBarname.ToString + ".jpg")
-            inline.ContentId = Guid.NewGuid().ToString()
+            inline.ContentId = "myImageID"
             Dim mediaType As String = "image/jpg"
             inline.ContentType.MediaType = mediaType
             inline.TransferEncoding = System.Net.Mime.TransferEncoding.Base64
