@@ -187,9 +187,9 @@ Public Class Account_form
                 Dim res = PersianMessageBox_Mhclass.Show("نام کاربری تکراری می باشد، لطفا نام کاربری دیگری انتخاب نمایید.", "", MsgMhButton.OK, MsgMhIcon.Warning)
                 Exit Sub
             End If
+            Dim user As New Account
             Try
 
-                Dim user As New Account
                 user.UserName = txtusername.Text.ToString
                 user.PassWord = co.Encrypt(txtpassword.Password, True)
                 user.Name = txtname.Text.Trim
@@ -202,6 +202,8 @@ Public Class Account_form
                 Dim uu = db.Account.Add(user)
                 Dim op1 = db.SaveChanges
             Catch ex As Exception
+                ' The refused account leaves the context, so later saves don't retry it.
+                db.Entry(user).State = EntityState.Detached
                 Dim res = PersianMessageBox_Mhclass.Show("عملیات درج کاربر انجام نشد", "", MsgMhButton.OK, MsgMhIcon.Warning)
                 Exit Sub
             End Try
@@ -229,9 +231,14 @@ Public Class Account_form
                     Exit Sub
                 End If
 
+                ' Another account (other ID) may not hold the new user name.
+                If db.Account.ToList.Where(Function(c) c.UserName = txtusername.Text.Trim And c.ID <> id).Count > 0 Then
+                    Dim res = PersianMessageBox_Mhclass.Show("نام کاربری تکراری می باشد، لطفا نام کاربری دیگری انتخاب نمایید.", "", MsgMhButton.OK, MsgMhIcon.Warning)
+                    Exit Sub
+                End If
+                Dim update1 = db.Account.Where(Function(c) c.ID = id).Select(Function(c) c).FirstOrDefault
                 Try
 
-                    Dim update1 = db.Account.Where(Function(c) c.ID = id).Select(Function(c) c).FirstOrDefault
                     update1.UserName = txtusername.Text.Trim
                     update1.PassWord = co.Encrypt(txtpassword.Password, True)
                     update1.Name = txtname.Text.Trim
@@ -244,6 +251,9 @@ Public Class Account_form
                     Dim op1 = db.SaveChanges
                     Dim act = PersianMessageBox_Mhclass.Show("ویرایش با موفقیت انجام شد", "", MsgMhButton.OK, MsgMhIcon.None)
                 Catch ex As Exception
+                    ' The refused values are read back from the database, so later saves don't retry
+                    ' them.
+                    db.Entry(update1).Reload()
                     Dim res = PersianMessageBox_Mhclass.Show("ویرایش انجام نشد", "", MsgMhButton.OK, MsgMhIcon.Warning)
                     Exit Sub
                 End Try

@@ -40,7 +40,10 @@ Partial Public Class Barnameh_form
     End Sub
     Private Sub calc_kol_keraye_ba_komision()
         If Ch_KolKerayeBaKomision.IsChecked = True Then
-            txtKolKerayeBaKomision.Text = Decimal.Parse(txtMeghdarKomisiomKham.Text) + Decimal.Parse(0) + Decimal.Parse(txtJamKol.Text)
+            ' A box that holds no number yet leaves the total as it is.
+            Dim komisiom, jamKol As Decimal
+            If Not Decimal.TryParse(txtMeghdarKomisiomKham.Text, komisiom) Or Not Decimal.TryParse(txtJamKol.Text, jamKol) Then Exit Sub
+            txtKolKerayeBaKomision.Text = komisiom + Decimal.Parse(0) + jamKol
         Else
             txtKolKerayeBaKomision.Text = ""
 

@@ -299,6 +299,7 @@ Partial Public Class Barnameh_list
 
     End Sub
     Private Sub BtnPrintFactorItem_Click(sender As Object, e As RoutedEventArgs)
+        If datagrid.SelectedItem Is Nothing Then Exit Sub
         Dim win As New ShowReport
 
         ' Both reports are keyed by the barnamehID of the selected row.
@@ -308,6 +309,7 @@ Partial Public Class Barnameh_list
     End Sub
 
     Private Sub BtnPrintAllItem_Click(sender As Object, e As RoutedEventArgs)
+        If datagrid.SelectedItem Is Nothing Then Exit Sub
 
         Dim win As New ShowReport
         win.btn_back.Visibility = Visibility.Visible

@@ -62,6 +62,11 @@ Partial Public Class Fishvarizi_form
 		txtserialfish.Text = ""
 		txtmablaghfish.Text = ""
 		txttozihatfish.Text = ""
+		txttarikhfish.IsEnabled = True
+		txtshomarefish.IsEnabled = True
+		txtserialfish.IsEnabled = True
+		txtmablaghfish.IsEnabled = True
+		txtnovefish.IsEnabled = True
 	End Sub
 
 	Private Async Sub btnDelete_Click(sender As Object, e As RoutedEventArgs)

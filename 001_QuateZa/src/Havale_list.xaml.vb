@@ -112,7 +112,7 @@ Public Class Havale_list
         D6.Text = LfirstDesrowmade.DriverPassword
 
         V1.Text = LfirstDesrowmade.BargirPlateNo
-        V2.Text = LfirstDesrowmade.BargirPlateSerial.Value
+        V2.Text = LfirstDesrowmade.BargirPlateSerial.ToString
         V3.Text = LfirstDesrowmade.CityNavgan
         V4.Text = LfirstDesrowmade.KartHooshmandNavgan
         V5.Text = LfirstDesrowmade.NameVasile

@@ -90,10 +90,14 @@ Public Class ListBime
         dtPrint.Columns.Add(col666)
 
         ' Records are merged by agencycode. A repeated key adds only its amount to the existing
-        ' row. Its cost, SumCharge and the AmountKol and SumCharge totals keep just the first
-        ' record's values.
+        ' row, whose cost and SumCharge keep the first record's values; the AmountKol and
+        ' SumCharge totals count every record.
         For Each itms In aa
             Dim check As Boolean = False
+            If itms.haveCharge = False Then
+                AmountKol += itms.cost
+                SumCharge += itms.amount
+            End If
 
             For Each r In dtPrint.Rows
                 ' This is a linear scan of all rows already built, so the work grows with the
@@ -163,15 +167,11 @@ Public Class ListBime
 
             nr("SumCharge") = IIf(itms.haveCharge, 0, itms.amount)
             nr("Name") = IIf(itms.haveCharge, "", "")
-            If itms.haveCharge = False Then
-                AmountKol += itms.cost
-                SumCharge += itms.amount
-            End If
             dtPrint.Rows.Add(nr)
         Next
 
         ' total is untyped and starts as Nothing, which adds as zero. It sums the merged amount
-        ' column, so CostKol includes repeated records that AmountKol and SumCharge skip.
+        ' column, so CostKol counts repeated records as SumCharge does.
         For Each row In dtPrint.Rows
             total += Convert.ToDouble(row("amount"))
 

@@ -164,6 +164,8 @@ Public Class RadTaeid
             If filterSb.Length > 0 Then filterSb.Append(" AND ")
             filterSb.Append("vaziat = 'غیرفعال'")
         End If
+        ' Before the first load dt has no columns to filter on.
+        If dt.Columns.Count = 0 Then Exit Sub
         Dim DV = New DataView()
         ' dt.DefaultView is the same view the grid was bound to on load, so setting RowFilter here
         ' filters the grid in place. An empty filter string shows every row.

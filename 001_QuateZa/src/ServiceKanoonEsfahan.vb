@@ -310,7 +310,7 @@ Public Class ServiceKanoonEsfahan
         Try
             dr(colShomareBarnameh) = Convert.ToInt64(barnameh.ShomareBarnameh)
         Catch ex As Exception
-            dr(colShomareBarnameh) = ""
+            dr(colShomareBarnameh) = 0
         End Try
         Try
             dr(colSerialShomareBarnameh) = barnameh.SerialBarnameh
@@ -608,12 +608,12 @@ Public Class ServiceKanoonEsfahan
         Try
             dr(colKerayePasAzResid) = barnameh.KerayePasAzResid
         Catch ex As Exception
-            dr(colKerayePasAzResid) = ""
+            dr(colKerayePasAzResid) = False
         End Try
         Try
             dr(colMablaghDaryaftiDriver) = Convert.ToInt64(barnameh.MablaghDaryaftiDriver)
         Catch ex As Exception
-            dr(colMablaghDaryaftiDriver) = ""
+            dr(colMablaghDaryaftiDriver) = 0
         End Try
         dr(colKasrAzKargozar) = 0
         dr(colKasrDroopi) = 0
@@ -631,7 +631,7 @@ Public Class ServiceKanoonEsfahan
         Try
             dr(colPrintShode) = barnameh.PrintShode
         Catch ex As Exception
-            dr(colPrintShode) = ""
+            dr(colPrintShode) = False
         End Try
         dr(colAddBimeSales) = 0
         dr(colTakhfifThird) = 0
@@ -671,7 +671,7 @@ Public Class ServiceKanoonEsfahan
         dr(colCodeShahrBargiriBarDar) = ""
         dr(colVazeiatBandari) = ""
         dr(colBimeSalesVoroodi) = ""
-        dr(colKalaAsli) = listkala.KalaAsli
+        dr(colKalaAsli) = If(listkala?.KalaAsli, "")
         Try
             Dim sumVazn As Long = 0
             For Each kala As Barnameh_Kala In listbasteh
